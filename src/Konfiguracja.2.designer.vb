@@ -1,0 +1,74 @@
+Namespace Hotel
+Partial Class Konfiguracja
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Fr_klawisze As System.Windows.Forms.GroupBox
+    Friend WithEvents Klawisz_Koniec As System.Windows.Forms.Button
+    Friend WithEvents Tasma As System.Windows.Forms.ProgressBar
+    Friend WithEvents FrmParametry As System.Windows.Forms.GroupBox
+    Friend WithEvents FrameTR As System.Windows.Forms.GroupBox
+    Friend WithEvents KodIP As System.Windows.Forms.TextBox
+    Friend WithEvents frmCzytniki As System.Windows.Forms.GroupBox
+    Friend WithEvents cboPortCz As System.Windows.Forms.ComboBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Nazwa_urzadzenia As System.Windows.Forms.TextBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents SerialPort1 As System.IO.Ports.SerialPort
+    Friend WithEvents Klawisz_Zapisz As System.Windows.Forms.Button
+    Friend WithEvents Klawisz_Anuluj As System.Windows.Forms.Button
+    Friend WithEvents Klawisz_Dodaj_linie As System.Windows.Forms.Button
+    Friend WithEvents Klawisz_usun_linie As System.Windows.Forms.Button
+    Friend WithEvents Klawisz_Ustaw_czas As System.Windows.Forms.Button
+    Friend WithEvents Klawisz_Zmien_IP As System.Windows.Forms.Button
+    Friend WithEvents Pionowa As System.Windows.Forms.Button
+    Friend WithEvents Pionowa1 As System.Windows.Forms.Button
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents CzKart_USB As System.Windows.Forms.RadioButton
+    Friend WithEvents Informacja As System.Windows.Forms.GroupBox
+    Friend WithEvents boxInformacja As System.Windows.Forms.TextBox
+    Friend WithEvents CzKart_BRAK As System.Windows.Forms.RadioButton
+    Friend WithEvents Frame2400 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents DS2400Ln7 As System.Windows.Forms.TextBox
+    Friend WithEvents DS2400Ln6 As System.Windows.Forms.TextBox
+    Friend WithEvents DS2400Ln5 As System.Windows.Forms.TextBox
+    Friend WithEvents DS2400Ln4 As System.Windows.Forms.TextBox
+    Friend WithEvents DS2400Ln3 As System.Windows.Forms.TextBox
+    Friend WithEvents DS2400Ln2 As System.Windows.Forms.TextBox
+    Friend WithEvents DS2400Ln1 As System.Windows.Forms.TextBox
+    Friend WithEvents DS2400Ln0 As System.Windows.Forms.TextBox
+    Friend WithEvents DS2400_kasowanie_zdarzen As System.Windows.Forms.Button
+    Friend WithEvents DS2400_czas_zwarcia As System.Windows.Forms.ComboBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Timer_kasowanie_kart As System.Windows.Forms.Timer
+    Friend WithEvents Kontrolery As System.Windows.Forms.DataGridView
+    Friend WithEvents Linia As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Nazwa As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Status As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Data As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Godzina As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Urzadzenie As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Pusty As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DS2400Ln77 As System.Windows.Forms.TextBox
+    Friend WithEvents DS2400Ln66 As System.Windows.Forms.TextBox
+    Friend WithEvents DS2400Ln55 As System.Windows.Forms.TextBox
+    Friend WithEvents DS2400Ln44 As System.Windows.Forms.TextBox
+    Friend WithEvents DS2400Ln33 As System.Windows.Forms.TextBox
+    Friend WithEvents DS2400Ln22 As System.Windows.Forms.TextBox
+    Friend WithEvents DS2400Ln11 As System.Windows.Forms.TextBox
+    Friend WithEvents DS2400Ln00 As System.Windows.Forms.TextBox
+    Friend WithEvents DS2400_kasowanie_kart As System.Windows.Forms.Button
+    Friend WithEvents Klawisz_usun_nazwe_serwera As System.Windows.Forms.Button
+    Friend WithEvents Frame2400H As System.Windows.Forms.GroupBox
+    Friend WithEvents DS2400HLn7 As System.Windows.Forms.TextBox
+    Friend WithEvents DS2400HLn6 As System.Windows.Forms.TextBox
+    Friend WithEvents DS2400HLn5 As System.Windows.Forms.TextBox
+End Class
+End Namespace

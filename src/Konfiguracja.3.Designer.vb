@@ -1,0 +1,75 @@
+Namespace Hotel
+Partial Class Konfiguracja
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents DS2400HLn4 As System.Windows.Forms.TextBox
+    Friend WithEvents DS2400HLn3 As System.Windows.Forms.TextBox
+    Friend WithEvents DS2400HLn2 As System.Windows.Forms.TextBox
+    Friend WithEvents DS2400HLn0 As System.Windows.Forms.TextBox
+    Friend WithEvents napis_czas_zwarcia As System.Windows.Forms.Label
+    Friend WithEvents DS2400H_czas_zwarcia As System.Windows.Forms.ComboBox
+    Friend WithEvents DS2400HLn44 As System.Windows.Forms.TextBox
+    Friend WithEvents DS2400HLn00 As System.Windows.Forms.TextBox
+    Friend WithEvents DS2400HLn22 As System.Windows.Forms.TextBox
+    Friend WithEvents DS2400HLn77 As System.Windows.Forms.TextBox
+    Friend WithEvents DS2400HLn33 As System.Windows.Forms.TextBox
+    Friend WithEvents DS2400HLn66 As System.Windows.Forms.TextBox
+    Friend WithEvents DS2400HLn55 As System.Windows.Forms.TextBox
+    Friend WithEvents DS2400HAla0 As System.Windows.Forms.CheckBox
+    Friend WithEvents DS2400H_L0 As System.Windows.Forms.GroupBox
+    Friend WithEvents DS2400H_L2 As System.Windows.Forms.GroupBox
+    Friend WithEvents DS2400H_L3 As System.Windows.Forms.GroupBox
+    Friend WithEvents DS2400H_L4 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox5 As System.Windows.Forms.GroupBox
+    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox2 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox3 As System.Windows.Forms.TextBox
+    Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBox2 As System.Windows.Forms.ComboBox
+    Friend WithEvents CheckBox1 As System.Windows.Forms.CheckBox
+    Friend WithEvents DS2400H_L5 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox7 As System.Windows.Forms.GroupBox
+    Friend WithEvents TextBox5 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox6 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox7 As System.Windows.Forms.TextBox
+    Friend WithEvents ComboBox3 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBox4 As System.Windows.Forms.ComboBox
+    Friend WithEvents CheckBox2 As System.Windows.Forms.CheckBox
+    Friend WithEvents DS2400H_L6 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox9 As System.Windows.Forms.GroupBox
+    Friend WithEvents TextBox8 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox9 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox10 As System.Windows.Forms.TextBox
+    Friend WithEvents ComboBox5 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBox6 As System.Windows.Forms.ComboBox
+    Friend WithEvents CheckBox3 As System.Windows.Forms.CheckBox
+    Friend WithEvents DS2400H_L7 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox11 As System.Windows.Forms.GroupBox
+    Friend WithEvents TextBox11 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox12 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox13 As System.Windows.Forms.TextBox
+    Friend WithEvents ComboBox7 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBox8 As System.Windows.Forms.ComboBox
+    Friend WithEvents CheckBox4 As System.Windows.Forms.CheckBox
+    Friend WithEvents DS2400H_kasowanie_kart As System.Windows.Forms.Button
+    Friend WithEvents DS2400H_kasowanie_zdarzen As System.Windows.Forms.Button
+    Friend WithEvents DS2400H_L1 As System.Windows.Forms.GroupBox
+    Friend WithEvents DS2400HLn1 As System.Windows.Forms.TextBox
+    Friend WithEvents DS2400HLn11 As System.Windows.Forms.TextBox
+    Friend WithEvents DS2400HAla1 As System.Windows.Forms.CheckBox
+    Friend WithEvents DS2400HAla7 As System.Windows.Forms.CheckBox
+    Friend WithEvents DS2400HAla3 As System.Windows.Forms.CheckBox
+    Friend WithEvents DS2400HAla6 As System.Windows.Forms.CheckBox
+    Friend WithEvents DS2400HAla5 As System.Windows.Forms.CheckBox
+    Friend WithEvents DS2400HAla2 As System.Windows.Forms.CheckBox
+    Friend WithEvents DS2400HAla4 As System.Windows.Forms.CheckBox
+    Friend WithEvents Czas_tasmy As System.Windows.Forms.Timer
+    Friend WithEvents DS2400HLn0_rodzaj As System.Windows.Forms.ComboBox
+    Friend WithEvents DS2400HLn1_rodzaj As System.Windows.Forms.ComboBox
+    Friend WithEvents DS2400HLn7_rodzaj As System.Windows.Forms.ComboBox
+    Friend WithEvents DS2400HLn3_rodzaj As System.Windows.Forms.ComboBox
+    Friend WithEvents DS2400HLn6_rodzaj As System.Windows.Forms.ComboBox
+    Friend WithEvents DS2400HLn5_rodzaj As System.Windows.Forms.ComboBox
+    Friend WithEvents DS2400HLn2_rodzaj As System.Windows.Forms.ComboBox
+End Class
+End Namespace

@@ -1,0 +1,70 @@
+Namespace Hotel
+Partial Class Recepcja
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Tabela_Pokoje As System.Windows.Forms.DataGridView
+    Friend WithEvents Tasma As System.Windows.Forms.ProgressBar
+    Friend WithEvents Ramka_szukaj As System.Windows.Forms.GroupBox
+    Friend WithEvents Klawisz_Usun_ze_wszystkich As System.Windows.Forms.Button
+    Friend WithEvents Do_dnia As System.Windows.Forms.DateTimePicker
+    Friend WithEvents txtNumer_pokoju As System.Windows.Forms.TextBox
+    Friend WithEvents Nazwa_karty As System.Windows.Forms.TextBox
+    Friend WithEvents Klawisz_Wpisz_karte As System.Windows.Forms.Button
+    Friend WithEvents Klawisz_Czytaj_i_Szukaj As System.Windows.Forms.Button
+    Friend WithEvents Klawisz_Sprawdz_karte As System.Windows.Forms.Button
+    Friend WithEvents Ramka_czytanie As System.Windows.Forms.GroupBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents DoOdczytania As System.Windows.Forms.TextBox
+    Friend WithEvents Odczytanych As System.Windows.Forms.TextBox
+    Friend WithEvents txtRekord As System.Windows.Forms.TextBox
+    Friend WithEvents Klawisz_Zdarzenia As System.Windows.Forms.Button
+    Friend WithEvents Pionowa As System.Windows.Forms.Button
+    Friend WithEvents Pionowa1 As System.Windows.Forms.Button
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents Klawisz_Zablokuj_niewazne As System.Windows.Forms.Button
+    Friend WithEvents cboDoba As System.Windows.Forms.ComboBox
+    Friend WithEvents txtKod As System.Windows.Forms.TextBox
+    Friend WithEvents SerialPort1 As System.IO.Ports.SerialPort
+    Friend WithEvents Timer_otwieranie_formy As System.Windows.Forms.Timer
+    Friend WithEvents Klawisz_Koniec As System.Windows.Forms.Button
+    Friend WithEvents txtNumKarty As System.Windows.Forms.TextBox
+    Friend WithEvents Tabela_Karty As System.Windows.Forms.DataGridView
+    Friend WithEvents ramka_VPN_polaczenie As System.Windows.Forms.GroupBox
+    Friend WithEvents VPN_stan_polaczenia As System.Windows.Forms.TextBox
+    Friend WithEvents Tasma_VPN As System.Windows.Forms.ProgressBar
+    Friend WithEvents Klawisz_polacz_VPN As System.Windows.Forms.Button
+    Friend WithEvents Klawisz_rozlacz_VPN As System.Windows.Forms.Button
+    Friend WithEvents ramka_rezerwacje As System.Windows.Forms.GroupBox
+    Friend WithEvents Rezerwacja_od_dnia As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Tabela_rezerwacje As System.Windows.Forms.DataGridView
+    Friend WithEvents Ramka_gosc As System.Windows.Forms.GroupBox
+    Friend WithEvents R_lp_gosc As System.Windows.Forms.TextBox
+    Friend WithEvents Ramka_PIN As System.Windows.Forms.GroupBox
+    Friend WithEvents Klawisz_wpisz_PIN As System.Windows.Forms.Button
+    Friend WithEvents Klawisz_sprawdz_PIN As System.Windows.Forms.Button
+    Friend WithEvents Klawisz_usun_PIN As System.Windows.Forms.Button
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents R_dokument As System.Windows.Forms.TextBox
+    Friend WithEvents Klawisz_rezerwacje_zapisz As System.Windows.Forms.Button
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents R_dni As System.Windows.Forms.TextBox
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Napis_od_dnia As System.Windows.Forms.Label
+    Friend WithEvents R_pokoj As System.Windows.Forms.TextBox
+    Friend WithEvents R_numer As System.Windows.Forms.TextBox
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents R_telefon As System.Windows.Forms.TextBox
+    Friend WithEvents R_nip As System.Windows.Forms.TextBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents R_firma As System.Windows.Forms.TextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents R_adres As System.Windows.Forms.TextBox
+    Friend WithEvents R_miasto As System.Windows.Forms.TextBox
+    Friend WithEvents R_kod As System.Windows.Forms.TextBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents R_nazwisko As System.Windows.Forms.TextBox
+End Class
+End Namespace
