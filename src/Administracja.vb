@@ -17,7 +17,9 @@ Public Class Administracja
     ''' Sleep blocks the UI thread. While it runs, the form repaints only through the explicit
     ''' Me.Refresh calls placed before each pause.
     ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
+    Private Sub Sleep(ByVal dwMilliseconds As Integer)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 
     Private Sub Administracja_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         On Error Resume Next

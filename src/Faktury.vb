@@ -87,7 +87,9 @@ Partial Public Class Faktury
     ''' so the window neither repaints nor takes input. The value is an unsigned DWORD, so -1
     ''' becomes the infinite wait. Ansi has no effect here because no string is passed.
     ''' </summary>
-    Private Declare Ansi Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
+    Private Sub Sleep(ByVal dwMilliseconds As Integer)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 
     ''' <summary>
     ''' Every control field is Nothing until InitializeComponent has run. Any code touching controls

@@ -13,7 +13,6 @@ Partial Public Class Karty
     Inherits System.Windows.Forms.Form
 
 
-    Private Declare Sub Sleep Lib "kernel32" Alias "Sleep" (ByVal dwMilliseconds As Integer)
     ''' <summary>
     ''' Reads records one block at a time: sends a request for the current address, waits about 2 s
     ''' for a reply, checks its CRC, retries up to 10 times, then stores the record and moves on by
@@ -114,8 +113,8 @@ ponows:
 
         Dim i1 As Integer = "0"
         ' Timer counts seconds, so with rounding the wait lasts between about 1.5 and 2.5 s.
-        CzasStart = System.Math.Round(Timer)
-        While CzasStart + 2 > Timer
+        CzasStart = System.Math.Round(DateAndTime.Timer)
+        While CzasStart + 2 > DateAndTime.Timer
             Application.DoEvents()
             ' Needs 36 characters from offset i1; i1 moves one character at a time until the
             ' header text matches.

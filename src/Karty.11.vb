@@ -4,7 +4,6 @@ Namespace Hotel
 Partial Public Class Karty
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
 
     Private Sub Czytanie_linii_LAN_X()
@@ -103,8 +102,8 @@ Ponow:
 
         ' CzasStart is an Integer, so the fraction of Timer is rounded off and the wait for a
         ' reply lasts between about 1.5 and 2.5 seconds.
-        CzasStart = Timer
-        Do While CzasStart + 2 > Timer
+        CzasStart = DateAndTime.Timer
+        Do While CzasStart + 2 > DateAndTime.Timer
 
 
             ' This keeps the form responsive while the reply is awaited on another thread.

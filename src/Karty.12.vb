@@ -2,8 +2,6 @@ Namespace Hotel
 Partial Public Class Karty
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" ( _
-ByVal dwMilliseconds As Int32)
 
 
     Private Sub Wpisz_na_adresie_LAN()

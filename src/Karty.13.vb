@@ -3,7 +3,6 @@ Namespace Hotel
 Partial Public Class Karty
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     ''' <summary>
     ''' Writes one card by sending a 25-byte frame over UDP, waiting about 2 seconds for a reply,
@@ -204,8 +203,8 @@ Partial Public Class Karty
             Client.Send(bytegram, bytegram.Length, remoteep)
             ' Timer counts seconds since midnight. The value is stored as an Integer, so the wait
             ' lasts about 2 seconds.
-            CzasStart = Timer
-            Do While CzasStart + 2 > Timer
+            CzasStart = DateAndTime.Timer
+            Do While CzasStart + 2 > DateAndTime.Timer
                 ' DoEvents keeps the form responsive and lets the reply arrive during the wait.
                 System.Windows.Forms.Application.DoEvents()
                 ' A reply is parsed only when it has at least 25 characters and starts with EB.

@@ -5,7 +5,6 @@ Namespace Hotel
 Partial Public Class Karty
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Int32)
     Private Sub Co_na_adresie_LAN()
         ' Any failing statement is skipped and execution continues, so a failed bind, send or
         ' parse never raises here and only shows up as a checksum mismatch.
@@ -49,8 +48,8 @@ Partial Public Class Karty
             Dim licz_bajtow As Integer = "0"
             ' Timer is rounded into an Integer, so the wait lasts roughly half a second to a
             ' second and a half.
-            CzasStart = Timer
-            Do Until CzasStart + 1 <= Timer
+            CzasStart = DateAndTime.Timer
+            Do Until CzasStart + 1 <= DateAndTime.Timer
                 Windows.Forms.Application.DoEvents()
                 ' The test requires 36 characters from this offset, two for each of the 18 values.
                 If Len(Przyszlo_LAN) > (35 + licz_bajtow) Then

@@ -2,7 +2,6 @@ Namespace Hotel
 Partial Public Class Karty
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" Alias "Sleep" (ByVal dwMilliseconds As Integer)
 
     ''' <summary>
     ''' Sends one 25-byte request frame over UDP and waits up to about two seconds for a 25-byte
@@ -120,8 +119,8 @@ Wyslij:
 
         ' Timer counts seconds since midnight as a Double. Storing it in an Integer rounds it, so
         ' the real wait is about 1.5 to 2.5 seconds.
-        CzasStart = Timer
-        While CzasStart + 2 > Timer
+        CzasStart = DateAndTime.Timer
+        While CzasStart + 2 > DateAndTime.Timer
             Application.DoEvents()
             ' More than 24 characters are needed before parsing starts. Only the first 25 are
             ' used.

@@ -6,7 +6,6 @@ Namespace Hotel
 Partial Public Class Karty
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
     Sub Ustaw_Czas_LAN()
         ' A failing statement is skipped without stopping the attempt, which is then judged only
         ' by the CRC check.
@@ -139,10 +138,10 @@ Partial Public Class Karty
             bytes = System.Text.Encoding.Default.GetBytes(Dane_LAN)
             Client.Send(bytes, bytes.Length, RemoteEndPoint)
             Punkt = "0"
-            CzasStart = Timer
+            CzasStart = DateAndTime.Timer
             ' Waits about two seconds per attempt. DoEvents keeps the form responsive while
             ' Przyszlo_LAN fills.
-            While CzasStart + 2 > Timer
+            While CzasStart + 2 > DateAndTime.Timer
                 Application.DoEvents()
                 ' Decoding waits until 36 characters are available from the current scan position.
                 If Len(Przyszlo_LAN) > 35 + Punkt Then

@@ -12,7 +12,6 @@ Partial Public Class Karty
     Dim Od1, Od2, Od3, Od4, Od5, Od6, Od7, Od8, Od9, Od10, Od11, Od12, Od13, _
         Od14, Od15, Od16, Od17, Od18, Od19, Od20, Od21, Od22, Od23, Od24, Od25 As Integer
    
-    Private Declare Sub Sleep Lib "kernel32" Alias "Sleep" (ByVal dwMilliseconds As Integer)
 
 
     '---------------------------------------------------------------------------------------
@@ -144,9 +143,9 @@ Partial Public Class Karty
             ' to its original byte value.
             Dim SendBytes() As [Byte] = System.Text.Encoding.Default.GetBytes(Znaki)
             Client.Send(SendBytes, SendBytes.Length, IPPort)
-            CzasStart = Timer
+            CzasStart = DateAndTime.Timer
             ' Timer counts seconds, so each attempt waits about 2 seconds for a reply.
-            Do While CzasStart + 2 > Timer
+            Do While CzasStart + 2 > DateAndTime.Timer
                 Application.DoEvents()
                 ' A reply is only taken once it has at least 25 characters and starts with EB.
                 If Len(Przyszlo_LAN) > 24 Then

@@ -6,7 +6,6 @@ Namespace Hotel
 Partial Public Class Karty
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
 #Region "TEST_LAN"
 
@@ -85,10 +84,10 @@ BLAD_DANYCH_PONOWNY_ODCZYT:
         Client.Send(sendbytes, sendbytes.Length, remoteEndPoint)
         Pozycja = "0"
         ' Timer counts seconds since midnight. Storing it in an Integer keeps only whole seconds.
-        CzasStart = Timer
+        CzasStart = DateAndTime.Timer
 LABKARTY:
 
-        If CzasStart + 2 <= Timer Then GoTo czekaj44ab5bu
+        If CzasStart + 2 <= DateAndTime.Timer Then GoTo czekaj44ab5bu
         ' Keeps the form responsive while Przyszlo_LAN is polled in this loop.
         Application.DoEvents()
         ' At least 36 characters must follow Pozycja, enough for 18 two-character pairs.

@@ -8,7 +8,6 @@ Namespace Hotel
 Partial Public Class Karty
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     Private Sub Test_linii_LAN_X()
         ' Errors never reach the caller. A failing statement is skipped and the next one runs, so
@@ -122,10 +121,10 @@ Partial Public Class Karty
             ByteToSend = Encoding.[Default].GetBytes(SayHello)
             Client.Send(ByteToSend, ByteToSend.Length, RemoteIpEndPoint)
             Przyszlo_LAN = ""
-            CzasStart = Timer
+            CzasStart = DateAndTime.Timer
             ' CzasStart is an Integer, so Timer's seconds are rounded. At Timer 100.4 the wait is
             ' about 1.6 s, and at 100.6 it is about 2.4 s.
-            Do While (CzasStart + 2) > Timer
+            Do While (CzasStart + 2) > DateAndTime.Timer
                 ' DoEvents keeps the form responsive and repainting during the busy wait.
                 Application.DoEvents()
                 ' A reply is parsed only when it has at least 25 characters and starts with EB.

@@ -6,7 +6,6 @@ Partial Public Class Karty
     Inherits System.Windows.Forms.Form
 
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     Private Sub Kasowanie_Zdarzen_LAN()
 
@@ -111,10 +110,10 @@ TuProba:
         Dim Liczenie_Bajtow2 As Integer
 
         Liczenie_Bajtow2 = "0"
-        CzasStart = Timer
+        CzasStart = DateAndTime.Timer
         ' Waits about two seconds of Timer, keeping the form responsive while Receivedata fills
         ' Przyszlo_LAN.
-        While CzasStart + 2 > Timer
+        While CzasStart + 2 > DateAndTime.Timer
             Application.DoEvents()
 
             ' At least 36 characters must exist from the current offset, one full 18-field reply.

@@ -7,7 +7,6 @@ Partial Public Class Karty
     ''' <summary>
     ''' Sleep blocks the UI thread for the whole wait.
     ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     '___________________________________________________________________________________
     '

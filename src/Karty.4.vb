@@ -8,8 +8,6 @@ Partial Public Class Karty
     Inherits System.Windows.Forms.Form
 
     Private KartaX As Object
-    Private Declare Sub Sleep Lib "kernel32" _
-        (ByVal dwMilliseconds As Integer)
 
     Private Sub Klawisz_Zapisz_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_Zapisz.Click
         On Error Resume Next

@@ -2,7 +2,6 @@ Namespace Hotel
 Partial Public Class Karty
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Int32)
 
     Private Sub Usuniecie_jednej_karty_ze_wszystkich_sterownikow()
         ' Errors are ignored here, so a failed query or write does not stop the loop and the

@@ -60,56 +60,8 @@ Partial Public Class Karty
     Dim S16 As Integer
 
 
-    Dim Od2A As String
-    Dim Od3A As String
-    Dim Od4A As String
-    Dim Od5A As String
-    Dim Od6A As String
-    Dim Od7A As String
-    Dim Od8A As String
-    Dim Od9A As String
-    Dim Od10A As String
-    Dim Od11A As String
-    Dim Od12A As String
-    Dim Od13A As String
-    Dim Od14A As String
-    Dim Od15A As String
-    Dim Od16A As String
-    Dim Od17A As String
-    Dim Od18A As String
-    Dim Od19A As String
-    Dim Od20A As String
-    Dim Od21A As String
-    Dim Od22A As String
-    Dim Od23A As String
-    Dim Od24A As String
-    Dim Od25A As String
 
 
-    Dim Od2 As Integer
-    Dim Od3 As Integer
-    Dim Od4 As Integer
-    Dim Od5 As Integer
-    Dim Od6 As Integer
-    Dim Od7 As Integer
-    Dim Od8 As Integer
-    Dim Od9 As Integer
-    Dim Od10 As Integer
-    Dim Od11 As Integer
-    Dim Od12 As Integer
-    Dim Od13 As Integer
-    Dim Od14 As Integer
-    Dim Od15 As Integer
-    Dim Od16 As Integer
-    Dim Od17 As Integer
-    Dim Od18 As Integer
-    Dim Od19 As Integer
-    Dim Od20 As Integer
-    Dim Od21 As Integer
-    Dim Od22 As Integer
-    Dim Od23 As Integer
-    Dim Od24 As Integer
-    Dim Od25 As Integer
 
 #End Region
 
@@ -224,7 +176,9 @@ Partial Public Class Karty
     ' -- APISleep jest potrzebne do wstrzymania Action w Timer'ze
     '-- wywołanie wygląda tak:   Sleep(&H3e8)   -  co daje 1 sekundę
 
-    Private Declare Sub Sleep Lib "kernel32" Alias "Sleep" (ByVal dwMilliseconds As Integer)
+    Private Sub Sleep(ByVal dwMilliseconds As Integer)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 
 #End Region
 

@@ -97,11 +97,11 @@ Partial Public Class Konfiguracja
         Client.Send(sendBytes, sendBytes.Length, c)
         Przyszlo_LAN = ""
         ' Timer counts seconds, so the loop waits two seconds from here.
-        CzasStart = Timer
+        CzasStart = DateAndTime.Timer
         Tasma.Value = 1
         Me.Refresh()
 
-        While CzasStart + 2 > Timer
+        While CzasStart + 2 > DateAndTime.Timer
             ' This keeps the form responsive and lets the progress bar repaint while polling
             ' Przyszlo_LAN.
             Application.DoEvents()

@@ -111,8 +111,8 @@ TaPetla:
         'Spradzamy czy w buforze jest wiadomosc komunikat 'ACK'
         Przyszlo_LAN = ""
         ' CzasStart is an Integer, so Timer is rounded and the wait is not exactly two seconds.
-        CzasStart = Timer
-        While (CzasStart + 2) > Timer
+        CzasStart = DateAndTime.Timer
+        While (CzasStart + 2) > DateAndTime.Timer
             ' DoEvents keeps the form responsive during the busy wait.
             Application.DoEvents()
 

@@ -124,8 +124,8 @@ Partial Public Class Konfiguracja
             ' Timer counts seconds since midnight, and storing it in an Integer rounds it. If
             ' Timer is 10.4, CzasStart is 10 and the wait ends at 12, after 1.6 s; if Timer is
             ' 10.6, CzasStart is 11 and the wait lasts 2.4 s.
-            CzasStart = Timer
-            Do While CzasStart + 2 > Timer
+            CzasStart = DateAndTime.Timer
+            Do While CzasStart + 2 > DateAndTime.Timer
                 ' Lets the form repaint and handle input during the wait.
                 Application.DoEvents()
                 ' More than 24 characters means the full 25-byte reply is present.

@@ -9,7 +9,6 @@ Namespace Hotel
 Partial Public Class Konfiguracja
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     Private Sub Kasowanie_Zdarzen_LAN()
 
@@ -63,10 +62,10 @@ PONOW_TRANSMISJE:
 
         Dim licznik_Przyszlo_LAN As Integer = "0"
 
-        CzasStart = Timer
+        CzasStart = DateAndTime.Timer
         ' CzasStart holds Timer rounded to whole seconds, so the wait lasts roughly 1.5 to 2.5
         ' seconds.
-        Do While CzasStart + 2 > Timer
+        Do While CzasStart + 2 > DateAndTime.Timer
             Application.DoEvents()
             ' Requires at least 36 characters from the current offset, so every read in the block
             ' below stays inside the string.

@@ -7,7 +7,6 @@ Namespace Hotel
 Partial Public Class Konfiguracja
     Inherits System.Windows.Forms.Form
 
-    Private Declare Ansi Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     Private Sub Kasowanie_Kart_LAN()
         Dim p As Integer
@@ -97,10 +96,10 @@ ddd:
         'Opóznienie-------------------------------------------------------------------------
         Dim n As Integer
         n = "0"
-        CzasStart = Timer
+        CzasStart = DateAndTime.Timer
         ' CzasStart holds Timer rounded to whole seconds, so the window lasts about 1.5 to 2.5 s.
         ' DoEvents keeps the form responsive meanwhile.
-        Do While CzasStart + 2 > Timer
+        Do While CzasStart + 2 > DateAndTime.Timer
             Application.DoEvents()
             ' Needs 36 characters from offset n + 1 so all 18 two-character fields fit. n moves
             ' one character at a time to find the frame start.

@@ -2,7 +2,6 @@ Namespace Hotel
 Partial Public Class Konfiguracja
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     ''' <summary>
     ''' Reads the user parameter set in up to three request and reply tries. On success Par1..Par20
@@ -124,9 +123,9 @@ Ponow:
 
         ' Timer counts seconds since midnight and storing it in an Integer rounds it, so the
         ' window lasts about 1.5 to 2.5 seconds.
-        CzasStart = Timer
+        CzasStart = DateAndTime.Timer
 Odbieranie:
-        While (CzasStart + 2) > Timer
+        While (CzasStart + 2) > DateAndTime.Timer
             ' Keeps the window responsive while this loop polls Przyszlo_LAN.
             Application.DoEvents()
 

@@ -138,8 +138,8 @@ Partial Public Class Konfiguracja
             Przyszlo_LAN = ""
             ' CzasStart holds Timer rounded to whole seconds, so the wait lasts roughly 1.5 to 2.5
             ' seconds.
-            CzasStart = Timer
-            Do While CzasStart + 2 > Timer
+            CzasStart = DateAndTime.Timer
+            Do While CzasStart + 2 > DateAndTime.Timer
                 ' Keeps the form responsive while the reply is awaited on this thread.
                 Application.DoEvents()
                 ' Parses only a reply of at least 25 characters, the full frame length.

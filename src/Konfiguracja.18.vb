@@ -8,7 +8,6 @@ Namespace Hotel
 Partial Public Class Konfiguracja
     Inherits Form
 
-    Private Declare Sub Sleep Lib "kernel32" Alias "Sleep" (ByVal dwMilliseconds As Int32)
 
     Private Sub X_Kasowanie_Kart()
         ' Any failing statement is skipped and the next one runs, so a bad port text, a failed
@@ -115,8 +114,8 @@ Dane:
 x1:
         ' Timer counts seconds since midnight. CzasStart is an Integer, so the wait lasts roughly
         ' 1.5 to 2.5 seconds.
-        CzasStart = Timer
-        Do While CzasStart + 2 > Timer
+        CzasStart = DateAndTime.Timer
+        Do While CzasStart + 2 > DateAndTime.Timer
             ' Keeps the form and progress bar responsive while waiting.
             Application.DoEvents()
             ' A full 25-byte reply is required before it is parsed.

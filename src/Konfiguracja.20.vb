@@ -4,7 +4,6 @@ Namespace Hotel
 Partial Public Class Konfiguracja
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     ''' <summary>
     ''' Sends the clear-event-log command to the controller at AdresBR and waits for a 25-byte reply
@@ -220,8 +219,8 @@ RED:
 
         ' Timer counts seconds since midnight, and CInt rounds, so the wait lasts roughly 1.5 to
         ' 2.5 seconds.
-        CzasStart = CInt(Timer)
-        Do While CzasStart + 2 > Timer
+        CzasStart = CInt(DateAndTime.Timer)
+        Do While CzasStart + 2 > DateAndTime.Timer
             Application.DoEvents()
 
             ' A reply is only parsed once at least 25 characters have arrived, which is one full

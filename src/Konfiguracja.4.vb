@@ -5,7 +5,6 @@ Namespace Hotel
 Partial Public Class Konfiguracja
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     Private Sub Klawisz_Dodaj_linie_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Klawisz_Dodaj_linie.Click
         ' Errors are ignored and the next statement still runs.

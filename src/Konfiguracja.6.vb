@@ -252,8 +252,8 @@ Partial Public Class Konfiguracja
         Client.Send(DataToSend, DataToSend.Length, IPEndPointX)
         ' Timer() counts seconds since midnight, so this waits about 2 seconds. DoEvents keeps the
         ' form responsive while Przyszlo_LAN is polled.
-        CzasStart = Timer()
-        Do While CzasStart + 2 > Timer()
+        CzasStart = DateAndTime.Timer()
+        Do While CzasStart + 2 > DateAndTime.Timer()
             Application.DoEvents()
             ' A reply needs at least 25 characters, and its first character must be 0xEB. Asc
             ' reads only the first character of the two taken.

@@ -159,10 +159,10 @@ Partial Public Class Konfiguracja
 
         ' Timer is assigned to an Integer and so rounded to whole seconds. The wait therefore
         ' lasts about 1.5 to 2.5 seconds.
-        CzasStart = Timer
+        CzasStart = DateAndTime.Timer
         Dim Odbior As String
         Odbior = ""
-        While CzasStart + 2 > Timer
+        While CzasStart + 2 > DateAndTime.Timer
             ' Keeps the window repainting during the wait. It also lets other form events run
             ' inside this loop.
             Application.DoEvents()

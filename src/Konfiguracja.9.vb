@@ -8,7 +8,6 @@ Namespace Hotel
 Partial Public Class Konfiguracja
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" Alias "Sleep" (ByVal dwMilliseconds As Integer)
 
     Private Sub Ustaw_Czas_LAN_X()
         ' With On Error Resume Next, a failing statement (a non-numeric port, a bad address, a
@@ -162,8 +161,8 @@ Partial Public Class Konfiguracja
             Client.Send(wyslij, wyslij.Length, Remote)
             ' Timer is seconds since midnight as a Double. Storing it in an Integer rounds it, so
             ' the wait lasts between about 1.5 and 2.5 s, e.g. 10.4 gives 10 and waits until 12.
-            CzasStart = Timer
-            Do While CzasStart + 2 > Timer
+            CzasStart = DateAndTime.Timer
+            Do While CzasStart + 2 > DateAndTime.Timer
                 ' DoEvents keeps the form responsive and repaints the bar during the wait.
                 Application.DoEvents()
                 ' A full reply has at least 25 characters, and only the first 25 are used.

@@ -91,7 +91,9 @@ Partial Public Class Konfiguracja
     ''' unsigned DWORD, so a negative value is read as a huge wait: -1 becomes 0xFFFFFFFF, which
     ''' Sleep treats as INFINITE and never returns.
     ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
+    Private Sub Sleep(ByVal dwMilliseconds As Integer)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 #Region "zmienne lokalne"
     ''' <summary>
     ''' Dim at class level declares Private instance fields. They are shared by every handler on

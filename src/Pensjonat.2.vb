@@ -169,8 +169,8 @@ Partial Public Class Pensjonat
         Client.Send(Bufor, Bufor.Length, Eped)
         ' Timer counts seconds since midnight. DoEvents keeps the form responsive while
         ' Przyszlo_LAN fills.
-        CzasStart = Timer
-        Do While CzasStart + 2 > Timer
+        CzasStart = DateAndTime.Timer
+        Do While CzasStart + 2 > DateAndTime.Timer
             Application.DoEvents()
             ' Parsing waits for at least 25 characters starting with EB. A shorter or differently
             ' headed buffer keeps the loop waiting until the two seconds pass.

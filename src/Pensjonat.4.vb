@@ -203,8 +203,8 @@ Partial Public Class Pensjonat
 
         ' Timer counts in seconds, so the reply is awaited for about two seconds. DoEvents keeps
         ' the form responsive while Przyszlo_LAN is polled.
-        CzasStart = Timer
-        Do While Timer < CzasStart + 2
+        CzasStart = DateAndTime.Timer
+        Do While DateAndTime.Timer < CzasStart + 2
             Application.DoEvents()
             ' Only a reply of at least 25 characters that starts with EB is accepted; anything
             ' else keeps the wait going.

@@ -94,8 +94,8 @@ Partial Public Class Pensjonat
 
         'Czekamy na nadejscie potwierdzenia
 
-        CzasStart = Timer
-        Do While CzasStart + 2 > Timer
+        CzasStart = DateAndTime.Timer
+        Do While CzasStart + 2 > DateAndTime.Timer
             ' This keeps the window responsive while waiting.
             System.Windows.Forms.Application.DoEvents()
             ' Only a reply of at least 25 bytes that starts with EB is accepted; otherwise Od1A to

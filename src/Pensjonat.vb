@@ -209,11 +209,11 @@ Partial Public Class Pensjonat
         ' so each byte value goes out unchanged.
         bajty = System.Text.Encoding.Default.GetBytes(LiczbaDoWyslania)
         Client.Send(bajty, bajty.Length, punktDocelowy)
-        CzasStart = CInt(Timer)
+        CzasStart = CInt(DateAndTime.Timer)
 
         ' Timer counts seconds since midnight. DoEvents keeps the form responsive while the
         ' background thread fills Przyszlo_LAN.
-        Do While CzasStart + 2 > Timer
+        Do While CzasStart + 2 > DateAndTime.Timer
             System.Windows.Forms.Application.DoEvents()
             ' More than 24 characters means a full 25-byte reply, which must start with the same
             ' EB marker as the request.

@@ -5,8 +5,6 @@ Namespace Hotel
 Partial Public Class Recepcja
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" _
-            (ByVal dwMilliseconds As Integer)
 
     Private Sub Klawisz_wpisz_wolny_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_wpisz_wolny.Click
         On Error Resume Next
@@ -90,9 +88,9 @@ Od_Nowa:
 
         ' Timer counts seconds since midnight, so each attempt waits about two seconds for a
         ' reply.
-        CzasStart = Timer
+        CzasStart = DateAndTime.Timer
 Trwa_Odczyt_BR:
-        If Timer < CzasStart + 2 Then
+        If DateAndTime.Timer < CzasStart + 2 Then
             ' Keeps the form responsive while this handler polls on the UI thread.
             Application.DoEvents()
 

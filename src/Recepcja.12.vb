@@ -7,7 +7,6 @@ Namespace Hotel
 Partial Public Class Recepcja
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     Private Sub Klawisz_usun_wolny_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_usun_wolny.Click
         Dim Bufer() As Byte

@@ -123,8 +123,8 @@ Partial Public Class Recepcja
 
         ' Timer counts seconds since midnight and CInt rounds it, so the wait lasts roughly 1.5 to
         ' 2.5 s; e.g. a start at 100.6 rounds to 101 and the loop runs until 103.
-        CzasStart = CInt(Timer)
-        Do While CzasStart + 2 > Timer
+        CzasStart = CInt(DateAndTime.Timer)
+        Do While CzasStart + 2 > DateAndTime.Timer
             System.Windows.Forms.Application.DoEvents()
             ' A reply needs at least 25 characters and must start with EB; anything shorter or
             ' different keeps the loop waiting.

@@ -10,7 +10,6 @@ Partial Public Class Recepcja
     ''' <summary>
     ''' This blocks the calling thread, so the pause between tries freezes the form.
     ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Int32) 'pojecie SLEEP nie jest w bibliotece .NET Framework zalecane jest stopujacy czas sleep uzywanie timerem bylo by to BLAD w programowaniu WINDOWSA
 
 
     ''' <summary>

@@ -7,7 +7,6 @@ Namespace Hotel
 Partial Public Class Recepcja
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     ' na miejscu kasuje pin pokoju 
     Private Sub Klawisz_usun_PIN_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Klawisz_usun_PIN.Click
@@ -230,9 +229,9 @@ Petla_Pierwsza:
         Client.Send(MyByte, MyByte.Length, EndPoint)
 
         'czekanie an dane
-        CzasStart = Timer
+        CzasStart = DateAndTime.Timer
         ' Waits about two seconds per attempt; DoEvents keeps the form responsive meanwhile.
-        Do Until (CzasStart + 2) <= Timer
+        Do Until (CzasStart + 2) <= DateAndTime.Timer
 
             Application.DoEvents()
 

@@ -2,10 +2,6 @@ Namespace Hotel
 Partial Public Class Recepcja
     Inherits System.Windows.Forms.Form
 
-    <Runtime.InteropServices.DllImport("kernel32", CharSet:=Runtime.InteropServices.CharSet.Ansi, _
-    EntryPoint:="Sleep", ExactSpelling:=True, SetLastError:=True)> _
-    Private Shared Sub Sleep(ByVal dwMilliseconds As Integer)
-    End Sub
 
     ''' <summary>
     ''' Withdraws the card of guest record Autonumer from every controller. Controllers are taken as

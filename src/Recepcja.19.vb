@@ -60,10 +60,10 @@ Partial Public Class Recepcja
         Client.Send(WszystkieBajty, WszystkieBajty.Length, RemoteIPEndPoint) 'wysylanie paczki UDP (wysylanie zapytania)
 
         Dim iii As Integer = "0"
-        CzasStart = Timer
+        CzasStart = DateAndTime.Timer
 2003:
         'Odebranie danych z UDP
-        While CzasStart + 2 > Timer 'niech dziala tak przez 2 sekundy
+        While CzasStart + 2 > DateAndTime.Timer 'niech dziala tak przez 2 sekundy
             Application.DoEvents()
 
 

@@ -1,7 +1,6 @@
 Namespace Hotel
 Partial Public Class Recepcja
     Inherits System.Windows.Forms.Form
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     Private Sub Czytanie_linii_LAN_X()
         'ODCZYTANIE PRZEZ LAN

@@ -8,7 +8,6 @@ Namespace Hotel
 Partial Public Class Recepcja
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     Private Sub Wpisz_na_adresie_LAN()
 
@@ -107,10 +106,10 @@ start:
 
         ' CzasStart is an Integer, so the fraction of Timer is rounded off and each wait lasts
         ' roughly 1.5 to 2.5 seconds.
-        CzasStart = Timer
+        CzasStart = DateAndTime.Timer
 
 ts:
-        Do While CzasStart + 2 > Timer
+        Do While CzasStart + 2 > DateAndTime.Timer
 
             Application.DoEvents()
 

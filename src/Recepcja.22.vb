@@ -263,7 +263,6 @@ Partial Public Class Recepcja
     ''' <summary>
     ''' Sleep takes milliseconds and blocks the calling thread.
     ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
 End Class
 End Namespace

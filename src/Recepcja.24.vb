@@ -17,7 +17,6 @@ Namespace Hotel
 Partial Public Class Recepcja
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     ''' <summary>
     ''' Sends one 25-byte command frame for Ktora, AdrHI and AdrLO and waits for a 25-byte reply
@@ -111,8 +110,8 @@ anotheronePMGO:
         ' Timer counts seconds since midnight, and CzasStart is an Integer, so the value is
         ' rounded. For example, 100.4 gives 100 and the wait ends at 102.0, after about 1.6 s. The
         ' window lies between 1.5 and 2.5 s.
-        CzasStart = Timer
-        Do Until CzasStart + 2 <= Timer
+        CzasStart = DateAndTime.Timer
+        Do Until CzasStart + 2 <= DateAndTime.Timer
             Application.DoEvents()
 
             ' A reply needs at least 25 characters and a first byte of EB. Anything else keeps the

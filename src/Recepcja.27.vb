@@ -115,11 +115,11 @@ nowa_proba:
         Dim i As Integer
 
         i = "0"
-        CzasStart = Timer
+        CzasStart = DateAndTime.Timer
 
 proba:
         ' Two-second window counted in Timer seconds, while DoEvents keeps the form responsive.
-        While CzasStart + 2 > Timer
+        While CzasStart + 2 > DateAndTime.Timer
 
             Application.DoEvents()
 

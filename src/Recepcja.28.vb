@@ -147,8 +147,8 @@ Partial Public Class Recepcja
             Client.Send(Dane_Wysylane, Dane_Wysylane.Length, hostServer)
             ' Cleared right after sending so that only data arriving for this attempt is parsed.
             Przyszlo_LAN = ""
-            CzasStart = Timer
-            Do While CzasStart + 2 > Timer
+            CzasStart = DateAndTime.Timer
+            Do While CzasStart + 2 > DateAndTime.Timer
                 ' Keeps the form responsive and repainting while this loop waits about two
                 ' seconds.
                 Application.DoEvents()

@@ -15,7 +15,6 @@ Partial Public Class Recepcja
 
 #End Region
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
 #Region "KASOWANIE ZDARZEN LAN"
 
@@ -129,11 +128,11 @@ ponow:
 
         Dim Wejscie_do_ramki As Integer = "0"
 
-        CzasStart = Timer
+        CzasStart = DateAndTime.Timer
 
         ' DoEvents keeps the form responsive while this loop polls Przyszlo_LAN for up to two
         ' seconds.
-        Do Until CzasStart + 2 <= Timer
+        Do Until CzasStart + 2 <= DateAndTime.Timer
             Application.DoEvents()
 
             ' A frame is 36 characters read as 18 two-character fields, so at least 36 must be

@@ -91,9 +91,9 @@ Partial Public Class Recepcja
 
         Client.Send(sendBytes, sendBytes.Length, Endpoint)
         Przyszlo_LAN = ""
-        CzasStart = CInt(Timer)
+        CzasStart = CInt(DateAndTime.Timer)
         ' Timer counts seconds, so this waits about 2 seconds while still pumping UI events.
-        Do Until CzasStart + 2 <= Timer
+        Do Until CzasStart + 2 <= DateAndTime.Timer
             Application.DoEvents()
             If Len(Przyszlo_LAN) > 24 Then
                 ' Asc reads only the first character, so this tests whether the reply starts with

@@ -2,7 +2,6 @@ Namespace Hotel
 Partial Public Class Recepcja
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
 
     ''' <summary>
@@ -307,10 +306,10 @@ Partial Public Class Recepcja
 
 
             'automatyczne liczenie cykli po czasie
-            CzasStart = Timer
+            CzasStart = DateAndTime.Timer
             ' CzasStart holds Timer rounded to a whole second, so the wait lasts roughly 1.5 to
             ' 2.5 seconds. DoEvents keeps the form responsive meanwhile.
-            Do Until CzasStart + 2 <= Timer
+            Do Until CzasStart + 2 <= DateAndTime.Timer
                 Application.DoEvents()
                 ' A reply must be at least 25 characters long and begin with byte &HEB.
                 If Len(Przyszlo_LAN) > 24 Then

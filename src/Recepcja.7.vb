@@ -11,7 +11,6 @@ Partial Public Class Recepcja
     ''' <summary>
     ''' Blocks the calling thread, the form included, for the given number of milliseconds.
     ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     Private Sub Klawisz_Usun_karte_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_Usun_karte.Click
         ' Errors do not stop this handler. A failing statement is skipped and the next one runs.

@@ -11,7 +11,6 @@ Namespace Hotel
 Partial Public Class Recepcja
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     ''' <summary>
     ''' Sends one 25-byte query for the selected room, waits for a reply whose checksum matches,

@@ -283,7 +283,9 @@ Partial Public Class Recepcja
     ''' This blocks the calling thread for the given milliseconds. Called on the UI thread, the form
     ''' neither repaints nor reacts to input, and WinForms timers do not tick until it returns.
     ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
+    Private Sub Sleep(ByVal dwMilliseconds As Integer)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 
 #End Region
 

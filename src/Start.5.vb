@@ -327,7 +327,7 @@ Ok_plik:
             RamkaSecure.Visible = True
             Me.Refresh()
 
-            Text_blok.Text = Timer
+            Text_blok.Text = DateAndTime.Timer
             nrlinii = Len(Text_blok.Text)
             ostatni_sz = ""
             While nrlinii > 0

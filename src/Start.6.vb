@@ -9,7 +9,6 @@ Partial Public Class Start
 #Region " Deklaracje & Properties"
 
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
 #End Region
 
@@ -386,9 +385,9 @@ Retry:
 
         ' Timer is seconds since midnight and is rounded into an Integer here. The wait therefore
         ' lasts between about 1.5 and 2.5 seconds.
-        CzasStart = Timer
+        CzasStart = DateAndTime.Timer
 
-        While (CzasStart + 2) > (Timer)
+        While (CzasStart + 2) > (DateAndTime.Timer)
             System.Windows.Forms.Application.DoEvents()
 
             'Tutaj IF sprawdzenia czy jest to komenda odebrana

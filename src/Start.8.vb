@@ -9,7 +9,6 @@ Partial Public Class Start
     Inherits System.Windows.Forms.Form
 
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     Private Sub Co_na_adresie_LAN()
         On Error Resume Next
@@ -104,12 +103,12 @@ TULAJ:
         Dim Licznik2 As Integer
 
         Licznik2 = "0"
-        CzasStart = Timer
+        CzasStart = DateAndTime.Timer
 
 
         ' Timer is seconds since midnight, rounded into an Integer here, so the wait runs 0.5 to
         ' 1.5 s. At Timer 100.6, CzasStart is 101 and waiting ends at 102, 1.4 s later.
-        Do While CzasStart + 1 > Timer
+        Do While CzasStart + 1 > DateAndTime.Timer
             ' Keeps the form responsive during the busy wait.
             Application.DoEvents()
             ' A reply needs 36 characters from the current offset, two for each of the 18 values,

@@ -8,7 +8,6 @@ Namespace Hotel
 Partial Public Class Start
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
     ''' <summary>
     ''' Sends a 25-byte status query to AdresBR:PortBR and waits about two seconds for a 25-byte
     ''' reply whose last two bytes match the checksum. Sends at most five times.
@@ -88,8 +87,8 @@ leci:
         Client.Send(V2, V2.Length, IP)
         ' Timer is seconds since midnight and CInt rounds it. Timer 100.4 waits until 102, about
         ' 1.6 s. Timer 100.6 waits until 103, about 2.4 s.
-        CzasStart = Timer
-        While CzasStart + 2 > Timer
+        CzasStart = DateAndTime.Timer
+        While CzasStart + 2 > DateAndTime.Timer
             Application.DoEvents()
             ' Waits for at least 25 characters. Anything past the 25th is ignored.
             If Len(Przyszlo_LAN) > 24 Then

@@ -13,7 +13,9 @@ Partial Public Class Start
     ''' Blocks the calling thread for the given number of milliseconds. Called on the UI thread, the
     ''' form stops repainting and taking input until it returns.
     ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
+    Private Sub Sleep(ByVal dwMilliseconds As Integer)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 
     Dim sxx As String
     ''' <summary>
