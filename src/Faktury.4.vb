@@ -326,7 +326,7 @@ Partial Public Class Faktury
         If cboSposobZaplaty.Text = "gotówka" Then
             txtDniZaplaty.Text = "0"
         Else
-            TerminPlatnosciFaktury = CStr(DateAdd(DateInterval.Day, txtDniZaplaty.Text, TerminPlatnosciFaktury))
+            TerminPlatnosciFaktury = CStr(DateAdd(DateInterval.Day, CDbl(txtDniZaplaty.Text), TerminPlatnosciFaktury))
 
         End If
 

@@ -14,7 +14,7 @@ Partial Public Class Konfiguracja
         ' The old client is closed first so the new one can bind to the same local port, which is
         ' taken from KodPort as well.
         Client.Close()
-        Client = New System.Net.Sockets.UdpClient(KodPort.Text)
+        Client = New System.Net.Sockets.UdpClient(CInt(KodPort.Text))
         Przyszlo_LAN = ""
         Tasma.Maximum = 3
         Tasma.Value = "0"

@@ -94,7 +94,7 @@ login:
         Dim DaneField24 As String = "00"
 Dane:
         LiczbaCCITTdoPoliczenia = StartA & StartB & JakieDane & Adres_Karty & DaneField1 & DaneField2 & DaneField3 & DaneField4 & DaneField5 & DaneField6 & DaneField7 & DaneField8 & DaneField9 & DaneField10 & DaneField11 & DaneField12 & DaneField13 & DaneField14 & DaneField15 & DaneField16 & DaneField17 & DaneField18 & DaneField19 & DaneField23 & DaneField24
-        Call LICZENIE_CCITT_ZALVANIX()
+        Call LICZENIE_CCITT_ELARM()
         ' CRC_H and CRC_L are read only after the call, so these lines must follow it.
         DaneField23 = Dec_Hex(CRC_H)
         DaneField24 = Dec_Hex(CRC_L)
@@ -176,7 +176,7 @@ x1:
                     Od25 = Hex_Dec(Od25A)
 
                     LiczbaCCITTdoPoliczenia = Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & "0000"
-                    Call LICZENIE_CCITT_ZALVANIX()
+                    Call LICZENIE_CCITT_ELARM()
                     GoTo KONTROLA_CRC1
                 End If
             End If

@@ -77,7 +77,7 @@ ProwadzacyWile:
         ' That is EB BB 6B, Ktora, then 21 zero bytes; only afterwards do CRC_H and CRC_L replace
         ' the last two.
         LiczbaCCITTdoPoliczenia = Polecenie & Adres & Rozkaz & KtoraA & Z1A & Z2A & Z3A & Z4A & Z5A & X1A & X2A & X3A & X4A & X5A & X6A & X7A & X8A & X9A & X10A & X11A & X12A & X13A & X14A & X15A & X16A
-        LICZENIE_CCITT_ZALVANIX()
+        LICZENIE_CCITT_ELARM()
         X15A = Dec_Hex(CRC_H)
         X16A = Dec_Hex(CRC_L)
         Me.Refresh()
@@ -158,7 +158,7 @@ CzekajWork:
                 ' The reply is checked the same way: bytes 1–23 plus "0000" in the checksum
                 ' positions, compared with bytes 24 and 25.
                 LiczbaCCITTdoPoliczenia = Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & "0000"
-                LICZENIE_CCITT_ZALVANIX()
+                LICZENIE_CCITT_ELARM()
                 GoTo CzasZnowWysyalc
             End If
         End If

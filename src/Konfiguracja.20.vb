@@ -165,7 +165,7 @@ RED:
         LiczbaCCITTdoPoliczenia = Od1E & Od2E & Od3E & Od4E & Od5E & Od6E & Od7E & Od8E & Od9E & Od10E & Od11E & Od12E & Od13E & Od14E & Od15E & Od16E & Od17E & Od18E & Od19E & Od20E & Od21E & Od22E & Od23E & Od24E & Od25E
         ' The checksum routine works on LiczbaCCITTdoPoliczenia, and its result is read back from
         ' CRC_H and CRC_L.
-        LICZENIE_CCITT_ZALVANIX()
+        LICZENIE_CCITT_ELARM()
         Od24E = Dec_Hex(CRC_H)
         Od25E = Dec_Hex(CRC_L)
 
@@ -285,7 +285,7 @@ RED:
                     ' The reply is checked the same way the command was built: bytes 1–23 plus
                     ' "0000" in place of its own checksum.
                     LiczbaCCITTdoPoliczenia = Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & "0000"
-                    LICZENIE_CCITT_ZALVANIX()
+                    LICZENIE_CCITT_ELARM()
 
                     GoTo End_Test
                 End If

@@ -228,7 +228,7 @@ Partial Public Class Konfiguracja
         ' then replace them.
         LiczbaCCITTdoPoliczenia = d0 & d1 & d2 & d3 & d4 & d5 & d6 & d7 & d8 & d9 & d10 & d11 & d12 & d13 & d14 & d15 & d16 & d17 & d18 & d19 & d20 & d21 & d22 & d23 & d24
 
-        LICZENIE_CCITT_ZALVANIX()
+        LICZENIE_CCITT_ELARM()
 
         d23 = Dec_Hex(CRC_H)
         d24 = Dec_Hex(CRC_L)
@@ -312,7 +312,7 @@ Partial Public Class Konfiguracja
                     ' The reply checksum is computed over the first 23 bytes, with "0000" in place
                     ' of the last two.
                     LiczbaCCITTdoPoliczenia = Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & "0000"
-                    LICZENIE_CCITT_ZALVANIX()
+                    LICZENIE_CCITT_ELARM()
 
                     Exit Do
                 End If

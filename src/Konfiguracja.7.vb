@@ -224,7 +224,7 @@ Partial Public Class Konfiguracja
                     ' Only bytes 1 to 23 go into the check. Bytes 24 and 25 are left out, and
                     ' "0000" is appended in their place.
                     LiczbaCCITTdoPoliczenia = Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & "0000"
-                    LICZENIE_CCITT_ZALVANIX()
+                    LICZENIE_CCITT_ELARM()
                     Exit While
                 Else
                     ' Any other reply is read as pairs of consecutive bytes, first byte written

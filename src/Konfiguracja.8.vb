@@ -124,7 +124,7 @@ Ominpowtorz:
         LICZENIE_CCITT()
 
         Przyszlo_LAN = ""
-        Send_LAN = Chr$(S1) & Chr$(S2) & Chr$(S3) & Chr$(S4) & Chr$(S5) & Chr$(S6) & Chr$(S7) & Chr$(S8) & Chr$(S9) & Chr$(S10) & Chr$(S11) & Chr$(S12) & Chr$(S13) & Chr$(S14) & Chr$(S15) & Chr$(S16) & Chr$(CRC_H) & Chr$(CRC_L)
+        Send_LAN = Chr(S1) & Chr(S2) & Chr(S3) & Chr(S4) & Chr(S5) & Chr(S6) & Chr(S7) & Chr(S8) & Chr(S9) & Chr(S10) & Chr(S11) & Chr(S12) & Chr(S13) & Chr(S14) & Chr(S15) & Chr(S16) & Chr(CRC_H) & Chr(CRC_L)
 
         endPoint = New IPEndPoint(IPAddress.Parse(AdresBR), 1007)
         ' The receiving thread is started before the send, so it is already listening when the

@@ -70,5 +70,34 @@ Partial Class Pensjonat
     Friend WithEvents Tabela_Karty As System.Windows.Forms.DataGridView
     Friend WithEvents Lp As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents NumKarty As System.Windows.Forms.DataGridViewTextBoxColumn
+    Private components As System.ComponentModel.IContainer
+    Friend WithEvents Skrytka_numer As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Wolne As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ramka_rezerwacje As System.Windows.Forms.GroupBox
+    Friend WithEvents cboDoba As System.Windows.Forms.ComboBox
+    Friend WithEvents txtKod As System.Windows.Forms.TextBox
+    Friend WithEvents Pionowa1 As System.Windows.Forms.Button
+    Friend WithEvents Czas_tasmy As System.Windows.Forms.Timer
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents Timer_otwieranie_formy As System.Windows.Forms.Timer
+    Friend WithEvents txtNumKarty As System.Windows.Forms.TextBox
+    Friend WithEvents Pionowa As System.Windows.Forms.Button
+    Friend WithEvents Timer_wpisanie_rezerwacji As System.Windows.Forms.Timer
+    Friend WithEvents SerialPort1 As System.IO.Ports.SerialPort
+    Friend WithEvents col_Data As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents col_D_tyg As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents col_Mieszkanie As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents xx As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column1 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column2 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column3 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column4 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column5 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column6 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column7 As System.Windows.Forms.DataGridViewTextBoxColumn
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
 End Class
 End Namespace

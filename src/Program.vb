@@ -10,7 +10,7 @@ Partial Public Class Pensjonat
         On Error Resume Next
 
         Client.Close()
-        Client = New UdpClient(PortBR)
+        Client = New UdpClient(CInt(PortBR))
 
         If Ktora >= 0 And Ktora <= "200" Then
         Else

@@ -301,7 +301,7 @@ Partial Public Class Recepcja
             ' A background thread does not keep the process running after the form closes.
             WatekWindows.IsBackground = True
             WatekWindows.Start()
-            Komunikat_do_wysłania_UDP = Text.Encoding.Default.GetBytes(Pakiet_informacji_UDP)
+            Komunikat_do_wysłania_UDP = System.Text.Encoding.Default.GetBytes(Pakiet_informacji_UDP)
             Zmienne_publiczne.Client.Send(Komunikat_do_wysłania_UDP, Komunikat_do_wysłania_UDP.Length, TrasaDocelowa)
 
 

@@ -173,6 +173,8 @@ Partial Public Class Recepcja
     Private AdresBR As String       'dane z BR(adres)
     Private PortBR As String        'dane z BR(numer portu)
     Private NazwaBR As String       'dane z BR(typ(rodzaj))
+    Private TotalCCITT16 As Integer
+    Private TerazMsgBox As Boolean
     Private StatusBR As String      'dane z BR(status)
     Private TypBR As String         'dane z BR(typ(rodzaj))
     Private RodzajBR As String      'dane z BR(typ(rodzaj))

@@ -79,7 +79,7 @@ Partial Public Class Start
             ' and only then are they filled in; the reply check at 137 follows the same rule.
             LiczbaCCITTdoPoliczenia = Start_komendy & Part_2 & dlug & Nr_kont & AdrMod1 & AdrMod2 & CO_1 & CO_2 & CO_3 & INCireNumber & IncireTYPE & XS & CRC1 & CRC2 & PoziomUprawnien & WykrocznikOn & WykrocznikOff & NrStrefy & Rezerwa & AdrBR1 & AdrBR2 & AdrBR3 & Nr_kol_1 & CRC_R1 & CRC_R2
 
-            LICZENIE_CCITT_ZALVANIX()
+            LICZENIE_CCITT_ELARM()
             CRC_R1 = Dec_Hex(CRC_H)
             CRC_R2 = Dec_Hex(CRC_L)
 
@@ -128,7 +128,7 @@ Partial Public Class Start
                         ' Bytes 1 to 23 of the reply plus "0000" in place of its own checksum
                         ' bytes, so the result is comparable with bytes 24 and 25.
                         LiczbaCCITTdoPoliczenia = Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & "0000"
-                        LICZENIE_CCITT_ZALVANIX()
+                        LICZENIE_CCITT_ELARM()
                         Exit Do
                     End If
                 End If
@@ -136,7 +136,7 @@ Partial Public Class Start
 
             Loop
 
-            ' CRC_H and CRC_L here hold the last value LICZENIE_CCITT_ZALVANIX produced, which is
+            ' CRC_H and CRC_L here hold the last value LICZENIE_CCITT_ELARM produced, which is
             ' the reply's checksum only when a reply was parsed above.
             If Od24A & Od25A = Dec_Hex(CRC_H) & Dec_Hex(CRC_L) Then
                 Exit Do

@@ -64,7 +64,7 @@ leci:
         ' The checksum covers the whole frame with CKx and CBx still "00". The result then
         ' replaces those two bytes.
         LiczbaCCITTdoPoliczenia = EB & BB & CS1x & CA & CB & CC & CP & UsPLC & Odstep0 & Bx & DL1x & DL2x & Ox & LA & HA & LB & HB & CSHx & CSLx & CZx & D1x & D2x & D3x & CKx & CBx
-        LICZENIE_CCITT_ZALVANIX()
+        LICZENIE_CCITT_ELARM()
 
 
         CKx = CStr(Dec_Hex(CRC_H))
@@ -134,7 +134,7 @@ leci:
                     ' Checks bytes 1 to 23 with two zero bytes in place of the checksum, as when
                     ' sending.
                     LiczbaCCITTdoPoliczenia = Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & "0000"
-                    LICZENIE_CCITT_ZALVANIX()
+                    LICZENIE_CCITT_ELARM()
                     GoTo pijrs556
                 End If
             End If
