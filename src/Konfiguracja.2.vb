@@ -2,7 +2,7 @@ Namespace Hotel
 Partial Public Class Konfiguracja
     Inherits System.Windows.Forms.Form
 
-    Private Sub Konfiguracja_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Konfiguracja_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         ' Any failing statement below is skipped and loading carries on, so an unreadable setting
         ' or a failed control update never stops the window from opening.
         On Error Resume Next

@@ -254,5 +254,40 @@ lapij:
         Rekord.Close()
         Polaczenie.Close()
     End Sub
+
+    Private Sub CzKart_BRAK_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CzKart_BRAK.CheckedChanged
+        On Error Resume Next
+        ' With no reader there is no port to choose, as Konfiguracja_Load shows it.
+        If CzKart_BRAK.Checked = True Then
+            cboPortCz.Text = "" : cboPortCz.Enabled = False
+        End If
+    End Sub
+
+    Private Sub CzKart_USB_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CzKart_USB.CheckedChanged
+        On Error Resume Next
+        ' The USB reader needs its port picked in cboPortCz.
+        If CzKart_USB.Checked = True Then
+            cboPortCz.Enabled = True
+        End If
+    End Sub
+
+    Private Sub Klawisz_usun_nazwe_serwera_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_usun_nazwe_serwera.Click
+        On Error Resume Next
+        ' Clearing both settings makes the next start take the empty-server branch and show the
+        ' server setup frame, as the start does when the server cannot be reached.
+        SaveSetting("Zalvanix", "Properties", "zalvanixSQL", "")
+        SaveSetting("Zalvanix", "Properties", "zalvanixSerwer", "")
+    End Sub
+
+    Private Sub Timer_kasowanie_kart_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer_kasowanie_kart.Tick
+        On Error Resume Next
+        ' Kasowanie_kart announces 60 seconds on a bar of 120: two steps a second, then the wait ends.
+        If Tasma.Value + 2 < Tasma.Maximum Then
+            Tasma.Value = Tasma.Value + 2
+        Else
+            Timer_kasowanie_kart.Enabled = False
+            Tasma.Value = 0
+        End If
+    End Sub
 End Class
 End Namespace
