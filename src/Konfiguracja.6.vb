@@ -112,7 +112,7 @@ Partial Public Class Konfiguracja
         Od23A = ""
         Od24A = ""
         Od25A = ""
-        AdresBR = "192.168.0.100"
+        AdresBR = GetSetting(My.Application.Info.Title, "Properties", "AdresFabryczny", "192.168.0.100")
         PortBR = "1007"
         Ktora = "0"
         Dim d0 As String 'EB
