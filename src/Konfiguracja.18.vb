@@ -193,7 +193,7 @@ KONTROLA_CRC1:
         Else
             If licznik = 0 Then
                 Blad_Odczytu_Danych = "tak"
-                GoTo Wyj_Od_wyszuk_karty
+                GoTo Wyj_Od_wyszuk_karty1
             End If
             licznik = licznik - 1
             Tasma.Value = (Tasma.Maximum - licznik)
@@ -202,8 +202,8 @@ KONTROLA_CRC1:
             GoTo login
         End If
 
-' This point is reached on success and after the retries run out. The database is cleared in both
-' cases, and Blad_Odczytu_Danych is "tak" only in the second.
+' This point is reached on success only: after the retries run out the database is left as it is,
+' since the controller still holds its cards.
 Wyj_Od_wyszuk_karty:
 
         Dim Licznik_na_razie As String = "SELECT * FROM hotel ORDER BY Lp"

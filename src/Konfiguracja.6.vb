@@ -114,7 +114,6 @@ Partial Public Class Konfiguracja
         Od25A = ""
         AdresBR = GetSetting(My.Application.Info.Title, "Properties", "AdresFabryczny", "192.168.0.100")
         PortBR = "1007"
-        Ktora = "0"
         Dim d0 As String 'EB
         Dim d1 As String 'BB
         Dim d2 As String '03
@@ -144,8 +143,8 @@ Partial Public Class Konfiguracja
         d0 = "EB"
         d1 = "BB"
         d2 = "03"
-        ' Ktora is fixed at 0 above, so this byte is always "00" here.
-        d3 = Dec_Hex(Ktora)
+        ' In PROG mode the controller answers at address 00.
+        d3 = "00"
         d4 = "00"
         d5 = "00"
         d6 = "00"
@@ -321,7 +320,7 @@ Partial Public Class Konfiguracja
         Tasma.Value = 0
         Dim SQL As String
         SQL = ""
-        ' With Ktora = 0 the filter is LIKE '0%', which matches every Num that starts with 0.
+        ' Ktora is still the selected line, so its row gets the new address, as in Zmien_IP_stare.
         If Ktora >= 0 And Ktora <= 250 Then
             SQL = "SELECT * FROM hotelgate WHERE [Num] LIKE '" & Ktora & "%' "
         End If

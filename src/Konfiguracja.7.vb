@@ -149,6 +149,7 @@ Partial Public Class Konfiguracja
         ' ANSI code page, so on a single-byte code page each value 0-255 becomes exactly one byte.
         Rozkaz = Chr(S1) & Chr(S2) & Chr(S3) & Chr(S4) & Chr(S5) & Chr(S6) & Chr(S7) & Chr(S8) & Chr(S9) & Chr(S10) & Chr(S11) & Chr(S12) & Chr(S13) & Chr(S14) & Chr(S15) & Chr(S16) & Chr(CRC_H) & Chr(CRC_L)
         Dim ip0 As IPEndPoint = New IPEndPoint(IPAddress.Parse(GetSetting(My.Application.Info.Title, "Properties", "AdresFabryczny", "192.168.0.100")), 1007)
+        Przyszlo_LAN = ""
         ' The thread is started before Send so that it is already running when the controller
         ' answers.
         Dim ReceiveDataThread As New System.Threading.Thread(AddressOf Receivedata)

@@ -4,6 +4,7 @@ Public Class KonfiguracjaTests
 
     ''' <summary>Opens the window as Administracja does and runs the test's steps on it.</summary>
     Private Shared Sub W_oknie(ByVal Kroki As Action(Of Hotel.Konfiguracja))
+        Okna.Pobierz_komunikaty()
         Okna.Na_UI(Sub()
                        Dim Okno As New Hotel.Konfiguracja()
                        Okno.Show()
@@ -145,5 +146,169 @@ Public Class KonfiguracjaTests
                     Assert.False(Okno.Timer_kasowanie_kart.Enabled)
                     Assert.Equal(0, Okno.Tasma.Value)
                 End Sub)
+    End Sub
+
+    ' Device jobs: the controller stand-ins (stubs/devices.sh) answer on this project's test host.
+    Private Shared Sub Urzadzenia(ByVal Polecenie As String)
+        Using Proces = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("bash", Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/devices.sh")) & " " & Polecenie) With {.UseShellExecute = False})
+            Proces.WaitForExit()
+        End Using
+    End Sub
+
+    ''' <summary>Starts the given stand-ins, adds one hotelgate line per stand-in and runs the steps on the open window.</summary>
+    Private Shared Sub Ze_sterownikami(ByVal Sterowniki As String, ByVal Kroki As Action(Of Hotel.Konfiguracja))
+        Baza.Nowa()
+        Dim n = 0
+        For Each s In Sterowniki.Split(" "c)
+            n += 1
+            Baza.Dodaj("hotelgate", "Num", CStr(n), "Nazwa", "Linia " & n, "Adres", s.Split(":"c)(1), "Port", s.Split(":"c)(2))
+        Next
+        Urzadzenia("start " & Sterowniki)
+        Try
+            W_oknie(Kroki)
+        Finally
+            Urzadzenia("stop")
+        End Try
+    End Sub
+
+    ''' <summary>A click on a line of the grid, as the user makes it.</summary>
+    Private Shared Sub Wybierz(ByVal Okno As Hotel.Konfiguracja, ByVal Wiersz As Integer)
+        Okno.Kontrolery.CurrentCell = Okno.Kontrolery.Rows(Wiersz).Cells(0)
+        Okna.Wywolaj(Okno, "Kontrolery_Click")
+    End Sub
+
+    ''' <summary>What the stand-in at this address and port received and sent.</summary>
+    Private Shared Function Dziennik(ByVal Sterownik As String) As String
+        Return File.ReadAllText("/tmp/hotel-devices/" & Sterownik.Replace(":", "-") & ".log")
+    End Function
+
+    <Fact>
+    Public Sub Wybor_sterownika_testuje_go_i_pokazuje_jego_panel()
+        Ze_sterownikami("E1:10.77.0.2:1008 E2:10.77.0.4:1009 E3:10.77.0.5:1007 C0:10.77.0.3:1007 CD:10.77.0.6:1007",
+                        Sub(Okno)
+                            Dim Panele = {Okno.Frame2400H, Okno.Frame2400S, Okno.Frame2430, Okno.Frame2400, Okno.Frame2400}
+                            For i = 0 To 4
+                                Wybierz(Okno, i)
+                                Assert.True(Panele(i).Visible)
+                                Assert.Equal("OK " & Today.ToString("yyyy-MM-dd"), Okno.Kontrolery.Rows(i).Cells("Status").Value & " " & Okno.Kontrolery.Rows(i).Cells("Data").Value)
+                            Next
+                            Assert.Equal({"DS-2400H", "DS-2400S", "DS-2430", "DS-2400", "DS-2400A"}, Okno.Kontrolery.Rows.Cast(Of DataGridViewRow).Take(5).Select(Function(w) CStr(w.Cells("Urzadzenie").Value)))
+                        End Sub)
+        Assert.Equal({"E1", "E2", "E3", "C0", "CD"}, Baza.Wiersze("SELECT * FROM hotelgate ORDER BY Lp", "Typ"))
+    End Sub
+
+    <Fact>
+    Public Sub Zapisz_zapisuje_ustawienia_w_bazie_i_parametry_w_sterowniku()
+        Ze_sterownikami("E1:10.77.0.2:1008",
+                        Sub(Okno)
+                            Wybierz(Okno, 0)
+                            Okno.Nazwa_urzadzenia.Text = "Brama"
+                            Okno.DS2400H_czas_zwarcia.Text = "3"
+                            Okno.temp_min.Text = "5"
+                            Okno.DS2400HLn0.Text = "Wejście"
+                            Okno.DS2400HLn0_rodzaj.Text = "W"
+                            Okno.DS2400HLn1.Text = "Pokój 1"
+                            Okno.DS2400HLn1_rodzaj.Text = "1"
+                            Okno.DS2400HTem1.Checked = True
+                            Okno.Klawisz_Zapisz.PerformClick()
+                            Assert.Contains("EB-BB-52-05-03-02-00-55-00", Dziennik("E1:10.77.0.2:1008"))
+                            Assert.Equal({"Brama;1;E1;32;Wejście;W;Pokój 1;1"}, Baza.Wiersze("SELECT * FROM hotelgate", "Nazwa", "Status", "Typ", "Rodzaj", "Ln0", "Ln0_rodzaj", "Ln1", "Ln1_rodzaj"))
+                            Wybierz(Okno, 0)
+                            Assert.Equal("3 5 True W", Okno.DS2400H_czas_zwarcia.Text & " " & Okno.temp_min.Text & " " & Okno.DS2400HTem1.Checked & " " & Okno.DS2400HLn0_rodzaj.Text)
+                        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Ustaw_czas_wysyla_czas_i_pokazuje_zegar_sterownika()
+        Ze_sterownikami("E1:10.77.0.2:1008 C0:10.77.0.3:1007",
+                        Sub(Okno)
+                            For i = 0 To 1
+                                Wybierz(Okno, i)
+                                Okno.Kontrolery.Rows(i).Cells("Status").Value = ""
+                                Okno.Klawisz_Ustaw_czas.PerformClick()
+                                Assert.Equal("OK", Okno.Kontrolery.Rows(i).Cells("Status").Value)
+                            Next
+                        End Sub)
+        Assert.Contains("<- 10.77.0.1:1008 EB-BB-51-01", Dziennik("E1:10.77.0.2:1008"))
+        Assert.Contains("<- 10.77.0.1:1007 EB-BB-AA-02", Dziennik("C0:10.77.0.3:1007"))
+    End Sub
+
+    <Fact>
+    Public Sub Zmien_IP_wysyla_na_adres_fabryczny_z_ustawien_i_zapisuje_adres_wybranej_linii()
+        SaveSetting(Tytul, "Properties", "AdresFabryczny", "10.77.0.100")
+        Ze_sterownikami("E1:10.77.0.2:1008 E1:10.77.0.100:1007",
+                        Sub(Okno)
+                            Wybierz(Okno, 0)
+                            Okno.KodIP.Text = "10.77.0.9"
+                            Okna.Odpowiedzi.Enqueue(DialogResult.OK)
+                            Okno.Klawisz_Zmien_IP.PerformClick()
+                            Assert.EndsWith("Polecenie zostało wykonane", Okna.Pobierz_komunikaty())
+                            Assert.Contains("new address 10.77.0.9:1008", Dziennik("E1:10.77.0.100:1007"))
+                            Okno.Nazwa_urzadzenia.Text = "Brama"
+                            Okno.Klawisz_Zapisz.PerformClick()
+                        End Sub)
+        Assert.Equal("1;Brama;10.77.0.9;1008", Linie()(0))
+    End Sub
+
+    <Fact>
+    Public Sub Kasowanie_zdarzen_w_sterowniku()
+        Ze_sterownikami("E1:10.77.0.2:1008 C0:10.77.0.3:1007",
+                        Sub(Okno)
+                            Wybierz(Okno, 0)
+                            Okna.Odpowiedzi.Enqueue(DialogResult.OK)
+                            Okno.DS2400H_kasowanie_zdarzen.PerformClick()
+                            Wybierz(Okno, 1)
+                            Okna.Odpowiedzi.Enqueue(DialogResult.OK)
+                            Okno.DS2400_kasowanie_zdarzen.PerformClick()
+                            Assert.Equal(2, Okna.Pobierz_komunikaty().Split("|"c).Count(Function(k) k.Trim() = "Pamięć zdarzeń została skasowana"))
+                        End Sub)
+        Assert.Contains("EB-BB-54-01", Dziennik("E1:10.77.0.2:1008"))
+        Assert.Contains("EB-BB-A1-02", Dziennik("C0:10.77.0.3:1007"))
+    End Sub
+
+    <Fact>
+    Public Sub Kasowanie_kart_czysci_sterownik_i_karty_linii_w_bazie()
+        Ze_sterownikami("E1:10.77.0.2:1008 C0:10.77.0.3:1007",
+                        Sub(Okno)
+                            Baza.Dodaj("hotel", "Nazwisko", "Nowak", "L1", "11111111", "L2", "00000011", "L3", "00000001")
+                            Wybierz(Okno, 0)
+                            Okna.Odpowiedzi.Enqueue(DialogResult.OK)
+                            Okno.DS2400H_kasowanie_kart.PerformClick()
+                            Assert.EndsWith("Pamięć kart została skasowana", Okna.Pobierz_komunikaty())
+                            Wybierz(Okno, 1)
+                            Okna.Odpowiedzi.Enqueue(DialogResult.OK)
+                            Okna.Odpowiedzi.Enqueue(DialogResult.Yes)
+                            Okno.DS2400_kasowanie_kart.PerformClick()
+                            Assert.True(Okno.Timer_kasowanie_kart.Enabled)
+                        End Sub)
+        Assert.Equal({"00000000;00000000;00000001"}, Baza.Wiersze("SELECT * FROM hotel", "L1", "L2", "L3"))
+        Assert.Contains("EB-BB-55-01", Dziennik("E1:10.77.0.2:1008"))
+        Assert.Contains("EB-BB-BC-02", Dziennik("C0:10.77.0.3:1007"))
+    End Sub
+
+    <Fact>
+    Public Sub Kasowanie_kart_bez_odpowiedzi_sterownika_nie_czysci_bazy()
+        Ze_sterownikami("E1:10.77.0.2:1008",
+                        Sub(Okno)
+                            Baza.Dodaj("hotel", "Nazwisko", "Nowak", "L1", "11111111")
+                            Wybierz(Okno, 0)
+                            Urzadzenia("stop")
+                            Okna.Odpowiedzi.Enqueue(DialogResult.OK)
+                            Okno.DS2400H_kasowanie_kart.PerformClick()
+                            Assert.DoesNotContain("skasowana", Okna.Pobierz_komunikaty())
+                        End Sub)
+        Assert.Equal({"11111111"}, Baza.Wiersze("SELECT * FROM hotel", "L1"))
+    End Sub
+
+    <Fact>
+    Public Sub Kasowanie_PIN_w_sterowniku()
+        Ze_sterownikami("E1:10.77.0.2:1008",
+                        Sub(Okno)
+                            Wybierz(Okno, 0)
+                            Okna.Odpowiedzi.Enqueue(DialogResult.OK)
+                            Okno.DS2400H_kasowanie_PIN.PerformClick()
+                            Assert.EndsWith("Polecenie wykonane | Pamięć PIN została skasowana", Okna.Pobierz_komunikaty())
+                        End Sub)
+        Assert.Contains("EB-BB-6B-01", Dziennik("E1:10.77.0.2:1008"))
     End Sub
 End Class
