@@ -11,5 +11,7 @@ export LANG=pl_PL.windows1250 LC_ALL=pl_PL.windows1250
 mkdir -p "$here/work/praca"
 # My.Computer.FileSystem.CurrentDirectory & "\Wz.mdb" names the file "praca\Wz.mdb" in work/.
 for f in Wz.mdb Wz.xls; do [ -f "$here/work/praca\\$f" ] || cp "$here/src/$f" "$here/work/praca\\$f"; done
+# With the device stand-ins started (stubs/devices.sh), mono needs their config to open the reader pty.
+[ ! -f /tmp/hotel-devices/mono-config ] || export MONO_CONFIG=/tmp/hotel-devices/mono-config
 cd "$here/work/praca"
 exec mono "$exe" "$@"

@@ -6,8 +6,9 @@
 '   mono Reader.exe DEVICE CARD      CARD: a card number, or a file holding one, read anew for each request
 Module Czytnik
     Sub Main(ByVal args() As String)
-        Dim Port As New SerialPort(args(0))
-        Port.Open()
+        ' Mono's SerialPort can't open a pseudo-terminal (its Open sets DTR with an ioctl that a pty refuses),
+        ' so the device end is opened as a plain file, unbuffered.
+        Dim Port As New IO.FileStream(args(0), IO.FileMode.Open, IO.FileAccess.ReadWrite, IO.FileShare.ReadWrite, 1)
         Console.WriteLine("reader on {0}", args(0))
         Dim Bufor As New List(Of Byte)
         Dim Zapytanie() As Byte = {&HEB, &HBB, &H9B, 0, 0, 0, 0, 0}
@@ -30,6 +31,7 @@ Module Czytnik
             Dim b(7) As Byte
             For i As Integer = 0 To 7 : b(i) = Convert.ToByte(o.Substring(2 * i, 2), 16) : Next
             Port.Write(b, 0, 8)
+            Port.Flush()
             Console.WriteLine("card {0}", o)
         Loop
     End Sub
