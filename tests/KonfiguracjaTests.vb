@@ -148,12 +148,8 @@ Public Class KonfiguracjaTests
                 End Sub)
     End Sub
 
-    ' Device jobs: the controller stand-ins (stubs/devices.sh) answer on this project's test host.
-    Private Shared Sub Urzadzenia(ByVal Polecenie As String)
-        Using Proces = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("bash", Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/devices.sh")) & " " & Polecenie) With {.UseShellExecute = False})
-            Proces.WaitForExit()
-        End Using
-    End Sub
+    ' Device jobs: the controller stand-ins answer on this project's test host.
+    Private Shared Stanowisko As Urzadzenia
 
     ''' <summary>Starts the given stand-ins, adds one hotelgate line per stand-in and runs the steps on the open window.</summary>
     Private Shared Sub Ze_sterownikami(ByVal Sterowniki As String, ByVal Kroki As Action(Of Hotel.Konfiguracja))
@@ -163,12 +159,10 @@ Public Class KonfiguracjaTests
             n += 1
             Baza.Dodaj("hotelgate", "Num", CStr(n), "Nazwa", "Linia " & n, "Adres", s.Split(":"c)(1), "Port", s.Split(":"c)(2))
         Next
-        Urzadzenia("start " & Sterowniki)
-        Try
+        Stanowisko = New Urzadzenia(Sterowniki.Split(" "c))
+        Using Stanowisko
             W_oknie(Kroki)
-        Finally
-            Urzadzenia("stop")
-        End Try
+        End Using
     End Sub
 
     ''' <summary>A click on a line of the grid, as the user makes it.</summary>
@@ -179,7 +173,8 @@ Public Class KonfiguracjaTests
 
     ''' <summary>What the stand-in at this address and port received and sent.</summary>
     Private Shared Function Dziennik(ByVal Sterownik As String) As String
-        Return File.ReadAllText("/tmp/hotel-devices/" & Sterownik.Replace(":", "-") & ".log")
+        Dim Czesci = Sterownik.Split(":"c)
+        Return Urzadzenia.Dziennik(Czesci(0), Czesci(1), Czesci(2))
     End Function
 
     <Fact>
@@ -292,7 +287,7 @@ Public Class KonfiguracjaTests
                         Sub(Okno)
                             Baza.Dodaj("hotel", "Nazwisko", "Nowak", "L1", "11111111")
                             Wybierz(Okno, 0)
-                            Urzadzenia("stop")
+                            Stanowisko.Dispose()
                             Okna.Odpowiedzi.Enqueue(DialogResult.OK)
                             Okno.DS2400H_kasowanie_kart.PerformClick()
                             Assert.DoesNotContain("skasowana", Okna.Pobierz_komunikaty())
