@@ -5,7 +5,7 @@ Partial Public Class Pensjonat
     Friend WithEvents Nazwisko As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents Tabela_rezerwacje As System.Windows.Forms.DataGridView
 
-    Private Sub Tabela_rezerwacje_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub Tabela_rezerwacje_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles Tabela_rezerwacje.CellClick
 
         ' If any statement fails, it is skipped silently. With no matching guest row, the field
         ' reads raise errors, so the guest boxes stay blank from the clearing below.

@@ -161,14 +161,14 @@ Partial Public Class Pensjonat
                      ADODB.CursorTypeEnum.adOpenStatic, _
                      ADODB.LockTypeEnum.adLockOptimistic)
 
-        Rekord2.Fields("L00G0").Value = ""
+        Rekord2.Fields("L" & R_linia.Text & "G" & R_gs.Text).Value = ""
         Rekord2.Update()
         ' The same number of rows is cleared as was marked, starting from the first row on or
         ' after the start date.
         i = R_dni.Text - 1
         Do While i > 0
             Rekord2.MoveNext()
-            Rekord2.Fields("L00G0").Value = ""
+            Rekord2.Fields("L" & R_linia.Text & "G" & R_gs.Text).Value = ""
             Rekord2.Update()
             i = i - 1
         Loop

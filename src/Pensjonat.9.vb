@@ -125,5 +125,85 @@ Partial Public Class Pensjonat
         recosetowy1.Close()
         AdoConnect1.Close()
     End Sub
+
+    Private Sub Pensjonat_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        On Error Resume Next
+        ' Load only starts the timer; the lists are filled on its first tick, after the form is shown.
+        Timer_otwieranie_formy.Enabled = True
+    End Sub
+
+    Private Sub Timer_otwieranie_formy_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer_otwieranie_formy.Tick
+        On Error Resume Next
+        ' Switched off first so the lists are loaded once.
+        Timer_otwieranie_formy.Enabled = False
+        Call Wpisz_rezerwacje()
+        Call Wpisz_depozytory()
+        Call Wpisz_karty_goscia()
+    End Sub
+
+    Private Sub Klawisz_Koniec_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_Koniec.Click
+        On Error Resume Next
+        Me.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Lists the locker controllers (hotelgate rows of type E2) with their line, address and port.
+    ''' </summary>
+    Private Sub Wpisz_depozytory()
+        On Error Resume Next
+        Tabela_Depozytory.Rows.Clear()
+        Dim AdoConnect1 As New ADODB.Connection
+        AdoConnect1.Open(string_bazy)
+        Dim recosetowy1 As New ADODB.Recordset
+        recosetowy1.ActiveConnection = AdoConnect1
+        recosetowy1.Open("SELECT * FROM hotelgate ORDER BY Lp", AdoConnect1, 3, 3)
+        While Not recosetowy1.EOF
+            If recosetowy1.Fields("Typ").Value = "E2" Then
+                Tabela_Depozytory.Rows.Add(recosetowy1.Fields("Nazwa").Value, recosetowy1.Fields("Num").Value, recosetowy1.Fields("Adres").Value, recosetowy1.Fields("Port").Value)
+            End If
+            recosetowy1.MoveNext()
+        End While
+        recosetowy1.Close()
+        AdoConnect1.Close()
+    End Sub
+
+    ''' <summary>
+    ''' The clicked controller becomes the target of the PIN and card commands, and its PINs and
+    ''' cards are listed.
+    ''' </summary>
+    Private Sub Tabela_Depozytory_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Tabela_Depozytory.Click
+        On Error Resume Next
+        Nazwa_depozytora = Tabela_Depozytory.CurrentRow.Cells("Nazwa").Value
+        Ktora = Tabela_Depozytory.CurrentRow.Cells("Linia").Value
+        AdresBR = Tabela_Depozytory.CurrentRow.Cells("IPadres").Value
+        PortBR = Tabela_Depozytory.CurrentRow.Cells("IPport").Value
+        Call Wpisz_piny_dla_wybranej_linii()
+        Call Wpisz_karty_goscia_dla_wybranej_linii()
+    End Sub
+
+    ''' <summary>
+    ''' The clicked PIN gives the PIN commands their row, day (yyyy-mm-dd), locker and PIN.
+    ''' </summary>
+    Private Sub Tabela_Piny_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Tabela_Piny.Click
+        On Error Resume Next
+        Lp_tabela_piny = Tabela_Piny.CurrentRow.Cells("Pin_lp").Value
+        Rok_rezerwacji = Mid(Tabela_Piny.CurrentRow.Cells("Pin_data").Value, 1, 4)
+        Miesiac_rezerwacji = Mid(Tabela_Piny.CurrentRow.Cells("Pin_data").Value, 6, 2)
+        Dzien_rezerwacji = Mid(Tabela_Piny.CurrentRow.Cells("Pin_data").Value, 9, 2)
+        Numer_skrytki = Tabela_Piny.CurrentRow.Cells("Pin_skrytka").Value
+        Pin1 = Mid(Tabela_Piny.CurrentRow.Cells("Pin_pin").Value, 1, 2)
+        Pin2 = Mid(Tabela_Piny.CurrentRow.Cells("Pin_pin").Value, 3, 2)
+    End Sub
+
+    ''' <summary>
+    ''' The clicked card gives the card commands its Lp, number and the rights kept for the chosen
+    ''' controller.
+    ''' </summary>
+    Private Sub Tabela_Karty_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Tabela_Karty.Click
+        On Error Resume Next
+        Autonumer = Tabela_Karty.CurrentRow.Cells("Lp").Value
+        Karta = Tabela_Karty.CurrentRow.Cells("NumKarty").Value
+        Uprawnienia = Tabela_Karty.CurrentRow.Cells("Skrytka_numer").Value
+    End Sub
 End Class
 End Namespace
