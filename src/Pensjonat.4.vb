@@ -52,11 +52,11 @@ Partial Public Class Pensjonat
         ' This call fills Od1A..Od25A that the card check below compares against.
         Co_na_adresie_LAN_X()
 
-        ' The card matches either the hex of reply bytes 6 to 9 or of bytes 6 to 13. The first hex
+        ' The card matches either the hex of reply bytes 6 to 9 or of bytes 6 to 12. The first hex
         ' digit of byte 16 must also equal the box number.
         If Karta = Od6A & Od7A & Od8A & Od9A And Mid(Od16A, 1, 1) = Numer_skrytki Then
             MsgBox("Karta otwiera skrytkę", MsgBoxStyle.Information, "Zalvanix")
-        ElseIf Karta = Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A And Mid(Od16A, 1, 1) = Numer_skrytki Then
+        ElseIf Karta = Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A And Mid(Od16A, 1, 1) = Numer_skrytki Then
             MsgBox("Karta otwiera skrytkę", MsgBoxStyle.Information, "Zalvanix")
         Else
             MsgBox("Karta nie otwiera skrytki", MsgBoxStyle.Critical, "Zalvanix")

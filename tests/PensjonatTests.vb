@@ -18,6 +18,10 @@ Public Class PensjonatTests
             Next
             Baza.Dodaj("rezerwacje", Wiersz.ToArray())
         Next
+        Return Pokaz()
+    End Function
+
+    Private Shared Function Pokaz() As Hotel.Pensjonat
         Dim Okno As Hotel.Pensjonat = Nothing
         Okna.Na_UI(Sub()
                        Okno = New Hotel.Pensjonat()
@@ -115,5 +119,111 @@ Public Class PensjonatTests
                        Okno.Klawisz_Koniec.PerformClick()
                        Assert.True(Okno.IsDisposed)
                    End Sub)
+    End Sub
+    ' The locker controller (E2) stand-in, line 5, with locker 3's PIN 1111 for 2030-06-15 stored in piny
+    ' and a guest card whose rights on line 5 open locker 3; the form is open and the controller chosen.
+    Private Shared Function Depozytor(ByVal Karta As String) As Hotel.Pensjonat
+        Baza.Nowa()
+        Baza.Dodaj("hotelgate", "Num", "5", "Nazwa", "Szafki", "Typ", "E2", "Adres", "10.77.0.4", "Port", "1009")
+        Baza.Dodaj("piny", "Data", "2030-06-15", "Skr_numer", "3", "Pin", "1111", "Dep_linia", "5", "Dep_AdresBR", "10.77.0.4", "Dep_PortBR", "1009")
+        Baza.Dodaj("hotel", "Typ", "G", "NumKarty", Karta, "Nazwisko", "Gość", "L5", "7F002430")
+        Dim Okno = Pokaz()
+        Okna.Na_UI(Sub()
+                                      Kliknij(Okno.Tabela_Depozytory, 0, 0)
+                                      Kliknij(Okno.Tabela_Piny, 1, 0)
+                       Kliknij(Okno.Tabela_Karty, 1, 0)
+                   End Sub)
+        Return Okno
+    End Function
+
+    Private Const E2 As String = "E2:10.77.0.4:1009"
+
+    ''' <summary>Runs a handler of the form on the UI thread, answering its boxes in turn; returns what they said.</summary>
+    Private Shared Function Wykonaj(ByVal Okno As Hotel.Pensjonat, ByVal Nazwa As String, ParamArray Odpowiedzi() As DialogResult) As String
+        For Each Odp In Odpowiedzi
+            Okna.Odpowiedzi.Enqueue(Odp)
+        Next
+        Okna.Na_UI(Sub() Okna.Wywolaj(Okno, Nazwa))
+        Return Okna.Pobierz_komunikaty()
+    End Function
+
+    <Fact>
+    Public Sub Nowy_PIN_programuje_skrytke_i_zapisuje_pin()
+        Using New Urzadzenia(E2)
+            Dim Okno = Depozytor("1A2B3C4D")
+            Assert.EndsWith("PIN został wpisany", Wykonaj(Okno, "Klawisz_wpisz_PIN_Click", DialogResult.OK))
+            Dim Piny = Baza.Wiersze("SELECT * FROM piny ORDER BY Lp", "Data", "Skr_numer", "Pin", "Dep_linia")
+            Assert.Equal(2, Piny.Count)
+            Assert.Matches("^2030-06-15;3;[0-9]{4};5$", Piny(1))
+            Okna.Na_UI(Sub() Assert.Equal(2, Okno.Tabela_Piny.Rows.Count))
+            Assert.Contains("EB-BB-68-05-30-06-15-03-" & Mid(Piny(1), 14, 2) & "-" & Mid(Piny(1), 16, 2), Urzadzenia.Dziennik("E2", "10.77.0.4", "1009"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Sprawdzenie_PIN_pokazuje_skrytke_i_dzien()
+        Using New Urzadzenia(E2)
+            Dim Okno = Depozytor("1A2B3C4D")
+            Assert.Equal("error", Wykonaj(Okno, "Klawisz_sprawdz_PIN_Click"))
+            Wykonaj(Okno, "Klawisz_wpisz_PIN_Click", DialogResult.OK)
+            Okna.Na_UI(Sub() Kliknij(Okno.Tabela_Piny, 1, 1))
+            Assert.Matches("^PIN : [0-9]{4}" & vbCrLf & "otworzy skrytkę : 3" & vbCrLf & "w dniu : 2030-06-15$", Wykonaj(Okno, "Klawisz_sprawdz_PIN_Click"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Usuniecie_PIN_z_depozytora_i_z_bazy()
+        Using New Urzadzenia(E2)
+            Dim Okno = Depozytor("1A2B3C4D")
+            Wykonaj(Okno, "Klawisz_wpisz_PIN_Click", DialogResult.OK)
+            Okna.Na_UI(Sub() Kliknij(Okno.Tabela_Piny, 1, 1))
+            Assert.Equal("polecenie wykonane", Wykonaj(Okno, "Klawisz_usun_PIN_Click"))
+            Assert.Equal(1, Baza.Wiersze("SELECT * FROM piny", "Lp").Count)
+            Assert.Equal("error", Wykonaj(Okno, "Klawisz_sprawdz_PIN_Click"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Usuniecie_wszystkich_PIN_depozytora()
+        Using New Urzadzenia(E2)
+            Dim Okno = Depozytor("1A2B3C4D")
+            Baza.Dodaj("piny", "Data", "2030-06-15", "Skr_numer", "4", "Pin", "2222", "Dep_linia", "6")
+            Wykonaj(Okno, "Klawisz_wpisz_PIN_Click", DialogResult.OK)
+            Assert.Equal("Czy chcesz usunąć wszystkie piny z pamięci depozytora Szafki ? | Polecenie wykonane", Wykonaj(Okno, "Klawisz_usun_PIN_wszystkie_Click", DialogResult.OK))
+            Assert.Equal({"6"}, Baza.Wiersze("SELECT * FROM piny", "Dep_linia"))
+            Okna.Na_UI(Sub() Assert.Equal(0, Okno.Tabela_Piny.Rows.Count))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Wpisanie_karty_do_depozytora()
+        Using New Urzadzenia(E2)
+            Dim Okno = Depozytor("1A2B3C4D")
+            Assert.Equal("polecenie wykonane", Wykonaj(Okno, "Klawisz_wpisz_karte_Click"))
+            Assert.Contains("EB-BB-56-05-00-00-1A-2B-3C-4D-00-00-00-00-7F-00-24-30", Urzadzenia.Dziennik("E2", "10.77.0.4", "1009"))
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData("1A2B3C4D")>
+    <InlineData("04A1B2C3D4E5F6")>
+    Public Sub Sprawdzenie_karty_w_depozytorze(ByVal Karta As String)
+        Using New Urzadzenia(E2)
+            Dim Okno = Depozytor(Karta)
+            Assert.Equal("Karta nie otwiera skrytki", Wykonaj(Okno, "Klawisz_sprawdz_karte_Click"))
+            Wykonaj(Okno, "Klawisz_wpisz_karte_Click")
+            Assert.Equal("Karta otwiera skrytkę", Wykonaj(Okno, "Klawisz_sprawdz_karte_Click"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Usuniecie_karty_z_depozytora()
+        Using New Urzadzenia(E2)
+            Dim Okno = Depozytor("1A2B3C4D")
+            Wykonaj(Okno, "Klawisz_wpisz_karte_Click")
+            Assert.Equal("Czy chcesz usunąć kartę z urządzenia | polecenie wykonane", Wykonaj(Okno, "Klawisz_usun_karte_Click", DialogResult.OK))
+            Assert.Equal({"00000000"}, Baza.Wiersze("SELECT * FROM hotel", "L5"))
+            Assert.Equal("Karta nie otwiera skrytki", Wykonaj(Okno, "Klawisz_sprawdz_karte_Click"))
+        End Using
     End Sub
 End Class
