@@ -70,6 +70,8 @@ stop)
         rm -f "$RUN/pids"
     fi
     ! ip netns list | grep -qw "$NS" || ip netns del $NS
+    # The veth pair goes with the namespace, but not at once: wait, so a new start can make it again.
+    for i in $(seq 50); do ip link show hotel-h >/dev/null 2>&1 || break; sleep 0.1; done
     rm -f $APP $DEV
     ;;
 *)

@@ -27,8 +27,9 @@ Public Class Urzadzenia
     End Function
 
     Private Shared Sub Powloka(ByVal Argumenty As String)
-        Using Proces = Process.Start(New ProcessStartInfo("bash", """" & Skrypt & """ " & Argumenty) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-            Dim Wyjscie = Proces.StandardOutput.ReadToEnd()
+        Using Proces = Process.Start(New ProcessStartInfo("bash", """" & Skrypt & """ " & Argumenty) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+            Dim Bledy = Proces.StandardError.ReadToEndAsync()
+            Dim Wyjscie = Proces.StandardOutput.ReadToEnd() & Bledy.Result
             Proces.WaitForExit()
             If Proces.ExitCode <> 0 Then Throw New Exception("devices.sh " & Argumenty & ": " & Wyjscie)
         End Using
