@@ -1,5 +1,4 @@
 Imports System.Runtime.InteropServices
-Imports System.Security.Cryptography
 
 Namespace Hotel
 ''' <summary>
@@ -115,8 +114,8 @@ Public Class PinKod
         rs.ActiveConnection = db
         rs.Open(Sql, db, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
         If rs.RecordCount > 0 Then
-            ' Only PINs longer than 3 characters are stored in encrypted form. LosowyPin always
-            ' returns 4 digits.
+            ' Only PINs longer than 3 characters are stored in encrypted form. A temporary PIN
+            ' (1000 + Lp) always has 4 digits or more.
             If Len(txtPin.Text) > 3 Then
                 rs.Fields("PinKod").Value = SzyfrowaniePin(txtPin.Text)
             Else
@@ -202,23 +201,9 @@ Public Class PinKod
 
     Private Sub Klawisz_Tymczasowy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_Tymczasowy.Click
         On Error Resume Next
-        txtPin.Text = LosowyPin()
+        ' Start treats a PIN as temporary, and asks for a new one, when it equals 1000 + Lp.
+        txtPin.Text = CStr(1000 + Autonumer)
         txtPin.Refresh()
     End Sub
-
-    ''' <summary>
-    ''' Returns a uniformly random 4-digit PIN from 1000 to 9999.
-    ''' </summary>
-    Private Shared Function LosowyPin() As String
-        Using rng As New RNGCryptoServiceProvider()
-            Dim bajty(3) As Byte
-            Dim wartosc As UInteger
-            Do
-                rng.GetBytes(bajty)
-                wartosc = BitConverter.ToUInt32(bajty, 0)
-            Loop While wartosc >= 4294962000UI
-            Return (1000UI + (wartosc Mod 9000UI)).ToString()
-        End Using
-    End Function
 End Class
 End Namespace

@@ -111,9 +111,12 @@ Kod_ok:
         Dim Znaleziono As Boolean = False
         Dim Zgodny As Boolean = False
         Znaleziono = (RsPin.RecordCount > 0)
-        If Znaleziono Then
+        Do While Znaleziono And Not Zgodny
             Zgodny = (("A" & RsPin.Fields("PinKod").Value <> "A") And ("A" & RsPin.Fields("PinKod").Value = "A" & SzyfrowaniePin(TextPin.Text)) _
                 Or ("A" & RsPin.Fields("PinKarta").Value <> "A") And ("A" & RsPin.Fields("PinKarta").Value = "A" & KartaX))
+            If Not Zgodny Then RsPin.MoveNext() : Znaleziono = Not RsPin.EOF
+        Loop
+        If Znaleziono Then
             If Zgodny Then
                 Osoba = RsPin.Fields("Nazwisko").Value
                 StatusPin = RsPin.Fields("PinStatus").Value
