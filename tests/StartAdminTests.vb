@@ -70,4 +70,55 @@ Public Class StartAdminTests
                    End Sub)
         Assert.Equal({Hotel.SzyfrowaniePin("5678")}, Baza.Wiersze("SELECT * FROM hotel WHERE [Lp] = " & Lp, "PinKod"))
     End Sub
+    <Fact>
+    Public Sub Start_otwiera_Recepcje_lub_Pensjonat_i_Administracje_tylko_dla_statusu_0_i_1()
+        Baza.Nowa("2")
+        Dialogi.Otwarte.Clear()
+        Okna.Pobierz_komunikaty()
+        Okna.Na_UI(Sub()
+                       Dialogi.Uruchom()
+                       Dim Okno = Otworz_Start()
+                       Okno.Klawisz_Recepcja.PerformClick()
+                       Okno.Klawisz_Administracja.PerformClick()
+                       Assert.Equal("Nie masz uprawnień do uruchomienia tej funkcji", Okna.Pobierz_komunikaty())
+                       Hotel.Zmienne_publiczne.StatusPin = "1"
+                       Okno.Klawisz_Administracja.PerformClick()
+                       Hotel.Zmienne_publiczne.RodzajProgramu_KOD = "54"
+                       Okno.Klawisz_Recepcja.PerformClick()
+                       Okno.Dispose()
+                   End Sub)
+        Assert.Equal({"Recepcja", "Administracja", "Pensjonat"}, Dialogi.Otwarte)
+    End Sub
 End Class
+
+''' <summary>
+''' Answers the modal windows the program opens: records and closes each shown form of the program (Otwarte),
+''' and gives a file dialog the path queued in Pliki, as if typed and accepted.
+''' </summary>
+Public Module Dialogi
+    Public Otwarte As New List(Of String)
+    Public Pliki As New Queue(Of String)
+    Private Zegar As System.Windows.Forms.Timer
+
+    Public Sub Uruchom()
+        If Zegar IsNot Nothing Then Return
+        Zegar = New System.Windows.Forms.Timer With {.Interval = 150}
+        AddHandler Zegar.Tick, AddressOf Odpowiadaj
+        Zegar.Start()
+    End Sub
+
+    Private Sub Odpowiadaj(ByVal sender As Object, ByVal e As EventArgs)
+        For Each Okno As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If Not Okno.Visible OrElse Not Okno.Modal Then Continue For
+            If Okno.GetType().Namespace = "Hotel" Then
+                Otwarte.Add(Okno.GetType().Name)
+                Okno.Close()
+            ElseIf Okno.GetType().Name = "DialogForm" AndAlso Pliki.Count > 0 Then
+                Dim Dialog = Okno.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Okno)
+                Dim Pole = Function(Nazwa As String) GetType(FileDialog).GetField(Nazwa, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Dialog)
+                CType(Pole("fileNameComboBox"), ComboBox).Text = Pliki.Dequeue()
+                CType(Pole("openSaveButton"), Button).PerformClick()
+            End If
+        Next
+    End Sub
+End Module
