@@ -89,6 +89,52 @@ Public Class StartAdminTests
                    End Sub)
         Assert.Equal({"Recepcja", "Administracja", "Pensjonat"}, Dialogi.Otwarte)
     End Sub
+
+    <Fact>
+    Public Sub Administracja_otwiera_okna_wedlug_statusu()
+        Baza.Nowa("1")
+        Dialogi.Otwarte.Clear()
+        Okna.Pobierz_komunikaty()
+        Okna.Na_UI(Sub()
+                       Dialogi.Uruchom()
+                       Dim Okno As New Hotel.Administracja()
+                       Okno.Show()
+                       For Each Status In {"1", "0"}
+                           Hotel.Zmienne_publiczne.StatusPin = Status
+                           For Each Klawisz In {Okno.Klawisz_Karty, Okno.Klawisz_Archiwum, Okno.Klawisz_Pin, Okno.Klawisz_Konfiguracja}
+                               Klawisz.PerformClick()
+                           Next
+                       Next
+                       Okno.Dispose()
+                   End Sub)
+        Assert.Equal({"Karty", "Archiwum", "Karty", "Archiwum", "PinKod", "Konfiguracja"}, Dialogi.Otwarte)
+        Assert.Equal("Nie masz uprawnień do uruchomienia tej funkcji | Nie masz uprawnień do uruchomienia tej funkcji", Okna.Pobierz_komunikaty())
+    End Sub
+
+    <Fact>
+    Public Sub Administracja_kopia_i_odzyskiwanie_bazy_MDB_przez_okna_plikow()
+        Baza.Nowa()
+        Hotel.Zmienne_publiczne.RodzajBaz = "MDB"
+        Baza.Dodaj("hotel", "Nazwisko", "Kowalski")
+        Dim Kopia = Path.Combine(Baza.Folder, "kopia.mdb")
+        Okna.Pobierz_komunikaty()
+        Okna.Na_UI(Sub()
+                       Dialogi.Uruchom()
+                       Dim Okno As New Hotel.Administracja()
+                       Okno.Show()
+                       Okna.Odpowiedzi.Enqueue(DialogResult.Yes)
+                       Dialogi.Pliki.Enqueue(Kopia)
+                       Okno.Klawisz_kopia_bazy.PerformClick()
+                       Assert.Equal(File.ReadAllBytes("C:\Zalvanix\zalvanix.mdb"), File.ReadAllBytes(Kopia))
+                       Baza.Dodaj("hotel", "Nazwisko", "Nowak")
+                       Okna.Odpowiedzi.Enqueue(DialogResult.Yes)
+                       Dialogi.Pliki.Enqueue(Kopia)
+                       Okno.Klawisz_odzyskiwanie_bazy.PerformClick()
+                       Okno.Dispose()
+                   End Sub)
+        Assert.Equal({"Kowalski"}, Baza.Wiersze("SELECT * FROM hotel", "Nazwisko"))
+        Assert.EndsWith("dane zostały skopowane", Okna.Pobierz_komunikaty())
+    End Sub
 End Class
 
 ''' <summary>
