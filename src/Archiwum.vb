@@ -135,28 +135,28 @@ Public Class Archiwum
                 kabina = "99"
                 linia = "999"
                 ' The position of the room among Ln0 to Ln7 becomes the GS value, 0 to 7.
-                If rs2.Fields("Ln0").Value = txtNumer_pokoju.Text Then
+                If "" & rs2.Fields("Ln0").Value = txtNumer_pokoju.Text Then
                     kabina = "0"
                 Else
-                    If rs2.Fields("Ln1").Value = txtNumer_pokoju.Text Then
+                    If "" & rs2.Fields("Ln1").Value = txtNumer_pokoju.Text Then
                         kabina = "1"
                     Else
-                        If rs2.Fields("Ln2").Value = txtNumer_pokoju.Text Then
+                        If "" & rs2.Fields("Ln2").Value = txtNumer_pokoju.Text Then
                             kabina = "2"
                         Else
-                            If rs2.Fields("Ln3").Value = txtNumer_pokoju.Text Then
+                            If "" & rs2.Fields("Ln3").Value = txtNumer_pokoju.Text Then
                                 kabina = "3"
                             Else
-                                If rs2.Fields("Ln4").Value = txtNumer_pokoju.Text Then
+                                If "" & rs2.Fields("Ln4").Value = txtNumer_pokoju.Text Then
                                     kabina = "4"
                                 Else
-                                    If rs2.Fields("Ln5").Value = txtNumer_pokoju.Text Then
+                                    If "" & rs2.Fields("Ln5").Value = txtNumer_pokoju.Text Then
                                         kabina = "5"
                                     Else
-                                        If rs2.Fields("Ln6").Value = txtNumer_pokoju.Text Then
+                                        If "" & rs2.Fields("Ln6").Value = txtNumer_pokoju.Text Then
                                             kabina = "6"
                                         Else
-                                            If rs2.Fields("Ln7").Value = txtNumer_pokoju.Text Then
+                                            If "" & rs2.Fields("Ln7").Value = txtNumer_pokoju.Text Then
                                                 kabina = "7"
                                             End If
                                         End If

@@ -135,6 +135,30 @@ Public Class StartAdminTests
         Assert.Equal({"Kowalski"}, Baza.Wiersze("SELECT * FROM hotel", "Nazwisko"))
         Assert.EndsWith("dane zostały skopowane", Okna.Pobierz_komunikaty())
     End Sub
+
+    <Fact>
+    Public Sub Archiwum_szuka_po_pokoju_przy_pustej_linii_i_usuwa_stare_zapisy_przy_zamknieciu()
+        Baza.Nowa()
+        Baza.Dodaj("hotelgate", "Num", "1", "Ln1", "101")
+        Baza.Dodaj("hotelraport", "NrKarty", "1A2B3C4D", "Data", "20240105", "Godzina", "0930", "Linia", "01", "GS", "1")
+        Baza.Dodaj("hotelraport", "NrKarty", "11111111", "Data", "20240105", "Godzina", "0945", "Linia", "01", "GS", "0")
+        Baza.Dodaj("hotelraport", "NrKarty", "22222222", "Data", Date.Today.ToString("yyyyMMdd"), "Godzina", "1200", "Linia", "01", "GS", "1")
+        Okna.Pobierz_komunikaty()
+        Okna.Na_UI(Sub()
+                       Dim Okno As New Hotel.Archiwum()
+                       Okno.Show()
+                       Okno.Od_dnia.Value = New Date(2024, 1, 1)
+                       Okno.Do_dnia.Value = New Date(2024, 1, 31)
+                       Okno.txtNumer_pokoju.Text = "101"
+                       Okno.Klawisz_Szukaj.PerformClick()
+                       Assert.Equal(1, Okno.TabelaRp.Rows.Cast(Of DataGridViewRow).Count(Function(w) Not w.IsNewRow))
+                       Assert.Equal("1A2B3C4D", CStr(Okno.TabelaRp.Rows(0).Cells(1).Value))
+                       Okna.Odpowiedzi.Enqueue(DialogResult.Yes)
+                       Okno.Klawisz_Koniec.PerformClick()
+                   End Sub)
+        Assert.Equal({"22222222"}, Baza.Wiersze("SELECT * FROM hotelraport", "NrKarty"))
+        Assert.Equal("W archiwum znajdują się zapisy starsze niż 30 dni. Czy chcesz je usunąć? | Stare zapisy zostały usunięte", Okna.Pobierz_komunikaty())
+    End Sub
 End Class
 
 ''' <summary>
