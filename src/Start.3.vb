@@ -306,7 +306,7 @@ Partial Public Class Start
         Dim State2 As Integer
         State2 = rs.State
         If rs.State = 1 Then
-            If rs.Fields("NrKarty").DefinedSize = "8" Then
+            If rs.Fields("NumKarty").DefinedSize = "8" Then
                 rs.Close()
                 ' Widens the card number to the 14 characters used by CREATE TABLE hotel below.
                 cn.Execute("ALTER TABLE hotel ALTER COLUMN NumKarty NVarChar(14)")
