@@ -598,7 +598,7 @@ KodPracownika:
                     Else
                         ' karta nie została wpisana
                         FileOpen(11, "C:\Zalvanix\Hotel\Wykonaj\error.txt", OpenMode.Append)
-                        PrintLine(11, "ERR_7 karta nie została usunięta")
+                        PrintLine(11, "ERR_6 karta nie została wpisana")
                         FileClose(11)
                     End If
                 ElseIf Len(KartaX) = 14 Then
@@ -612,7 +612,7 @@ KodPracownika:
                     Else
                         ' karta nie została wpisana
                         FileOpen(11, "C:\Zalvanix\Hotel\Wykonaj\error.txt", OpenMode.Append)
-                        PrintLine(11, "ERR_7 karta nie została usunięta")
+                        PrintLine(11, "ERR_6 karta nie została wpisana")
                         FileClose(11)
                     End If
                 End If
@@ -667,10 +667,9 @@ KodPracownika:
             If Mid(TypBR, 1, 1) = "E" Then
                 '1. Zapis karty na adres LAN
                 Wpisz_na_adresie_LAN_X()
-                ' Revoking on an "E" controller compares the card against Od4A..Od11A and the
-                ' rights against Od12A..Od15A. This is a different layout from granting on the
-                ' same controller type, so the two checks must be changed separately.
-                If Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A = Karta And Od12A & Od13A & Od14A & Od15A = Uprawnienia Then
+                ' Revoking on an "E" controller reads the reply as granting does: the card from Od6A
+                ' (four or seven parts) and the rights in Od13A..Od16A.
+                If (Od6A & Od7A & Od8A & Od9A = Karta Or Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A = Karta) And Od13A & Od14A & Od15A & Od16A = Uprawnienia Then
                     ' karta została wpisana
                     rs2.Fields(Ln_która).Value = Uprawnienia
                     rs2.Fields("Wazna").Value = ""
@@ -709,16 +708,18 @@ KodPracownika:
             ' Checking only reads the slot and never changes the controller or the database.
             AdrLO = (Autonumer - 1) Mod 256
             AdrHI = (Autonumer - 1) \ 256
-            Co_na_adresie_LAN()
+            Dim TypE As Boolean = (Mid(TypBR, 1, 1) = "E")
+            If TypE Then Co_na_adresie_LAN_X() Else Co_na_adresie_LAN()
             Dim Uprawnienia_Zakladki_odczytane_jako_bity As String = "00000000"
 
             ' sprawdzenie czy karta jest zapisana
-            If Od2A = "C0" Or Od2A = "CD" Then
+            If Od2A = "C0" Or Od2A = "CD" Or TypE And Mid(Od2A, 1, 1) = "E" Then
 
-                ' Od11A is the last rights byte in this reply. The door bit for KtoryGS n is
-                ' character 8-n, the same mapping used when granting and revoking.
-                Uprawnienia_Zakladki_odczytane_jako_bity = Przeksztalcenie_Hex_na_Bity(Od11A)
-                If Karta = Od4A & Od5A & Od6A & Od7A Then
+                ' Od11A is the last rights byte in this reply (Od16A from an "E" controller, whose
+                ' card starts at Od6A). The door bit for KtoryGS n is character 8-n, the same
+                ' mapping used when granting and revoking.
+                Uprawnienia_Zakladki_odczytane_jako_bity = Przeksztalcenie_Hex_na_Bity(IIf(TypE, Od16A, Od11A))
+                If Karta = IIf(TypE, Mid(Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A, 1, Len(Karta)), Od4A & Od5A & Od6A & Od7A) Then
                     If KtoryGS = "00" Or KtoryGS = "0" Then
                         If Mid(Uprawnienia_Zakladki_odczytane_jako_bity, 8, 1) = "1" Then
                             ' pokój jest otwarty

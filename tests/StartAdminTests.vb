@@ -159,6 +159,37 @@ Public Class StartAdminTests
         Assert.Equal({"22222222"}, Baza.Wiersze("SELECT * FROM hotelraport", "NrKarty"))
         Assert.Equal("W archiwum znajdują się zapisy starsze niż 30 dni. Czy chcesz je usunąć? | Stare zapisy zostały usunięte", Okna.Pobierz_komunikaty())
     End Sub
+
+    ''' <summary>Runs the command-file job as the start does when wykonaj.txt is there; returns "ok" or error.txt.</summary>
+    Private Shared Function Wykonaj(ByVal Okno As Hotel.Start, ByVal Rozkaz As String) As String
+        File.WriteAllText("C:\Zalvanix\Hotel\Wykonaj\wykonaj.txt", Rozkaz)
+        Okna.Wywolaj(Okno, "Wspolpraca_z_innymi_programami")
+        If File.Exists("C:\Zalvanix\Hotel\Wykonaj\ok.txt") Then Return "ok"
+        Return If(File.Exists("C:\Zalvanix\Hotel\Wykonaj\error.txt"), File.ReadAllText("C:\Zalvanix\Hotel\Wykonaj\error.txt").Trim(), "")
+    End Function
+
+    <Fact>
+    Public Sub Start_plik_wykonaj_wpisuje_sprawdza_i_usuwa_karte_na_sterownikach_E_i_C()
+        Baza.Nowa()
+        Baza.Dodaj("hotelgate", "Num", "1", "Typ", "E1", "Adres", "10.77.0.2", "Port", "1008", "Ln2", "101")
+        Baza.Dodaj("hotelgate", "Num", "2", "Typ", "C0", "Adres", "10.77.0.3", "Port", "1007", "Ln1", "102")
+        Baza.Dodaj("hotelgate", "Num", "3", "Typ", "E1", "Adres", "10.77.0.2", "Port", "1010", "Ln0", "103")
+        Dim Lp = Baza.Dodaj("hotel", "Nazwisko", "Gosc", "Typ", "G", "NumKarty", "1A2B3C4D")
+        Dim Wyniki As New List(Of String)
+        Using New Urzadzenia("E1:10.77.0.2:1008", "C0:10.77.0.3:1007")
+            Urzadzenia.Karta("1A2B3C4D")
+            Okna.Na_UI(Sub()
+                           Dim Okno = Otworz_Start()
+                           GetType(Hotel.Start).GetField("PortCz", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Okno, Urzadzenia.Czytnik)
+                           For Each Rozkaz In {"W010120301231", "S0101", "W010220301231", "S0102", "U0102", "U0101", "S0101", "W010320301231", "X0101"}
+                               Wyniki.Add(Rozkaz & ": " & Wykonaj(Okno, Rozkaz))
+                           Next
+                           Okno.Dispose()
+                       End Sub)
+        End Using
+        Assert.Equal({"W010120301231: ok", "S0101: ok", "W010220301231: ok", "S0102: ok", "U0102: ok", "U0101: ok", "S0101: ERR_8 karta nie otwiera tego pokoju", "W010320301231: ERR_6 karta nie została wpisana", "X0101: ERR_3  nieznana czynność do wykonania"}, Wyniki)
+        Assert.Equal({"7F002400;7F002400"}, Baza.Wiersze("SELECT * FROM hotel WHERE [Lp] = " & Lp, "L1", "L2"))
+    End Sub
 End Class
 
 ''' <summary>
