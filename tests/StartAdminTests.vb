@@ -19,21 +19,31 @@ Public Class StartAdminTests
     End Sub
 
     <Fact>
-    Public Sub Start_logowanie_pinem_sprawdza_kazdy_znaleziony_wiersz_i_odrzuca_zly_pin()
+    Public Sub Start_logowanie_pinem_i_karta_sprawdza_kazdy_znaleziony_wiersz_i_odrzuca_zly_pin()
         Baza.Nowa()
         Baza.Dodaj("hotel", "Nazwisko", "Nowak", "Typ", "P", "PinStatus", "", "PinKod", "", "PinKarta", "")
         Baza.Dodaj("hotel", "Nazwisko", "Kowalski", "Typ", "P", "PinStatus", "1", "PinKod", Hotel.SzyfrowaniePin("4321"), "PinKarta", "")
+        Baza.Dodaj("hotel", "Nazwisko", "Wisniewski", "Typ", "P", "PinStatus", "2", "PinKod", Hotel.SzyfrowaniePin("8765"), "PinKarta", "1A2B3C4D")
         Okna.Pobierz_komunikaty()
-        Okna.Na_UI(Sub()
-                       Dim Okno = Otworz_Start()
-                       Zaloguj(Okno, "9999")
-                       Assert.Equal("Niewłaściwy kod PIN", Okna.Pobierz_komunikaty())
-                       Zaloguj(Okno, "4321")
-                       Assert.Equal("zalogowany: Kowalski", Okno.NapisZalogowany.Text)
-                       Assert.Equal("1", Hotel.Zmienne_publiczne.StatusPin)
-                       Assert.False(Okno.RamkaPIN.Visible)
-                       Okno.Dispose()
-                   End Sub)
+        Using New Urzadzenia()
+            Urzadzenia.Karta("1A2B3C4D")
+            Okna.Na_UI(Sub()
+                           Dim Okno = Otworz_Start()
+                           Zaloguj(Okno, "9999")
+                           Assert.Equal("Niewłaściwy kod PIN", Okna.Pobierz_komunikaty())
+                           Zaloguj(Okno, "4321")
+                           Assert.Equal("zalogowany: Kowalski", Okno.NapisZalogowany.Text)
+                           Assert.Equal("1", Hotel.Zmienne_publiczne.StatusPin)
+                           Assert.False(Okno.RamkaPIN.Visible)
+                           Okno.Dispose()
+                           Okno = Otworz_Start()
+                           GetType(Hotel.Start).GetField("PortCz", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Okno, Urzadzenia.Czytnik)
+                           Zaloguj(Okno, "")
+                           Assert.Equal("zalogowany: Wisniewski", Okno.NapisZalogowany.Text)
+                           Assert.Equal("2", Hotel.Zmienne_publiczne.StatusPin)
+                           Okno.Dispose()
+                       End Sub)
+        End Using
     End Sub
 
     <Fact>
