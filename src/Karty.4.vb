@@ -167,7 +167,7 @@ Partial Public Class Karty
         Dim database_3 As ADODB.Connection
         Dim Rekord_25 As ADODB.Recordset
 
-        string_sql7 = "SELECT * FROM hotel WHERE [NumKarty] LIKE '" & txtNumKarty.Text & "' ORDER BY Lp"
+        string_sql7 = "SELECT * FROM hotel WHERE [NumKarty] LIKE '" & UCase(txtNumKarty.Text) & "' ORDER BY Lp"
         database_3 = New ADODB.Connection
         database_3.Open(string_bazy)
         Rekord_25 = New ADODB.Recordset
@@ -233,7 +233,7 @@ Partial Public Class Karty
 
             'wpisanie danych---------------------------
             Rekord1.Fields("Nazwisko").Value = edycjaNazwisko.Text
-            Rekord1.Fields("NumKarty").Value = txtNumKarty.Text
+            Rekord1.Fields("NumKarty").Value = UCase(txtNumKarty.Text)
             If Karta_goscia.Checked = True Then
                 Rekord1.Fields("Typ").Value = "G"
             Else
