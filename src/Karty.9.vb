@@ -360,7 +360,7 @@ Partial Public Class Karty
         ' Reading stops if the temporary file cannot be removed.
         Kill(FolderPlikow & "\tmp.txt")
         Sleep(500)
-        If My.Computer.FileSystem.FileExists("\" & FolderPlikow & "\tmp.txt") Then
+        If My.Computer.FileSystem.FileExists(FolderPlikow & "\tmp.txt") Then
             MsgBox("Nie został usunięty plik tymczasowy", MsgBoxStyle.Critical, "Zalvanix")
             Exit Sub
         End If

@@ -1,3 +1,5 @@
+Imports System.Diagnostics
+
 Public Class KartyTests
     ''' <summary>Opens Karty as Administracja does and lets its one-shot timer fill both grids.</summary>
     Private Shared Function Otworz() As Hotel.Karty
@@ -108,5 +110,22 @@ Public Class KartyTests
                        Okno.Klawisz_Koniec.PerformClick()
                        Assert.True(Okno.IsDisposed)
                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Zdarzenia_nie_czytaja_gdy_pliku_tymczasowego_nie_da_sie_usunac()
+        Baza.Nowa()
+        File.WriteAllText("C:\Zalvanix\tmp.txt", "stare")
+        Process.Start(New ProcessStartInfo("chattr", "+i 'C:\Zalvanix\tmp.txt'") With {.UseShellExecute = False}).WaitForExit()
+        Try
+            Okna.Na_UI(Sub()
+                           Dim Okno = Otworz()
+                           Okno.Klawisz_Zdarzenia.PerformClick()
+                           Assert.Equal("Nie został usunięty plik tymczasowy", Okna.Pobierz_komunikaty())
+                           Okno.Dispose()
+                       End Sub)
+        Finally
+            Process.Start(New ProcessStartInfo("chattr", "-i 'C:\Zalvanix\tmp.txt'") With {.UseShellExecute = False}).WaitForExit()
+        End Try
     End Sub
 End Class
