@@ -382,7 +382,7 @@ tutaj:
             If "A" & Rekord3.Fields("Wazna").Value = "A" Then
                 P = ""
             Else
-                P = Mid(Rekord3.Fields("Wazna").Value, 1, 4) & "-" & Mid(Rekord3.Fields("Wazna").Value, 5, 2) & "-" & Mid(Rekord3.Fields("Wazna").Value, 7, 2)
+                P = Rekord3.Fields("Wazna").Value
             End If
         End If
         Tabela_Karty.Rows.Add(Rekord3.Fields("Lp").Value, Rekord3.Fields("Nazwisko").Value, Rekord3.Fields("Typ").Value, P, Rekord3.Fields("NumKarty").Value)

@@ -265,7 +265,7 @@ omin:
         Godzina = Mid(Data2.Hour + 100, 2, 2)
 
         ' This is the hour of the day as two digits, appended to the expiry date for comparison.
-        Dim Doba As String = Mid(CDbl(cboDoba.Text) + 100, 2, 2)
+        Dim Doba As String = Mid(Val(cboDoba.Text) + 100, 2, 2)
 
         ' Only dates starting with "20" are selected, so rows with an empty Wazna are never
         ' revoked.

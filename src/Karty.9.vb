@@ -208,16 +208,18 @@ Partial Public Class Karty
             edycjaNazwisko.Refresh()
             txtNumKarty.Text = rs2.Fields("NumKarty").Value
             txtNumKarty.Refresh()
-            ' An empty Odgodz leaves both card types unchecked. A first character of 0 to 3 means
-            ' a staff card, whose KodDni is decoded; any other first character means a guest card.
-            If Len(rs2.Fields("Odgodz").Value) = 0 Then
+            KartaNumer = rs2.Fields("NumKarty").Value
+            Jakie_nazwisko = rs2.Fields("Nazwisko").Value
+            ' An empty Typ leaves both card types unchecked. "P" means a staff card; any other type
+            ' means a guest card.
+            If Len(rs2.Fields("Typ").Value) = 0 Then
                 Karta_goscia.Checked = False
                 Karta_personelu.Checked = False
                 Ramka_Karta.Visible = True
             Else
-                Dim Odgodz As String = rs2.Fields("Odgodz").Value
+                Dim Odgodz As String = rs2.Fields("Typ").Value
                 Odgodz = Mid(Odgodz, 1, 1)
-                If Odgodz = "0" Or Odgodz = "1" Or Odgodz = "2" Or Odgodz = "3" Then
+                If Odgodz = "P" Then
                     Karta_goscia.Checked = False
                     Karta_personelu.Checked = True
                     Ramka_Karta.Visible = True
