@@ -142,9 +142,15 @@ Public Class KartyTests
         Baza.Dodaj("hotel", "Nazwisko", "Kowal", "NumKarty", "0000000C", "Typ", "P")
         Czytnik_USB()
         Using New Urzadzenia()
-            Urzadzenia.Karta("1A2B3C4D")
+            Urzadzenia.Karta("11223344556677")
             Okna.Na_UI(Sub()
                            Dim Okno = Otworz()
+                           Okno.Klawisz_Nowa_pozycja.PerformClick()
+                           Okno.Klawisz_Czytaj.PerformClick()
+                           Okno.edycjaNazwisko.Text = "Lis"
+                           Okno.Karta_goscia.Checked = True
+                           Okno.Klawisz_Zapisz.PerformClick()
+                           Urzadzenia.Karta("1A2B3C4D")
                            Wskaz(Okno, Okno.Tabela_Karty, "Nazwisko", "Kowal")
                            Okno.Klawisz_Czytaj_i_Szukaj.PerformClick()
                            Dim Stan = {Wiersze(Okno.Tabela_Karty, "Nazwisko"), Wiersze(Okno.Tabela_Karty, "Ważna"), Okno.txtKod.Text, Okno.txtNumKarty.Text, Okno.Karta_goscia.Checked, Okno.Karta_personelu.Checked}
@@ -154,6 +160,7 @@ Public Class KartyTests
                            Okno.Dispose()
                        End Sub)
         End Using
+        Assert.Equal("3;Lis;11223344556677;G", Baza.Wiersze("SELECT * FROM hotel ORDER BY Lp", "Lp", "Nazwisko", "NumKarty", "Typ").Last())
     End Sub
 
     ''' <summary>An E1 controller (Num 0: rooms 101, 102) and a C0 controller (Num 1: room 201), the stand-ins' defaults.</summary>
