@@ -1,0 +1,73 @@
+''' <summary>Recepcja's jobs, behind the licence check, on rows made here.</summary>
+Public Class RecepcjaTests
+    Private Shared Function Czekaj(ByVal Warunek As Func(Of Boolean), Optional ByVal Sekundy As Integer = 5) As Boolean
+        Dim Koniec = Now.AddSeconds(Sekundy)
+        Do Until Warunek() OrElse Now > Koniec
+            Application.DoEvents()
+        Loop
+        Return Warunek()
+    End Function
+
+    ''' <summary>Opens the form as the start does and lets its load timer fill the grids.</summary>
+    Private Shared Function Otworz() As Hotel.Recepcja
+        Dim Okno As New Hotel.Recepcja()
+        Okno.Show()
+        Czekaj(Function() Not Okno.Timer_otwieranie_formy.Enabled)
+        Return Okno
+    End Function
+
+    Private Shared Function Wybierz(ByVal Tabela As DataGridView, ByVal Kolumna As String, ByVal Wartosc As String) As DataGridViewRow
+        Dim Wiersz = Tabela.Rows.Cast(Of DataGridViewRow).First(Function(w) CStr(w.Cells(Kolumna).Value) = Wartosc)
+        Tabela.CurrentCell = Wiersz.Cells(Kolumna)
+        Return Wiersz
+    End Function
+
+    ''' <summary>A controller with rooms on lines 0 to 2 (line 2 a staff door) and the rest empty.</summary>
+    Private Shared Sub Sterownik(ByVal Num As String, ByVal Typ As String, ByVal Rodzaj As String, ByVal Adres As String, ByVal Port As String, ParamArray Pokoje() As String)
+        Dim Pary As New List(Of Object) From {"Num", Num, "Typ", Typ, "Rodzaj", Rodzaj, "Adres", Adres, "Port", Port, "Par4", "7"}
+        For n = 0 To 7
+            Pary.AddRange({"Ln" & n, If(n < Pokoje.Length, Pokoje(n), ""), "Ln" & n & "_rodzaj", If(n = 2, "P", "")})
+        Next
+        Baza.Dodaj("hotelgate", Pary.ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub Otwarcie_listuje_pokoje_i_karty_gosci_a_klik_wybiera_pokoj_i_karte()
+        Baza.Nowa()
+        Sterownik("0", "E1", "32", "10.0.0.2", "5001", "101", "102", "SZATNIA")
+        Baza.Dodaj("hotel", "Nazwisko", "Nowak", "NumKarty", "1A2B3C4D", "Typ", "G", "Wazna", "", "L0", "7F002401")
+        Baza.Dodaj("hotel", "Nazwisko", "Portier", "NumKarty", "0000000C", "Typ", "P", "Wazna", "")
+        Okna.Na_UI(Sub()
+                       Dim Okno = Otworz()
+                       Assert.Equal({"101", "102"}, Okno.Tabela_Pokoje.Rows.Cast(Of DataGridViewRow).Select(Function(w) CStr(w.Cells("Pokoj").Value)))
+                       Assert.Equal(1, Okno.Tabela_Karty.Rows.Count)
+                       Wybierz(Okno.Tabela_Pokoje, "Pokoj", "102")
+                       Okna.Wywolaj(Okno, "Tabela_Pokoje_Click")
+                       Assert.Equal("0/1/E1/10.0.0.2/5001", String.Join("/", {"Ktora", "KtoryGS", "TypBR", "AdresBR", "PortBR"}.Select(Function(p) CStr(Okna.Pole(Okno, p)))))
+                       Wybierz(Okno.Tabela_Karty, "NumKarty", "1A2B3C4D")
+                       Okna.Wywolaj(Okno, "Tabela_Karty_Click")
+                       Assert.Equal("Nowak/1/1A2B3C4D", Okno.Nazwa_karty.Text & "/" & Okno.txtKod.Text & "/" & Okno.txtNumKarty.Text)
+                       ' J10: the card opens line 0 only; J11 clears the selection.
+                       Okno.Klawisz_ktore_pokoje_otwiera_karta.PerformClick()
+                       Assert.Equal({"101"}, Okno.Tabela_Pokoje.Rows.Cast(Of DataGridViewRow).Where(Function(w) w.DefaultCellStyle.BackColor = Drawing.Color.Yellow).Select(Function(w) CStr(w.Cells("Pokoj").Value)))
+                       Okno.Klawisz_wyczysc.PerformClick()
+                       Assert.False(Okno.Tabela_Pokoje.Rows.Cast(Of DataGridViewRow).Any(Function(w) w.DefaultCellStyle.BackColor = Drawing.Color.Yellow))
+                       Assert.Equal(999, CInt(Okna.Pole(Okno, "Ktora")))
+                       Okno.Dispose()
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Bezterminowa_wylacza_date_a_Koniec_zamyka()
+        Baza.Nowa()
+        Okna.Na_UI(Sub()
+                       Dim Okno = Otworz()
+                       Okno.Bezterminowa.Checked = False
+                       Assert.True(Okno.Do_dnia.Enabled)
+                       Okno.Bezterminowa.Checked = True
+                       Assert.False(Okno.Do_dnia.Enabled)
+                       Okno.Klawisz_Koniec.PerformClick()
+                       Assert.True(Okno.IsDisposed)
+                   End Sub)
+    End Sub
+End Class
