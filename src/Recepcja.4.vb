@@ -15,11 +15,11 @@ Partial Public Class Recepcja
 
         obiekt_bazy.Open(Zmienne_publiczne.string_bazy)
 
-        ' Ordering by Lp fixes the order in which room columns are added. The first matching
-        ' record's rooms receive the L00G* values, the second's the L01G*, and so on, so this
-        ' order must match the booking table's field layout.
+        ' Ordering by Lp fixes the order in which room columns are added. Each record's rooms
+        ' receive the L<hex Num>G* values, the fields the booking is saved under.
         Dim zapytanie As String = "SELECT * FROM hotelgate ORDER BY Lp"
         Dim RS As New ADODB.Recordset
+        Dim Linie As New List(Of String)
 
         RS.ActiveConnection = obiekt_bazy
         RS.Open(zapytanie, obiekt_bazy, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
@@ -42,6 +42,7 @@ Partial Public Class Recepcja
                 ' Only records of type E1 and kind 32 produce room columns. Every such record
                 ' contributes exactly eight, Ln0 to Ln7, whether or not they are shown.
                 If RS.Fields("Typ").Value = "E1" And RS.Fields("Rodzaj").Value = "32" Then
+                    Linie.Add(Dec_Hex(RS.Fields("Num").Value))
                     Me.Tabela_rezerwacje.Columns.Add(RS.Fields("Ln0").Value, RS.Fields("Ln0").Value)
                     Me.Tabela_rezerwacje.Columns.Item(RS.Fields("Ln0").Value).width = 60
                     Me.Tabela_rezerwacje.Columns.Item(RS.Fields("Ln0").Value).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
@@ -123,49 +124,17 @@ Partial Public Class Recepcja
         ' Rows were cleared at the start, so r is the index of the row just added in this pass.
         Dim r As Integer = 0
         Do While RS_rezerwacje.EOF = False
-            ' Each room record adds 8 columns after the two fixed ones. So 10, 18, 26 and 34
-            ' columns mean one to four records, and their cells are filled from the L00..L03 field
-            ' groups. Any other count adds no row.
-            If Me.Tabela_rezerwacje.Columns.Count = 10 Then
-                Me.Tabela_rezerwacje.Rows.Add(RS_rezerwacje.Fields("Data").Value, RS_rezerwacje.Fields("Dz_tyg").Value _
-                 , RS_rezerwacje.Fields("L00G0").Value, RS_rezerwacje.Fields("L00G1").Value, RS_rezerwacje.Fields("L00G2").Value _
-                 , RS_rezerwacje.Fields("L00G3").Value, RS_rezerwacje.Fields("L00G4").Value, RS_rezerwacje.Fields("L00G5").Value _
-                 , RS_rezerwacje.Fields("L00G6").Value, RS_rezerwacje.Fields("L00G7").Value)
-
-            ElseIf Me.Tabela_rezerwacje.Columns.Count = 18 Then
-                Me.Tabela_rezerwacje.Rows.Add(RS_rezerwacje.Fields("Data").Value, RS_rezerwacje.Fields("Dz_tyg").Value _
-                 , RS_rezerwacje.Fields("L00G0").Value, RS_rezerwacje.Fields("L00G1").Value, RS_rezerwacje.Fields("L00G2").Value _
-                 , RS_rezerwacje.Fields("L00G3").Value, RS_rezerwacje.Fields("L00G4").Value, RS_rezerwacje.Fields("L00G5").Value _
-                 , RS_rezerwacje.Fields("L00G6").Value, RS_rezerwacje.Fields("L00G7").Value _
-                 , RS_rezerwacje.Fields("L01G0").Value, RS_rezerwacje.Fields("L01G1").Value, RS_rezerwacje.Fields("L01G2").Value _
-                 , RS_rezerwacje.Fields("L01G3").Value, RS_rezerwacje.Fields("L01G4").Value, RS_rezerwacje.Fields("L01G5").Value _
-                 , RS_rezerwacje.Fields("L01G6").Value, RS_rezerwacje.Fields("L01G7").Value)
-            ElseIf Me.Tabela_rezerwacje.Columns.Count = 26 Then
-                Me.Tabela_rezerwacje.Rows.Add(RS_rezerwacje.Fields("Data").Value, RS_rezerwacje.Fields("Dz_tyg").Value _
-                 , RS_rezerwacje.Fields("L00G0").Value, RS_rezerwacje.Fields("L00G1").Value, RS_rezerwacje.Fields("L00G2").Value _
-                 , RS_rezerwacje.Fields("L00G3").Value, RS_rezerwacje.Fields("L00G4").Value, RS_rezerwacje.Fields("L00G5").Value _
-                 , RS_rezerwacje.Fields("L00G6").Value, RS_rezerwacje.Fields("L00G7").Value _
-                 , RS_rezerwacje.Fields("L01G0").Value, RS_rezerwacje.Fields("L01G1").Value, RS_rezerwacje.Fields("L01G2").Value _
-                 , RS_rezerwacje.Fields("L01G3").Value, RS_rezerwacje.Fields("L01G4").Value, RS_rezerwacje.Fields("L01G5").Value _
-                 , RS_rezerwacje.Fields("L01G6").Value, RS_rezerwacje.Fields("L01G7").Value _
-                 , RS_rezerwacje.Fields("L02G0").Value, RS_rezerwacje.Fields("L02G1").Value, RS_rezerwacje.Fields("L02G2").Value _
-                 , RS_rezerwacje.Fields("L02G3").Value, RS_rezerwacje.Fields("L02G4").Value, RS_rezerwacje.Fields("L02G5").Value _
-                 , RS_rezerwacje.Fields("L02G6").Value, RS_rezerwacje.Fields("L02G7").Value)
-            ElseIf Me.Tabela_rezerwacje.Columns.Count = 34 Then
-                Me.Tabela_rezerwacje.Rows.Add(RS_rezerwacje.Fields("Data").Value, RS_rezerwacje.Fields("Dz_tyg").Value _
-                 , RS_rezerwacje.Fields("L00G0").Value, RS_rezerwacje.Fields("L00G1").Value, RS_rezerwacje.Fields("L00G2").Value _
-                 , RS_rezerwacje.Fields("L00G3").Value, RS_rezerwacje.Fields("L00G4").Value, RS_rezerwacje.Fields("L00G5").Value _
-                 , RS_rezerwacje.Fields("L00G6").Value, RS_rezerwacje.Fields("L00G7").Value _
-                 , RS_rezerwacje.Fields("L01G0").Value, RS_rezerwacje.Fields("L01G1").Value, RS_rezerwacje.Fields("L01G2").Value _
-                 , RS_rezerwacje.Fields("L01G3").Value, RS_rezerwacje.Fields("L01G4").Value, RS_rezerwacje.Fields("L01G5").Value _
-                 , RS_rezerwacje.Fields("L01G6").Value, RS_rezerwacje.Fields("L01G7").Value _
-                 , RS_rezerwacje.Fields("L02G0").Value, RS_rezerwacje.Fields("L02G1").Value, RS_rezerwacje.Fields("L02G2").Value _
-                 , RS_rezerwacje.Fields("L02G3").Value, RS_rezerwacje.Fields("L02G4").Value, RS_rezerwacje.Fields("L02G5").Value _
-                 , RS_rezerwacje.Fields("L02G6").Value, RS_rezerwacje.Fields("L02G7").Value _
-                 , RS_rezerwacje.Fields("L03G0").Value, RS_rezerwacje.Fields("L03G1").Value, RS_rezerwacje.Fields("L03G2").Value _
-                 , RS_rezerwacje.Fields("L03G3").Value, RS_rezerwacje.Fields("L03G4").Value, RS_rezerwacje.Fields("L03G5").Value _
-                 , RS_rezerwacje.Fields("L03G6").Value, RS_rezerwacje.Fields("L03G7").Value)
-            End If
+            ' Each room record adds 8 columns after the two fixed ones, filled from its own
+            ' L<hex Num>G0 to G7 fields.
+            Dim Wiersz As New List(Of Object) From {RS_rezerwacje.Fields("Data").Value, RS_rezerwacje.Fields("Dz_tyg").Value}
+            For Each Linia As String In Linie
+                For GS As Integer = 0 To 7
+                    Dim Wartosc As Object = Nothing
+                    Wartosc = RS_rezerwacje.Fields("L" & Linia & "G" & GS).Value
+                    Wiersz.Add(Wartosc)
+                Next
+            Next
+            Me.Tabela_rezerwacje.Rows.Add(Wiersz.ToArray())
             ' Saturday rows (6) are shaded gray and Sunday rows (0) green. Dz_tyg is compared once
             ' as text and once as a number.
             If RS_rezerwacje.Fields("Dz_tyg").Value = "6" Then

@@ -57,6 +57,64 @@ Public Class RecepcjaTests
                    End Sub)
     End Sub
 
+    Private Shared Function Dzien(ByVal Dni As Integer) As String
+        Return Today.AddDays(Dni).ToString("yyyy-MM-dd")
+    End Function
+
+    Private Shared Sub Kliknij_rezerwacje(ByVal Okno As Hotel.Recepcja, ByVal Pokoj As String, ByVal Wiersz As Integer)
+        Dim Kolumna = Okno.Tabela_rezerwacje.Columns(Pokoj).Index
+        Okno.Tabela_rezerwacje.CurrentCell = Okno.Tabela_rezerwacje.Rows(Wiersz).Cells(Kolumna)
+        Okna.Wywolaj(Okno, "Tabela_rezerwacje_CellClick", Okno.Tabela_rezerwacje, New DataGridViewCellEventArgs(Kolumna, Wiersz))
+    End Sub
+
+    <Fact>
+    Public Sub Rezerwacja_zapisana_pokazana_w_kolumnie_pokoju_i_usunieta()
+        Baza.Nowa()
+        ' The booked controller is Num 1, behind a controller of another kind.
+        Sterownik("0", "C0", "", "10.0.0.1", "1007", "11")
+        Sterownik("1", "E1", "32", "10.0.0.2", "5001", "201", "202")
+        For d = -1 To 25
+            Baza.Dodaj("rezerwacje", "Data", Dzien(d), "Dz_tyg", CStr(CInt(Today.AddDays(d).DayOfWeek)))
+        Next
+        Okna.Na_UI(Sub()
+                       Dim Okno = Otworz()
+                       Okno.Klawisz_rezerwacje.PerformClick()
+                       Assert.True(Okno.ramka_rezerwacje.Visible)
+                       Assert.False(Okno.Tabela_Pokoje.Enabled)
+                       Okno.Rezerwacja_od_dnia.Value = Today.AddDays(1)
+                       Czekaj(Function() Not Okno.Timer_wpisanie_rezerwacji.Enabled)
+                       Assert.Equal(20, Okno.Tabela_rezerwacje.Rows.Count)
+                       Assert.Equal(Dzien(1), CStr(Okno.Tabela_rezerwacje.Rows(0).Cells(0).Value))
+                       Kliknij_rezerwacje(Okno, "201", 0)
+                       Assert.Matches("^\d{4}$", Okno.R_numer.Text)
+                       Dim Pin = Okno.R_numer.Text
+                       Okno.R_dni.Text = "2"
+                       Okno.R_nazwisko.Text = "Kowalski"
+                       Okna.Odpowiedzi.Enqueue(DialogResult.Yes)
+                       Okno.Klawisz_rezerwacje_zapisz.PerformClick()
+                       Assert.Equal({Dzien(1) & ";2;" & Pin & ";201;Kowalski"}, Baza.Wiersze("SELECT * FROM goscie", "Data", "Dni", "Numer", "Pokoj", "Nazwisko"))
+                       Assert.Equal({Pin & "2", "1", ""}, Baza.Wiersze("SELECT * FROM rezerwacje WHERE Data >= '" & Dzien(1) & "' ORDER BY Lp", "L01G0").Take(3))
+                       Assert.Equal(Pin & "2", "" & Okno.Tabela_rezerwacje.Rows(0).Cells("201").Value)
+                       Assert.True(Okno.Ramka_PIN.Enabled)
+                       Kliknij_rezerwacje(Okno, "201", 0)
+                       Assert.Equal("Kowalski", Okno.R_nazwisko.Text)
+                       Assert.Equal({Dzien(1), Dzien(2), Dzien(3)}, Okno.cboDaty_pobytu.Items.Cast(Of String))
+                       Assert.Equal("201", CStr(Okno.Tabela_Ogolne.Rows(0).Cells("o_Pokoj").Value))
+                       Okna.Odpowiedzi.Enqueue(DialogResult.Yes) : Okna.Odpowiedzi.Enqueue(DialogResult.Yes)
+                       Okno.Klawisz_rezerwacje_usun.PerformClick()
+                       Assert.Empty(Baza.Wiersze("SELECT * FROM goscie", "Lp"))
+                       Assert.Equal({"", ""}, Baza.Wiersze("SELECT * FROM rezerwacje WHERE Data >= '" & Dzien(1) & "' ORDER BY Lp", "L01G0").Take(2))
+                       Assert.Equal("", "" & Okno.Tabela_rezerwacje.Rows(0).Cells("201").Value)
+                       Okno.Klawisz_nastepna_rezerwacja.PerformClick()
+                       Assert.True(Okno.Ramka_gosc.Enabled)
+                       Okno.Klawisz_rezerwacje_zamknij.PerformClick()
+                       Assert.False(Okno.ramka_rezerwacje.Visible)
+                       Assert.True(Okno.Tabela_Pokoje.Enabled)
+                       Okno.Dispose()
+                   End Sub)
+        Assert.Contains("czy usunąć rezerwację od dnia " & Dzien(1) & " pokoju 201 na 2 dni", Okna.Pobierz_komunikaty())
+    End Sub
+
     <Fact>
     Public Sub Bezterminowa_wylacza_date_a_Koniec_zamyka()
         Baza.Nowa()
