@@ -115,6 +115,53 @@ Public Class RecepcjaTests
         Assert.Contains("czy usunąć rezerwację od dnia " & Dzien(1) & " pokoju 201 na 2 dni", Okna.Pobierz_komunikaty())
     End Sub
 
+    ''' <summary>Edition 56 lists the rooms of an E1 of kind 30 and of a C0, both on the stand-ins.</summary>
+    Private Shared Sub Sterowniki_E_i_C()
+        Baza.Nowa()
+        Hotel.Zmienne_publiczne.RodzajProgramu_KOD = "56"
+        Sterownik("0", "E1", "30", "10.77.0.2", "1008", "101", "102")
+        Sterownik("1", "C0", "", "10.77.0.3", "1007", "11", "12")
+        Baza.Dodaj("hotel", "Nazwisko", "Nowak", "NumKarty", "1A2B3C4D", "Typ", "G", "Wazna", "", "L0", "", "L1", "")
+    End Sub
+
+    <Fact>
+    Public Sub Karta_wpisana_sprawdzona_usunieta_na_E_i_C_i_zablokowana_wszedzie()
+        Sterowniki_E_i_C()
+        Using New Urzadzenia("E1/30:10.77.0.2:1008", "C0:10.77.0.3:1007")
+            Okna.Na_UI(Sub()
+                           Dim Okno = Otworz()
+                           Wybierz(Okno.Tabela_Karty, "NumKarty", "1A2B3C4D")
+                           Okna.Wywolaj(Okno, "Tabela_Karty_Click")
+                           Okno.Bezterminowa.Checked = True
+                           For Each Pokoj In {"102", "11"}
+                               Okna.Pobierz_komunikaty()
+                               Wybierz(Okno.Tabela_Pokoje, "Pokoj", Pokoj)
+                               Okna.Wywolaj(Okno, "Tabela_Pokoje_Click")
+                               Okna.Odpowiedzi.Enqueue(DialogResult.Yes)
+                               Okno.Klawisz_Wpisz_karte.PerformClick()
+                               Okno.Klawisz_Sprawdz_karte.PerformClick()
+                               Okna.Odpowiedzi.Enqueue(DialogResult.Yes)
+                               Okno.Klawisz_Usun_karte.PerformClick()
+                               Okno.Klawisz_Sprawdz_karte.PerformClick()
+                               Assert.Equal("karta   Nowak" & vbCrLf & "pokój   " & Pokoj & " | Polecenie wykonane | Karta otwiera ten pokój | karta   Nowak" & vbCrLf & "pokój   " & Pokoj & " | Polecenie wykonane | Karta nie otwiera tego pokoju", Okna.Pobierz_komunikaty())
+                           Next
+                           Okna.Odpowiedzi.Enqueue(DialogResult.Yes)
+                           Okno.Klawisz_Wpisz_karte.PerformClick()
+                           Assert.Equal({"7F002400;7F002401"}, Baza.Wiersze("SELECT * FROM hotel", "L0", "L1"))
+                           Okno.Klawisz_Usun_ze_wszystkich.PerformClick()
+                           Assert.Equal({"7F002400;7F002400;"}, Baza.Wiersze("SELECT * FROM hotel", "L0", "L1", "Wazna"))
+                           ' J8 clears the selection: pick the card and the C room again and check.
+                           Wybierz(Okno.Tabela_Karty, "NumKarty", "1A2B3C4D")
+                           Okna.Wywolaj(Okno, "Tabela_Karty_Click")
+                           Wybierz(Okno.Tabela_Pokoje, "Pokoj", "11")
+                           Okna.Wywolaj(Okno, "Tabela_Pokoje_Click")
+                           Okno.Klawisz_Sprawdz_karte.PerformClick()
+                           Assert.EndsWith("Karta została usunięta ze wszystkich urządzeń | Karta nie otwiera tego pokoju", Okna.Pobierz_komunikaty())
+                           Okno.Dispose()
+                       End Sub)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Bezterminowa_wylacza_date_a_Koniec_zamyka()
         Baza.Nowa()
