@@ -37,9 +37,9 @@ Partial Public Class Recepcja
     End Sub
     Private Sub Sprawdzenie_czy_PIN_jest_juz_wpisany()
         On Error Resume Next
-        ' The result starts as "tak", so every early exit below for a missing door, address or
-        ' port leaves "tak" in place.
-        Czy_PIN_juz_jest_wpisany = "tak"
+        ' The result starts as "err", so every early exit below for a missing door, address or
+        ' port stops the write without reporting the PIN as written.
+        Czy_PIN_juz_jest_wpisany = "err"
         ' The door number is held as text and converted for the comparison; only 0 to 199 is
         ' accepted.
         If ogolne_Ktora >= 0 And ogolne_Ktora < 200 Then
@@ -95,10 +95,10 @@ Partial Public Class Recepcja
         Dim D12A, D13A, D14A, D15A, D16A, D17A As String
         Dim D18A As String = "6A"
         Dim D19A As String = CStr(Dec_Hex(ogolne_Ktora))
-        ' Characters 3-4, 6-7 and 9-10 of R_data each become one byte.
-        Dim D20A As String = Mid(R_data.Text, 3, 2)
-        Dim D21A As String = Mid(R_data.Text, 6, 2)
-        Dim D22A As String = Mid(R_data.Text, 9, 2)
+        ' Characters 3-4, 6-7 and 9-10 of the selected stay date each become one byte.
+        Dim D20A As String = Mid(cboDaty_pobytu.Text, 3, 2)
+        Dim D21A As String = Mid(cboDaty_pobytu.Text, 6, 2)
+        Dim D22A As String = Mid(cboDaty_pobytu.Text, 9, 2)
         Dim D23A As String = CStr(Dec_Hex(ogolne_KtoryGS))
         ' R_numer is read as two hex pairs, the first two characters then the next two; the reply
         ' check compares bytes 10 and 11 against the whole text.

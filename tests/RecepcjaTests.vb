@@ -22,11 +22,11 @@ Public Class RecepcjaTests
         Return Wiersz
     End Function
 
-    ''' <summary>A controller with rooms on lines 0 to 2 (line 2 a staff door) and the rest empty.</summary>
+    ''' <summary>A controller with rooms from line 0 (line 2 a staff door, line 3 a common door) and the rest empty.</summary>
     Private Shared Sub Sterownik(ByVal Num As String, ByVal Typ As String, ByVal Rodzaj As String, ByVal Adres As String, ByVal Port As String, ParamArray Pokoje() As String)
         Dim Pary As New List(Of Object) From {"Num", Num, "Typ", Typ, "Rodzaj", Rodzaj, "Adres", Adres, "Port", Port, "Par4", "7"}
         For n = 0 To 7
-            Pary.AddRange({"Ln" & n, If(n < Pokoje.Length, Pokoje(n), ""), "Ln" & n & "_rodzaj", If(n = 2, "P", "")})
+            Pary.AddRange({"Ln" & n, If(n < Pokoje.Length, Pokoje(n), ""), "Ln" & n & "_rodzaj", If(n = 2, "P", If(n = 3, "X", ""))})
         Next
         Baza.Dodaj("hotelgate", Pary.ToArray())
     End Sub
@@ -157,6 +157,80 @@ Public Class RecepcjaTests
                            Okna.Wywolaj(Okno, "Tabela_Pokoje_Click")
                            Okno.Klawisz_Sprawdz_karte.PerformClick()
                            Assert.EndsWith("Karta została usunięta ze wszystkich urządzeń | Karta nie otwiera tego pokoju", Okna.Pobierz_komunikaty())
+                           Okno.Dispose()
+                       End Sub)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Zdarzenia_wszystkich_sterownikow_i_blokada_niewaznych_kart()
+        Sterowniki_E_i_C()
+        Baza.Dodaj("hotel", "Nazwisko", "Stary", "NumKarty", "55667788", "Typ", "G", "Wazna", "2020-01-01", "L0", "7F002401", "L1", "7F002401")
+        File.WriteAllText("e.txt", "00 01 1A2B3C4D 261214 0930 10")
+        File.WriteAllText("c.txt", "01 00 55667788 261213 2200 20")
+        Using New Urzadzenia("E1/30:10.77.0.2:1008:e.txt", "C0:10.77.0.3:1007:c.txt")
+            Okna.Na_UI(Sub()
+                           Dim Okno = Otworz()
+                           Okno.Klawisz_Zdarzenia.PerformClick()
+                           Assert.Equal({"00;1A2B3C4D;20261214;0930;1;10", "01;55667788;20261213;2200;0;20"}, Baza.Wiersze("SELECT * FROM hotelraport ORDER BY Lp", "Linia", "NrKarty", "Data", "Godzina", "GS", "Zdarz"))
+                           Assert.Equal(2, File.ReadAllLines("C:\Zalvanix\Rptxt\" & Today.ToString("yyyyMMdd") & ".txt").Length)
+                           Okno.Klawisz_Zablokuj_niewazne.PerformClick()
+                           Assert.Equal({"7F002400;7F002400;"}, Baza.Wiersze("SELECT * FROM hotel WHERE Lp = 2", "L0", "L1", "Wazna"))
+                           Okno.Dispose()
+                       End Sub)
+            Assert.Equal("Polecenie wykonane", Okna.Pobierz_komunikaty())
+            For Each Ramka In {"EB-BB-54-00", "EB-BB-51-00"}
+                Assert.Contains(Ramka, Urzadzenia.Dziennik("E1", "10.77.0.2", "1008"))
+            Next
+            For Each Ramka In {"EB-BB-A1-01", "EB-BB-AA-01"}
+                Assert.Contains(Ramka, Urzadzenia.Dziennik("C0", "10.77.0.3", "1007"))
+            Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Wolny_temperatura_i_PIN_rezerwacji_na_sterowniku_E()
+        Baza.Nowa()
+        Sterownik("0", "E1", "32", "10.77.0.2", "1008", "201", "202", "", "WEJSCIE")
+        For d = 0 To 22
+            Baza.Dodaj("rezerwacje", "Data", Dzien(d), "Dz_tyg", CStr(CInt(Today.AddDays(d).DayOfWeek)))
+        Next
+        Using New Urzadzenia("E1:10.77.0.2:1008")
+            Okna.Na_UI(Sub()
+                           Dim Okno = Otworz()
+                           Wybierz(Okno.Tabela_Pokoje, "Pokoj", "201")
+                           Okna.Wywolaj(Okno, "Tabela_Pokoje_Click")
+                           Okno.Klawisz_temperatura.PerformClick()
+                           Okno.Wolny_Do.Value = New Date(2027, 1, 5)
+                           Okno.Klawisz_wpisz_wolny.PerformClick()
+                           Okno.Klawisz_sprawdz_wolny.PerformClick()
+                           Okno.Klawisz_usun_wolny.PerformClick()
+                           Okno.Klawisz_sprawdz_wolny.PerformClick()
+                           Assert.Equal("funkcja regulacji temperatury w tym pokoju jest wyłączona | polecenie wykonane | pokój wolny do:  2027-01-05 | polecenie wykonane | funkcja  >>> pokój wolny <<< jest wyłączona", Okna.Pobierz_komunikaty())
+                           Okno.Klawisz_rezerwacje.PerformClick()
+                           Okno.Rezerwacja_od_dnia.Value = Today
+                           Czekaj(Function() Not Okno.Timer_wpisanie_rezerwacji.Enabled)
+                           Kliknij_rezerwacje(Okno, "201", 0)
+                           Okno.R_dni.Text = "2"
+                           Okna.Odpowiedzi.Enqueue(DialogResult.Yes)
+                           Okno.Klawisz_rezerwacje_zapisz.PerformClick()
+                           Okno.Klawisz_wpisz_PIN.PerformClick()
+                           Assert.EndsWith("proszę wskazać przejście | Error - proszę powórzyć", Okna.Pobierz_komunikaty())
+                           Assert.Equal({"201", "WEJSCIE"}, Okno.Tabela_Ogolne.Rows.Cast(Of DataGridViewRow).Select(Function(w) CStr(w.Cells("o_Pokoj").Value)))
+                           Wybierz(Okno.Tabela_Ogolne, "o_Pokoj", "201")
+                           Okna.Wywolaj(Okno, "Tabela_Ogolne_Click")
+                           Okno.Klawisz_wpisz_PIN.PerformClick()
+                           Okno.Klawisz_sprawdz_PIN.PerformClick()
+                           ' The second day, after the first has the PIN.
+                           Okno.cboDaty_pobytu.SelectedIndex = 1
+                           Okno.Klawisz_wpisz_PIN.PerformClick()
+                           Okno.Klawisz_sprawdz_PIN.PerformClick()
+                           Okno.Klawisz_usun_PIN.PerformClick()
+                           Okno.Klawisz_sprawdz_PIN.PerformClick()
+                           Assert.Equal("PIN został wpisany | PIN otwiera przejście | PIN został wpisany | PIN otwiera przejście | polecenie wykonane | PIN nie jest wpisany", Okna.Pobierz_komunikaty())
+                           Okna.Odpowiedzi.Enqueue(DialogResult.Yes)
+                           Okno.Klawisz_PIN_wszystkie_dni.PerformClick()
+                           Assert.Equal("kod PIN będzie otwierał przejście:  201 | pin został wpisany", Okna.Pobierz_komunikaty())
                            Okno.Dispose()
                        End Sub)
         End Using
