@@ -237,6 +237,35 @@ Public Class RecepcjaTests
     End Sub
 
     <Fact>
+    Public Sub Odczyt_karty_na_czytniku_znajduje_karte_goscia_a_odmawia_nieznanej_i_personelu()
+        Dim Tytul = New ApplicationServices.AssemblyInfo(GetType(Hotel.Recepcja).Assembly).Title
+        Baza.Nowa()
+        Baza.Dodaj("hotel", "Nazwisko", "Nowak", "NumKarty", "1A2B3C4D", "Typ", "G", "Wazna", "")
+        Baza.Dodaj("hotel", "Nazwisko", "Portier", "NumKarty", "0000000C", "Typ", "P", "Wazna", "")
+        SaveSetting(Tytul, "Properties", "RodzajCzytnika", "3")
+        SaveSetting(Tytul, "Properties", "PortCz", Urzadzenia.Czytnik)
+        Try
+            Using New Urzadzenia()
+                Okna.Na_UI(Sub()
+                               Dim Okno = Otworz()
+                               Assert.False(Okno.Tabela_Karty.Visible)
+                               Urzadzenia.Karta("1A2B3C4D")
+                               Okno.Klawisz_Czytaj_i_Szukaj.PerformClick()
+                               Assert.Equal("Nowak/1/1A2B3C4D", Okno.Nazwa_karty.Text & "/" & Okno.txtKod.Text & "/" & Okno.txtNumKarty.Text)
+                               For Each Karta In {"99887766", "0000000C"}
+                                   Urzadzenia.Karta(Karta)
+                                   Okno.Klawisz_Czytaj_i_Szukaj.PerformClick()
+                               Next
+                               Assert.Equal("Nieznana karta | Karta personelu", Okna.Pobierz_komunikaty())
+                               Okno.Dispose()
+                           End Sub)
+            End Using
+        Finally
+            SaveSetting(Tytul, "Properties", "RodzajCzytnika", "")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Bezterminowa_wylacza_date_a_Koniec_zamyka()
         Baza.Nowa()
         Okna.Na_UI(Sub()
