@@ -9,6 +9,7 @@ Public Module Baza
     Public Folder As String
 
     Public Sub Nowa(Optional ByVal StatusPin As String = "0")
+        Okna.Sprzatnij()
         Folder = Path.Combine(Path.GetTempPath(), "hotel-test-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Folder)
         Directory.SetCurrentDirectory(Folder)

@@ -45,6 +45,19 @@ Public Module Okna
         If Blad IsNot Nothing Then Throw New Exception(Blad.Message, Blad)
     End Sub
 
+    ''' <summary>Closes the forms an earlier test left open and forgets its messages and answers.</summary>
+    Public Sub Sprzatnij()
+        Na_UI(Sub()
+                  For Each Okno As Form In Application.OpenForms.Cast(Of Form).ToList()
+                      If Okno IsNot Host Then Okno.Dispose()
+                  Next
+              End Sub)
+        SyncLock Komunikaty
+            Komunikaty.Clear()
+        End SyncLock
+        Odpowiedzi.Clear()
+    End Sub
+
     ''' <summary>The message boxes recorded since the last call, as one text.</summary>
     Public Function Pobierz_komunikaty() As String
         SyncLock Komunikaty
