@@ -1,6 +1,6 @@
 #!/usr/bin/env bash
-# Builds the locale the program needs (see ../shared/NOTES.md): Polish, with windows-1250 as
-# Encoding.Default, so each device frame byte stays one byte. Needs root the first time.
+# Builds the locale the program needs: Polish, with windows-1250 as Encoding.Default (mono takes
+# it from the locale's charset), so each device frame byte stays one byte. Needs root the first time.
 set -e
 if ! locale -a 2>/dev/null | grep -qx 'pl_PL.windows1250'; then
   cs=$(mktemp)

@@ -23,6 +23,7 @@ Partial Public Class Karty
         Numer_pokoju.Refresh()
         ' Several rows can match, so multi-select must be on for all of them to stay highlighted.
         Tabela_Pokoje.MultiSelect = True
+        Tabela_Pokoje.ClearSelection()
         ' Autonumer must be 1 to 3999, otherwise no reader is queried.
         If (Autonumer > 0) And (Autonumer < 4000) Then
         Else

@@ -237,6 +237,8 @@ Public Class KartyTests
                            Komunikat(Okno, Okno.Klawisz_Wpisz_karte, "Nowak", "102", DialogResult.Yes)
                            Komunikat(Okno, Okno.Klawisz_Wpisz_karte, "Nowak", "201", DialogResult.Yes)
                            Komunikat(Okno, Okno.Klawisz_Wpisz_karte, "Lis", "102", DialogResult.Yes)
+                           Okno.Dispose()
+                           Okno = Otworz()
                            Wskaz(Okno, Okno.Tabela_Karty, "Nazwisko", "Nowak")
                            Okno.Klawisz_SprawdzenieKarty.PerformClick()
                            Assert.Equal({"102", "201"}, Okno.Tabela_Pokoje.SelectedRows.Cast(Of DataGridViewRow).Select(Function(w) CStr(w.Cells("Pokój").Value)).OrderBy(Function(x) x))
