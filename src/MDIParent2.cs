@@ -96,6 +96,8 @@ namespace Hotel
             this.خروجToolStripMenuItem.Click += new EventHandler(this.خروجToolStripMenuItem_Click);
             this.pictureBox1.Dock = DockStyle.Fill;
             this.pictureBox1.Image = Properties.Resources.hotel_bg;
+            this.pictureBox1.Visible = false;
+            this.BackgroundImage = Properties.Resources.hotel_bg;
             this.pictureBox1.Location = new Point(0, 24);
             this.pictureBox1.Name = "pictureBox1";
             this.pictureBox1.Size = new Size(819, 526);
