@@ -79,9 +79,7 @@ internal sealed class _SmallBasicProgram
         _SmallBasicProgram.volgeweest = 0;
         _SmallBasicProgram.weerleeggemaakt = 0;
         _SmallBasicProgram.actie = 0;
-        while ((Primitive.ConvertToBoolean(_SmallBasicProgram.actie != 3) 
-                    || (Primitive.ConvertToBoolean(_SmallBasicProgram.maxkamer > 3) 
-                    && Primitive.ConvertToBoolean(_SmallBasicProgram.vol == 1)))) {
+        while ((_SmallBasicProgram.actie != 3)) {
             // The flags are refreshed before each menu, because aanmelden and afmelden branch on
             // vol and leeg and change rooms without updating them.
             _SmallBasicProgram.checkvolenleeg();
@@ -155,10 +153,6 @@ internal sealed class _SmallBasicProgram
     
     internal static void aanmelden()
     {
-        if ((Primitive.ConvertToBoolean(_SmallBasicProgram.maxkamer == 1) 
-                    && Primitive.ConvertToBoolean(_SmallBasicProgram.vol == 1))) {
-            Microsoft.SmallBasic.Library.Program.End();
-        }
         if ((_SmallBasicProgram.vol == 1)) {
             Microsoft.SmallBasic.Library.TextWindow.WriteLine("");
             Microsoft.SmallBasic.Library.TextWindow.WriteLine("Can\'t register any more guests, the hotel is already full.");
@@ -242,8 +236,7 @@ internal sealed class _SmallBasicProgram
             _SmallBasicProgram.max = _SmallBasicProgram.maxkamer;
             _SmallBasicProgram.vraagnummer();
             _SmallBasicProgram.kamer = _SmallBasicProgram.invoer;
-            if ((Primitive.ConvertToBoolean(Primitive.GetArrayValue(_SmallBasicProgram.naam, _SmallBasicProgram.kamer) != (Primitive)"empty") 
-                        || Primitive.ConvertToBoolean(_SmallBasicProgram.kamer == 18))) {
+            while ((Primitive.GetArrayValue(_SmallBasicProgram.naam, _SmallBasicProgram.kamer) != (Primitive)"empty")) {
                 _SmallBasicProgram.toonkamers();
                 Microsoft.SmallBasic.Library.TextWindow.WriteLine((("Room number " 
                                 + (_SmallBasicProgram.kamer + " is already occupied, please select a different room."))));
