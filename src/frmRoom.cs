@@ -64,7 +64,7 @@ namespace Hotel
             for (i = 0; i < count; ++i)
             {
                 m_Table.Rows.Add(details[i].ItemArray);
-                if (m_Discount != 0)
+                if (m_Discount != 0 && oneMinusDiscount != 0)
                     m_Table.Rows[i][Program.Instance.DataSet.Reservation_Details.PriceColumn.ColumnName] = details[i].Price / oneMinusDiscount;
             }
             m_Table.Columns.Remove(Program.Instance.DataSet.Reservation_Details.IDColumn.ColumnName);
