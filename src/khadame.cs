@@ -102,6 +102,7 @@ namespace Hotel
             this.button5.TabIndex = 38;
             this.button5.Text = "انصراف";
             this.button5.UseVisualStyleBackColor = true;
+            this.button5.Click += new EventHandler(this.button5_Click);
             this.textBox1.Location = new Point(30, 148);
             this.textBox1.Name = "textBox1";
             this.textBox1.Size = new Size(281, 20);
@@ -148,6 +149,12 @@ namespace Hotel
         /// </summary>
         private void button4_Click(object sender, EventArgs e)
         {
+            int id;
+            if (!int.TryParse(this.txmeli.Text, out id))
+            {
+                MessageBox.Show("کد پرسنلی باید عدد باشد", "هشدار");
+                return;
+            }
             SqlConnection sqlConnection = new SqlConnection();
             sqlConnection.ConnectionString = "Data Source=.\\SQLEXPRESS;AttachDbFilename=" + Application.StartupPath + "\\Hotel.mdf;Integrated Security=True;User Instance=True";
             sqlConnection.Open();
@@ -157,7 +164,7 @@ namespace Hotel
             // The id comes from the box labelled as the personnel code and must parse as an Int32.
             // The box labelled home phone feeds the code column, and the workplace-notes box feeds
             // post.
-            sqlCommand.Parameters.AddWithValue("@id", Convert.ToInt32(this.txmeli.Text));
+            sqlCommand.Parameters.AddWithValue("@id", id);
             sqlCommand.Parameters.AddWithValue("@name", this.txfname.Text);
             sqlCommand.Parameters.AddWithValue("@family", this.txlname.Text);
             sqlCommand.Parameters.AddWithValue("@code", this.txhome.Text);
@@ -169,6 +176,11 @@ namespace Hotel
 
         private void khadame_Load(object sender, EventArgs e)
         {
+        }
+
+        private void button5_Click(object sender, EventArgs e)
+        {
+            this.Close();
         }
     }
 }
