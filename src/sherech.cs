@@ -25,11 +25,17 @@ namespace Hotel
 
         private void button3_Click(object sender, EventArgs e)
         {
-            // Only empty text is turned away here; any other text must still parse as an Int32 on
-            // the next line.
+            // Empty text is turned away here; any other text that does not parse as an Int32 is
+            // turned away on the next lines.
             if (this.textBox1.Text != "")
             {
-                int num = Convert.ToInt32(this.textBox1.Text);
+                int num;
+                if (!int.TryParse(this.textBox1.Text, out num))
+                {
+                    MessageBox.Show("اطلاعات اتاق را تکمیل کنید ", "هشدار");
+                    this.textBox1.Focus();
+                    return;
+                }
                 // Attaches Hotel.mdf from the executable's folder through a SQL Server Express
                 // user instance; the staff form builds the same string.
                 string connectionString = "Data Source=.\\SQLEXPRESS;AttachDbFilename=" + Application.StartupPath + "\\Hotel.mdf;Integrated Security=True;User Instance=True";
