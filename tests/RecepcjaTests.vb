@@ -47,7 +47,7 @@ Public Class RecepcjaTests
                        Wybierz(Okno.Tabela_Karty, "NumKarty", "1A2B3C4D")
                        Okna.Wywolaj(Okno, "Tabela_Karty_Click")
                        Assert.Equal("Nowak/1/1A2B3C4D", Okno.Nazwa_karty.Text & "/" & Okno.txtKod.Text & "/" & Okno.txtNumKarty.Text)
-                       ' J10: the card opens line 0 only; J11 clears the selection.
+                       ' Which rooms the card opens: line 0 only; Wyczyść clears the selection.
                        Okno.Klawisz_ktore_pokoje_otwiera_karta.PerformClick()
                        Assert.Equal({"101"}, Okno.Tabela_Pokoje.Rows.Cast(Of DataGridViewRow).Where(Function(w) w.DefaultCellStyle.BackColor = Drawing.Color.Yellow).Select(Function(w) CStr(w.Cells("Pokoj").Value)))
                        Okno.Klawisz_wyczysc.PerformClick()
@@ -150,7 +150,7 @@ Public Class RecepcjaTests
                            Assert.Equal({"7F002400;7F002401"}, Baza.Wiersze("SELECT * FROM hotel", "L0", "L1"))
                            Okno.Klawisz_Usun_ze_wszystkich.PerformClick()
                            Assert.Equal({"7F002400;7F002400;"}, Baza.Wiersze("SELECT * FROM hotel", "L0", "L1", "Wazna"))
-                           ' J8 clears the selection: pick the card and the C room again and check.
+                           ' Blocking the card clears the selection: pick the card and the C room again and check.
                            Wybierz(Okno.Tabela_Karty, "NumKarty", "1A2B3C4D")
                            Okna.Wywolaj(Okno, "Tabela_Karty_Click")
                            Wybierz(Okno.Tabela_Pokoje, "Pokoj", "11")
