@@ -92,8 +92,8 @@ Public Class Administracja
         Else
             Exit Sub
         End If
-        ' The frame holds the progress bar and status label. Of the two backup routines, only
-        ' Kopia_bazy_SQL_do_MDB hides it again when it finishes.
+        ' The frame holds the progress bar and status label. It is hidden again when the handler
+        ' ends, also when the dialog is cancelled.
         Ramka_kopiowanie.Visible = "true"
 
         ' Cleared first so that cancelling the dialog leaves it empty, and the Len check below
@@ -132,6 +132,7 @@ Public Class Administracja
                 Kopia_bazy_SQL_do_MDB()
             End If
         End If
+        Ramka_kopiowanie.Visible = "false"
 
     End Sub
 
@@ -425,6 +426,10 @@ Public Class Administracja
         Dim Selectowanie As String
         Dim Selectowanie_kopia As String
         On Error Resume Next
+        If StatusPin <> "0" Then
+            MsgBox("Nie masz uprawnień do uruchomienia tej funkcji", MsgBoxStyle.Critical, "Zalvanix")
+            Exit Sub
+        End If
         otwieranie_bazy = MsgBox("Czy chcesz uruchomić odzyskiwanie danych?", MsgBoxStyle.YesNo, "Zalvanix")
         If otwieranie_bazy = MsgBoxResult.Yes Then
             MsgBox("Program może skopiować dane z pliku C:\zalvanix.mdb", MsgBoxStyle.Information, "Zalvanix")
@@ -450,11 +455,20 @@ Public Class Administracja
         Me.Refresh()
         If Len(Scieszka_do_MDB) > 0 Then
             If RodzajBaz = "MDB" Then
-                ' The live file is deleted before the copy. With errors suppressed, a failed
-                ' FileCopy leaves no zalvanix.mdb in FolderPlikow.
+                ' The live file is deleted before the copy. If the delete fails, nothing is
+                ' changed; if FileCopy then fails, the failure is reported.
+                Err.Clear()
                 Kill(FolderPlikow & "\zalvanix.mdb")
+                If Err.Number <> 0 Then
+                    MsgBox("nie można skopiować danych", MsgBoxStyle.Critical, "Zalvanix")
+                    Exit Sub
+                End If
                 Sleep(1000)
                 FileCopy(Scieszka_do_MDB, FolderPlikow & "\zalvanix.mdb")
+                If Err.Number <> 0 Then
+                    MsgBox("nie można skopiować danych", MsgBoxStyle.Critical, "Zalvanix")
+                    Exit Sub
+                End If
                 MsgBox("dane zostały skopowane", MsgBoxStyle.Information, "Zalvanix")
                 ' The Access path ends here and never reaches the row copy below.
                 Exit Sub
