@@ -61,6 +61,7 @@ Public Class Archiwum
                 cn2 = New Connection
                 '-------------------------------------------------------
                 cn2 = New Connection
+                Err.Clear()
                 cn2.Open(string_bazy)
                 '-------------------------------------------------------
                 sqlString = "SELECT * FROM hotelraport WHERE [Data] <= '" & Data_od & "' ORDER BY Lp"
@@ -69,14 +70,17 @@ Public Class Archiwum
                 rs2.Open(sqlString, cn2, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
                 ' Deletes matching rows one at a time through the recordset. Because of <=,
                 ' entries dated exactly on the cutoff day are also removed.
-                While rs2.EOF = False
+                While Err.Number = 0 AndAlso rs2.EOF = False
                     rs2.Delete()
                     rs2.Update()
                     rs2.MoveNext()
                 End While
+                Dim usuniete As Boolean = (Err.Number = 0)
                 rs2.Close()
                 cn2.Close()
-                MsgBox("Stare zapisy zostały usunięte", 64, "Zalvanix")
+                If usuniete Then
+                    MsgBox("Stare zapisy zostały usunięte", 64, "Zalvanix")
+                End If
             End If
         End If
         Me.Close()
@@ -185,14 +189,16 @@ Public Class Archiwum
                 sqlString = "SELECT * FROM hotelraport WHERE [Data] >= '" & Data_od & "' AND [Data] <= '" & Data_do & "' AND [NrKarty] LIKE '" & Replace(txtNumer_karty.Text, "'", "''") & "' "
             End If
         End If
+        Err.Clear()
         rs = New Recordset
         rs.ActiveConnection = cn
         rs.Open(sqlString, cn, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
+        Dim otwarty As Boolean = (Err.Number = 0)
         '-------------------------------------------------------
         Dim Lp_wiersza As String
         Lp_wiersza = "1"
         If rs.RecordCount > 0 Then
-            While rs.EOF = False
+            While otwarty AndAlso rs.EOF = False
                 ' Three reserved NrKarty values are shown as exit, alarm and PIN. Any other value
                 ' is shown as the card number.
                 If rs.Fields("NrKarty").Value = "00000003" Then
