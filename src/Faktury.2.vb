@@ -162,15 +162,15 @@ Partial Public Class Faktury
         On Error Resume Next
         TabelaKlienci.RowsDefaultCellStyle.SelectionBackColor = System.Drawing.Color.Yellow
         TabelaKlienci.RowsDefaultCellStyle.SelectionForeColor = System.Drawing.Color.Black
-        ' If CurrentRow is Nothing, or a cell holds DBNull, the assignment throws and is skipped.
-        ' That text box then keeps its previous value, so the fields can mix data from two rows.
+        ' If CurrentRow is Nothing, the assignment throws and is skipped. A DBNull cell gives an
+        ' empty text. A skipped text box keeps its previous value.
         txtKodKlienta.Text = TabelaKlienci.CurrentRow.Cells("Lp").Value
-        txtKlientNazwa.Text = TabelaKlienci.CurrentRow.Cells("Nazwa").Value
-        txtKlientNIP.Text = TabelaKlienci.CurrentRow.Cells("NIP").Value
-        txtKlientKodPocztowy.Text = TabelaKlienci.CurrentRow.Cells("Kod").Value
-        txtKlientMiasto.Text = TabelaKlienci.CurrentRow.Cells("Miasto").Value
-        txtKlientAdres.Text = TabelaKlienci.CurrentRow.Cells("Adres").Value
-        txtKlientUwagi.Text = TabelaKlienci.CurrentRow.Cells("Uwagi").Value
+        txtKlientNazwa.Text = Convert.ToString(TabelaKlienci.CurrentRow.Cells("Nazwa").Value)
+        txtKlientNIP.Text = Convert.ToString(TabelaKlienci.CurrentRow.Cells("NIP").Value)
+        txtKlientKodPocztowy.Text = Convert.ToString(TabelaKlienci.CurrentRow.Cells("Kod").Value)
+        txtKlientMiasto.Text = Convert.ToString(TabelaKlienci.CurrentRow.Cells("Miasto").Value)
+        txtKlientAdres.Text = Convert.ToString(TabelaKlienci.CurrentRow.Cells("Adres").Value)
+        txtKlientUwagi.Text = Convert.ToString(TabelaKlienci.CurrentRow.Cells("Uwagi").Value)
         ' The old values are taken after every field is set. They match what the text boxes show,
         ' including any field a skipped assignment left unchanged.
         oldKodKlienta = txtKodKlienta.Text
@@ -189,12 +189,12 @@ Partial Public Class Faktury
         ' Column names end in 1 here and in 2 in the invoice grid. They must match the grid's
         ' column names, not the table's.
         txtKodProduktu.Text = TabelaProdukty.CurrentRow.Cells("Lp1").Value
-        txtProduktNazwa.Text = TabelaProdukty.CurrentRow.Cells("Nazwa1").Value
-        txtProduktJm.Text = TabelaProdukty.CurrentRow.Cells("Jm1").Value
-        txtProduktNetto.Text = TabelaProdukty.CurrentRow.Cells("Netto1").Value
-        txtProduktVAT.Text = TabelaProdukty.CurrentRow.Cells("VAT1").Value
-        txtProduktBrutto.Text = TabelaProdukty.CurrentRow.Cells("Brutto1").Value
-        txtProduktZapas.Text = TabelaProdukty.CurrentRow.Cells("Zapas1").Value
+        txtProduktNazwa.Text = Convert.ToString(TabelaProdukty.CurrentRow.Cells("Nazwa1").Value)
+        txtProduktJm.Text = Convert.ToString(TabelaProdukty.CurrentRow.Cells("Jm1").Value)
+        txtProduktNetto.Text = Convert.ToString(TabelaProdukty.CurrentRow.Cells("Netto1").Value)
+        txtProduktVAT.Text = Convert.ToString(TabelaProdukty.CurrentRow.Cells("VAT1").Value)
+        txtProduktBrutto.Text = Convert.ToString(TabelaProdukty.CurrentRow.Cells("Brutto1").Value)
+        txtProduktZapas.Text = Convert.ToString(TabelaProdukty.CurrentRow.Cells("Zapas1").Value)
     End Sub
 
     Private Sub TabelaFaktury_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TabelaFaktury.Click
