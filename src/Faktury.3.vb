@@ -38,10 +38,9 @@ Partial Public Class Faktury
             ' With a static cursor RecordCount is the real row count, so zero means the table is
             ' empty and MoveLast below is never called on an empty set.
             If Nr_faktury_rs.RecordCount = "0" Then
-                ' Mid(Today, 1, 4) takes the first four characters of the date as text in the
-                ' current culture. This is the year only when that date format starts with the
-                ' year.
-                txtNumerFaktury.Text = "1/" & Mid(Today, 1, 4)
+                ' The part after the slash is today's year, whatever the current culture's date
+                ' format is.
+                txtNumerFaktury.Text = "1/" & Today.Year.ToString
             Else
                 ' The next number comes from the row with the highest Lp, not the highest Numer,
                 ' and the year part is not compared, so the counter carries on from that row's
@@ -60,7 +59,7 @@ Partial Public Class Faktury
                         Exit For
                     End If
                 Next R1
-                txtNumerFaktury.Text = R0 & "/" & Mid(Today, 1, 4)
+                txtNumerFaktury.Text = R0 & "/" & Today.Year.ToString
             End If
             Nr_faktury_rs.Close()
         End If
@@ -110,7 +109,8 @@ Partial Public Class Faktury
                 Nr_firma_konto_rs.Open(Sql, Nr_firma_konto, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
             End With
 
-            If Nr_firma_konto_rs.RecordCount = "0" Then
+            If Nr_firma_konto_rs.State <> 1 Then
+            ElseIf Nr_firma_konto_rs.RecordCount = "0" Then
                 Tekst1 = "tak"
             Else
                 txtKodKlienta.Text = ""
