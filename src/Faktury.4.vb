@@ -10,9 +10,9 @@ Partial Public Class Faktury
     ''' recomputes the invoice totals.
     ''' </summary>
     Private Sub Klawisz_Produkt_Zapisz_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_Produkt_Zapisz.Click
-        ' Any runtime error skips only the failing statement and execution continues. For example,
-        ' a non-numeric price makes CDec fail, that assignment is skipped, and the line is still
-        ' written with the values set before it.
+        ' Any runtime error skips only the failing statement and execution continues. A
+        ' non-numeric quantity, price, VAT rate or discount is rejected before the line is
+        ' calculated.
         On Error Resume Next
         ' A product without a name is ignored with no message.
         If Len(txtProduktNazwa.Text) = 0 Then
@@ -39,20 +39,20 @@ Partial Public Class Faktury
 
 
         If Len(txtProduktBrutto.Text) > 0 Then
-            ' Texts of one to three characters always get ,00 appended.
+            ' Texts of one or two characters always get ,00 appended, and three-character texts
+            ' do when they have no comma.
             If Len(txtProduktBrutto.Text) = 1 Then
                 txtProduktBrutto.Text = txtProduktBrutto.Text & ",00"
             Else
                 If Len(txtProduktBrutto.Text) = 2 Then
                     txtProduktBrutto.Text = txtProduktBrutto.Text & ",00"
                 Else
-                    If Len(txtProduktBrutto.Text) = 3 Then
+                    If Len(txtProduktBrutto.Text) = 3 And InStr(txtProduktBrutto.Text, ",") = 0 Then
                         txtProduktBrutto.Text = txtProduktBrutto.Text & ",00"
                     Else
-                        ' For texts of four or more characters, ,00 is appended unless the third
-                        ' character from the end is a comma. For example, 1250 becomes 1250,00
-                        ' while 12,50 is left as is.
-                        If Mid(txtProduktBrutto.Text, Len(txtProduktBrutto.Text) - 2, 1) <> "," Then
+                        ' For other texts, ,00 is appended unless the text already has a comma.
+                        ' For example, 1250 becomes 1250,00 while 12,50 and 12,5 are left as is.
+                        If InStr(txtProduktBrutto.Text, ",") = 0 Then
                             txtProduktBrutto.Text = txtProduktBrutto.Text & ",00"
 
                         End If
@@ -68,10 +68,10 @@ Partial Public Class Faktury
                 If Len(txtProduktNetto.Text) = 2 Then
                     txtProduktNetto.Text = txtProduktNetto.Text & ",00"
                 Else
-                    If Len(txtProduktNetto.Text) = 3 Then
+                    If Len(txtProduktNetto.Text) = 3 And InStr(txtProduktNetto.Text, ",") = 0 Then
                         txtProduktNetto.Text = txtProduktNetto.Text & ",00"
                     Else
-                        If Mid(txtProduktNetto.Text, Len(txtProduktNetto.Text) - 2, 1) <> "," Then
+                        If InStr(txtProduktNetto.Text, ",") = 0 Then
                             txtProduktNetto.Text = txtProduktNetto.Text & ",00"
 
                         End If
@@ -166,6 +166,13 @@ Partial Public Class Faktury
 
             If Len(txtProduktNetto.Text) = "0" And Len(txtProduktBrutto.Text) = "0" Then
                 MsgBox("Proszę wpisać cenę netto lub brutto", MsgBoxStyle.Critical, "Zalvanix")
+                Exit Sub
+            End If
+
+            If Not IsNumeric(txtProduktIlosc.Text) Or Not IsNumeric(txtProduktVAT.Text) Or Not IsNumeric(txtProduktUpust.Text) _
+                Or (Len(txtProduktNetto.Text) > 0 And Not IsNumeric(txtProduktNetto.Text)) _
+                Or (Len(txtProduktBrutto.Text) > 0 And Not IsNumeric(txtProduktBrutto.Text)) Then
+                MsgBox("proszę wpisać poprawne liczby", MsgBoxStyle.Critical, "Zalvanix")
                 Exit Sub
             End If
 
@@ -307,8 +314,8 @@ Partial Public Class Faktury
     ''' form.
     ''' </summary>
     Private Sub Klawisz_Zapisz_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_Zapisz.Click
-        ' As in the product handler, a failing field write or date conversion is skipped, and the
-        ' remaining rows, the print call and the form reset still run.
+        ' A failing field write is skipped and the remaining rows still run. An invalid invoice
+        ' date or a connection that does not open stops before anything is saved or printed.
         On Error Resume Next
         Dim SprzedajacyVAT As String
         SprzedajacyVAT = ""
@@ -321,6 +328,10 @@ Partial Public Class Faktury
         ' The due date starts at the invoice date. Cash sets the payment days to 0, so the due
         ' date is the invoice date. Otherwise the days are added, for example 14 days after the
         ' invoice date.
+        If Not IsDate(txtDataFaktury.Text) Then
+            MsgBox("proszę wpisać poprawną datę faktury", MsgBoxStyle.Critical, "Zalvanix")
+            Exit Sub
+        End If
         TerminPlatnosciFaktury = txtDataFaktury.Text
 
         If cboSposobZaplaty.Text = "gotówka" Then
@@ -447,6 +458,9 @@ Partial Public Class Faktury
             rscmFakluryZapis.Update()
 
             rscmFakluryZapis.Close()
+        Else
+            MsgBox("nie można połączyć z bazą danych", MsgBoxStyle.Critical, "Zalvanix")
+            Exit Sub
         End If
 
         connFaktury.Close()
