@@ -81,11 +81,11 @@ Partial Public Class Faktury
         ADODB_Connection8333 = New ADODB.Connection
         ADODB_Connection8333.Open(string_bazy)
         Dim STATE8333 = ADODB_Connection8333.State
-        ' LIKE with % on both sides matches any Numer containing the text, not only an exact
-        ' number. Apostrophes are doubled so the number stays inside the SQL string literal.
+        ' The filter matches only a Numer equal to the text, so an empty number matches no
+        ' invoice. Apostrophes are doubled so the number stays inside the SQL string literal.
         ' DrukujFakture builds the same filter, so the check here and the printout see the same
         ' rows.
-        Dim Zapytanie8333 = "SELECT * FROM faktury WHERE [Numer] LIKE '%" & Replace(NumerDrukowanejFaktury, "'", "''") & "%' ORDER BY Lp"
+        Dim Zapytanie8333 = "SELECT * FROM faktury WHERE [Numer] = '" & Replace(NumerDrukowanejFaktury, "'", "''") & "' ORDER BY Lp"
         Dim OTW8333 As New ADODB.Recordset
         OTW8333.ActiveConnection = ADODB_Connection8333
         OTW8333.Open(Zapytanie8333, ADODB_Connection8333, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
@@ -114,6 +114,7 @@ Partial Public Class Faktury
         PrintDocumentFaktura.DefaultPageSettings.Landscape = False
 
         Try
+            RemoveHandler PrintDocumentFaktura.PrintPage, AddressOf DrukujFakture
             AddHandler PrintDocumentFaktura.PrintPage, AddressOf DrukujFakture
             ' Cancelling the dialog leaves without printing.
             If (PrintDialogFaktura.ShowDialog() = DialogResult.OK) Then
@@ -159,7 +160,7 @@ Partial Public Class Faktury
         ' State 1 means the connection is open. Otherwise nothing is drawn and an empty page is
         ' sent.
         If STATE8333 = 1 Then
-            Dim Zapytanie8333 = "SELECT * FROM faktury WHERE [Numer] LIKE '%" & Replace(NumerDrukowanejFaktury, "'", "''") & "%' ORDER BY Lp"
+            Dim Zapytanie8333 = "SELECT * FROM faktury WHERE [Numer] = '" & Replace(NumerDrukowanejFaktury, "'", "''") & "' ORDER BY Lp"
             Dim OTW8333 As New ADODB.Recordset
             OTW8333.ActiveConnection = ADODB_Connection8333
             OTW8333.Open(Zapytanie8333, ADODB_Connection8333, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
@@ -308,7 +309,7 @@ Partial Public Class Faktury
     ''' otherwise the first row is overwritten.
     ''' </summary>
     Private Sub KlawiszSprzedawcaZapisz_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles KlawiszSprzedawcaZapisz.Click
-        ' Errors are skipped, so the form is cleared and closed even when the save fails.
+        ' Errors are skipped up to the save. A failed save is reported and the typed data is kept.
         On Error Resume Next
         Dim ADODB_Connection1 As New ADODB.Connection
         ADODB_Connection1 = New ADODB.Connection
@@ -333,6 +334,12 @@ Partial Public Class Faktury
         Otwarte123.Fields("NumerKontaSpr").Value = txtNumerKontaSprzedawcy.Text
         Otwarte123.Fields("WystawcaSpr").Value = txtWystawiajacySprzedawcy.Text
         Otwarte123.Update()
+        If Err.Number <> 0 Then
+            MsgBox("Błąd zapisu danych sprzedawcy", MsgBoxStyle.Critical, "Zalvanix")
+            Otwarte123.Close()
+            ADODB_Connection1.Close()
+            Exit Sub
+        End If
 
         ' The boxes are cleared because they are reloaded from faktinfo the next time "Dane
         ' sprzedawcy" is chosen.
@@ -350,10 +357,10 @@ Partial Public Class Faktury
         Otwarte123.Close()
         ADODB_Connection1.Close()
 
-        Klawisz_FakturaVAT.Enabled = True
         ' Changing the index raises SelectedIndexChanged, so the branch for the first list entry
         ' runs.
         cboFunkcje.SelectedIndex = 0
+        Klawisz_FakturaVAT.Enabled = True
 
     End Sub
 
