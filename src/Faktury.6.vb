@@ -151,7 +151,7 @@ Partial Public Class Faktury
         ElseIf Len(Liczba) = "10" Then
             T_Liczba = Jednostki(Mid(Liczba, 1, 1)) & "mln "
             T_Liczba = T_Liczba & Setki(Mid(Liczba, 2, 1))
-            T_Liczba = T_Liczba & Dziesiatki(Mid(Liczba, 3, 2)) & "tys "
+            T_Liczba = T_Liczba & Dziesiatki(Mid(Liczba, 3, 2)) & IIf(Mid(Liczba, 2, 3) = "000", "", "tys ")
             T_Liczba = T_Liczba & Setki(Mid(Liczba, 5, 1))
             T_Liczba = T_Liczba & Dziesiatki(Mid(Liczba, 6, 2)) & "zł "
         End If
@@ -172,6 +172,8 @@ Partial Public Class Faktury
         TabelaWykazFaktur.Location = New Point(3, 60)
         TabelaWykazFaktur.Visible = True
 
+        TabelaWykazFaktur.Rows.Clear()
+        TabelaWykazFaktur.Columns.Clear()
         TabelaWykazFaktur.Columns.Add("NrFakt", "Numer")
         TabelaWykazFaktur.Columns("NrFakt").Width = "90"
         TabelaWykazFaktur.Columns("NrFakt").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
@@ -260,9 +262,11 @@ Partial Public Class Faktury
         Rekord.Open(sql, objekt, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
 
         Do While Rekord.EOF = False
-            Dim nipKlienta As String = Rekord.Fields("NIP").Value
-            nipKlienta = Przekszatalcanie_w_liczbe(nipKlienta)
-            Rekord.Fields("NIP").Value = nipKlienta
+            If Not IsDBNull(Rekord.Fields("NIP").Value) Then
+                Dim nipKlienta As String = Rekord.Fields("NIP").Value
+                nipKlienta = Przekszatalcanie_w_liczbe(nipKlienta)
+                Rekord.Fields("NIP").Value = nipKlienta
+            End If
 
             ' Update must come before MoveNext so that each row's change is written before the
             ' cursor leaves it.
