@@ -8,7 +8,7 @@ Partial Public Class Karty
 
     Private Sub Czytanie_linii_LAN_X()
         '*****CZYTANIE KART WRZUCONYCH DO BR O NUMERZE IDENTYCZNYM jak NumerBR
-        On Error Resume Next
+        On Error GoTo Blad_Czytania
 
         ' This is true both when AdresBR is Nothing and when it is empty.
         If "a" & AdresBR = "a" Then 'nie zdefiniowano adresu IP
@@ -89,6 +89,7 @@ Ponow:
         Dim ipEndPoint As New IPEndPoint(IPAddress.Parse(AdresBR), CType(PortBR, Integer))
 
         '.............................................
+        Przyszlo_LAN = ""
         d = New Threading.Thread(AddressOf Receivedata)
         d.IsBackground = True
         d.Start()
@@ -97,7 +98,6 @@ Ponow:
         Dim DaneWychodzace As Byte() = System.Text.Encoding.Default.GetBytes(AS_STRING)
         Client.Send(DaneWychodzace, DaneWychodzace.Length, ipEndPoint)
 
-        Przyszlo_LAN = ""
 
 
         ' CzasStart is an Integer, so the fraction of Timer is rounded off and the wait for a
@@ -188,13 +188,14 @@ solutioN:
                 Exit Sub
             Else
                 Liczba_Kolejna = Liczba_Kolejna - 1
-                Tasma.Value = Tasma.Maximum - Liczba_Kolejna
+                Tasma.Value = (Tasma.Maximum * (10 - Liczba_Kolejna)) \ 10
                 ' This blocks the form thread for one second between retries.
                 Sleep(1000)
                 GoTo Start2
             End If
 
         Else
+            Liczba_Kolejna = 10
             Tasma.Value = 0
         End If
 
@@ -251,6 +252,9 @@ Dalej:
 
         GoTo Start2
 
+Blad_Czytania:
+        Blad_Odczytu_Danych = "tak"
+        MsgBox(Err.Description, MsgBoxStyle.Critical, "Zalvanix")
     End Sub
 
 
