@@ -100,7 +100,7 @@ ile:
         CzasStart = DateAndTime.Timer
 
         ' The loop waits about two seconds. DoEvents keeps the form responsive while it polls.
-        While CzasStart + 2 > DateAndTime.Timer
+        While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
 
             Application.DoEvents()
 
