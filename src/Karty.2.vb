@@ -174,7 +174,7 @@ Partial Public Class Karty
         ' A static cursor gives a full snapshot of hotelgate that is walked once with MoveNext.
         rstListaKart.Open(strSQL, tempConnection, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
 
-        Do While rstListaKart.EOF <> True
+        Do While rstListaKart.State = ADODB.ObjectStateEnum.adStateOpen AndAlso rstListaKart.EOF <> True
             ' Appending the field to "a" makes a Null field and an empty string both equal "a".
             ' Either case means the lock line is absent, so it gets no grid row. Each hotelgate
             ' record holds up to eight lines, Ln0 to Ln7.
@@ -275,11 +275,11 @@ Partial Public Class Karty
         Tasma.Maximum = 4000
         Tasma.Value = 0
 
-        If rstListaKart.RecordCount > 0 Then
+        If rstListaKart.State = ADODB.ObjectStateEnum.adStateOpen AndAlso rstListaKart.RecordCount > 0 Then
 
             Do While rstListaKart.EOF <> True
 
-                Waznosc = rstListaKart.Fields("Wazna").Value
+                Waznosc = "" & rstListaKart.Fields("Wazna").Value
 
                 ' The values are positional: Lp, name, type, validity and card number must match
                 ' the grid's column order.
@@ -330,7 +330,7 @@ Partial Public Class Karty
         Tasma.Maximum = rstListaKart.RecordCount
         Tasma.Value = 0
 
-        If rstListaKart.RecordCount > 0 Then
+        If rstListaKart.State = ADODB.ObjectStateEnum.adStateOpen AndAlso rstListaKart.RecordCount > 0 Then
 
             Do While rstListaKart.EOF <> True
 
