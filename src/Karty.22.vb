@@ -27,6 +27,7 @@ Partial Public Class Karty
         Loop
         FileClose(1)
         If LiczbaLiniiTekstu = 0 Then Exit Sub
+        On Error GoTo BladImportu
         Tasma.Minimum = 0
         Tasma.Maximum = LiczbaLiniiTekstu
         Tasma.Value = 0
@@ -40,7 +41,7 @@ Partial Public Class Karty
         Dim wiersz As String
         Do
             wiersz = ""
-            Input(1, wiersz)
+            If Not EOF(1) Then Input(1, wiersz)
             If Len(wiersz) > 10 Then
                 If Mid(wiersz, 1, 2) = "EB" Then
                     RS.AddNew()
@@ -86,6 +87,16 @@ Partial Public Class Karty
         Connection.Close()
         FileClose(1)
         Tasma.Value = 0
+        Exit Sub
+BladImportu:
+        Dim Blad As String = Err.Description
+        On Error GoTo -1
+        On Error Resume Next
+        RS.Close()
+        Connection.Close()
+        FileClose(1)
+        Tasma.Value = 0
+        MsgBox("Błąd importu: " & Blad, MsgBoxStyle.Critical, "Zalvanix")
     End Sub
 
     Private Sub LICZENIE_CCITT_ZALVANIX()
