@@ -53,11 +53,11 @@ Partial Public Class Karty
         '
         ' Zabezpieczenie błędu z powodu braku rekordów w wybranym pliku
         '
-        If Zestaw_rekordow.RecordCount > 0 Then
+        If Zestaw_rekordow.State = ObjectStateEnum.adStateOpen AndAlso Zestaw_rekordow.RecordCount > 0 Then
 
             While Not Zestaw_rekordow.EOF
 
-                Warunek = Zestaw_rekordow.Fields("Wazna").Value
+                Warunek = If(IsDBNull(Zestaw_rekordow.Fields("Wazna").Value), "", Zestaw_rekordow.Fields("Wazna").Value)
                 ' Values go in by position, so this order must match the column order of
                 ' Tabela_Karty.
                 Tabela_Karty.Rows.Add(Zestaw_rekordow.Fields("Lp").Value, Zestaw_rekordow.Fields("Nazwisko").Value, Zestaw_rekordow.Fields("Typ").Value, Warunek, Zestaw_rekordow.Fields("NumKarty").Value)
@@ -383,7 +383,7 @@ CzytanieKeszty:
             KartaX = ""
         End If
         '
-        If Len(KartaX) = 8 Or Len(KartaX) = 14 Or KartaX <> "00000000" Or KartaX <> "00000000000000" Then
+        If (Len(KartaX) = 8 Or Len(KartaX) = 14) And KartaX <> "00000000" And KartaX <> "00000000000000" Then
             txtNumKarty.Text = KartaX
             txtNumKarty.Refresh()
         Else
