@@ -187,10 +187,10 @@ Partial Public Class Karty
             rs.Fields(nazwa_pola).Value = Uprawnienia
 
             If Bezterminowa.Checked = False Then
-                ' This takes the first 10 characters of the date as text in the current culture.
+                ' This builds the date as year, month and day with two-digit month and day.
                 ' The expiry scan reads it as yyyy-MM-dd.
-                rs.Fields("Wazna").Value = Mid(Do_dnia.Value, 1, 10)
-                Tabela_Karty.CurrentRow.Cells("Ważna").Value = Mid(Do_dnia.Value, 1, 10)
+                rs.Fields("Wazna").Value = Do_dnia.Value.Year & "-" & Mid((Do_dnia.Value.Month + 100), 2, 2) & "-" & Mid((Do_dnia.Value.Day + 100), 2, 2)
+                Tabela_Karty.CurrentRow.Cells("Ważna").Value = Do_dnia.Value.Year & "-" & Mid((Do_dnia.Value.Month + 100), 2, 2) & "-" & Mid((Do_dnia.Value.Day + 100), 2, 2)
             Else
                 rs.Fields("Wazna").Value = ""
                 Tabela_Karty.CurrentRow.Cells("Ważna").Value = ""
