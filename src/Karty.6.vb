@@ -53,7 +53,7 @@ Partial Public Class Karty
             If Koniec = "tak" Then Exit Do
 
             ' An empty table ends the run at once with the progress bar at zero.
-            If (Linia_tab > Tabela_Pokoje.Rows.Count) Or (Tabela_Pokoje.Rows.Count = 0) Then
+            If (Linia_tab >= Tabela_Pokoje.Rows.Count) Or (Tabela_Pokoje.Rows.Count = 0) Then
                 Tasma.Value = "0"
                 Exit Do
             Else
