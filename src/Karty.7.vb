@@ -42,12 +42,22 @@ Partial Public Class Karty
 
             Polaczenie = New ADODB.Connection
 
+            Err.Clear()
             Polaczenie.Open(Zmienne_publiczne.string_bazy)
+            If Err.Number <> 0 Then
+                MsgBox(Err.Description, vbOKOnly + vbCritical, "Zalvanix")
+                Exit Sub
+            End If
 
             Rekord = New ADODB.Recordset
             Rekord.ActiveConnection = Polaczenie
 
             Rekord.Open(strSQL, Polaczenie, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
+            If Err.Number <> 0 Then
+                MsgBox(Err.Description, vbOKOnly + vbCritical, "Zalvanix")
+                Polaczenie.Close()
+                Exit Sub
+            End If
 
             ' Dropping Maximum to 0 first pulls Value down with it. The new Maximum then starts
             ' from an empty bar. The extra 1 leaves room for Value = Lp when the largest Lp equals
@@ -86,10 +96,16 @@ Partial Public Class Karty
             Rekord = New ADODB.Recordset
             Rekord.ActiveConnection = Polaczenie
 
+            Err.Clear()
             Rekord.Open(StrSQLKarty, Polaczenie, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
+            If Err.Number <> 0 Then
+                MsgBox(Err.Description, vbOKOnly + vbCritical, "Zalvanix")
+                Polaczenie.Close()
+                Exit Sub
+            End If
 
             ' The reader fields are set only when exactly one row matches. With zero or several
-            ' matches, TypBR and the rest keep whatever values they already had.
+            ' matches, the check stops here.
             If Rekord.RecordCount() = 1 Then
 
                 TypBR = Rekord.Fields("Typ").Value
@@ -97,6 +113,13 @@ Partial Public Class Karty
                 PortBR = Rekord.Fields("Port").Value
                 StatusBR = Rekord.Fields("Status").Value
                 RodzajBR = Rekord.Fields("Wjazd").Value
+
+            Else
+
+                MsgBox("Proszę wskazać pokój", vbOKOnly + vbCritical, "Zalvanix")
+                Rekord.Close()
+                Polaczenie.Close()
+                Exit Sub
 
             End If
 
@@ -116,7 +139,15 @@ Partial Public Class Karty
             RsZERO = New ADODB.Recordset
             RsZERO.ActiveConnection = Polaczenie
 
+            Err.Clear()
             RsZERO.Open(strSQLZERO, Polaczenie, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
+            If Err.Number <> 0 Then
+                MsgBox(Err.Description, vbOKOnly + vbCritical, "Zalvanix")
+                Polaczenie.Close()
+                Exit Sub
+            End If
+
+            Dim Wiersz As Integer = 0
 
             While RsZERO.EOF = False
 
@@ -156,6 +187,10 @@ Partial Public Class Karty
 
                 End If
 
+                ' From here on Autonumer holds the card's 1-based grid position rather than its Lp.
+                Wiersz = Wiersz + 1
+                Autonumer = Wiersz
+
                 Tabela_Karty.RowsDefaultCellStyle.SelectionBackColor = Color.White
                 Tabela_Karty.MultiSelect = True
 
@@ -175,8 +210,8 @@ Partial Public Class Karty
                             ' eighth character, and gate 7 reads the first.
                             If Mid(Przeksztalcenie_Hex_na_Bity(Od11A), 8, 1) = "1" Then
 
-                                ' Row index Autonumer − 1 matches the grid only while Lp equals
-                                ' the row's 1-based position. Selecting and then deselecting
+                                ' Autonumer now holds the row's 1-based grid position, so
+                                ' Autonumer − 1 is its index. Selecting and then deselecting
                                 ' leaves the row unselected, showing the yellow back colour.
                                 Tabela_Karty.Rows(Autonumer - 1).Selected = True
                                 Tabela_Karty.Rows(Autonumer - 1).DefaultCellStyle.BackColor = Color.Yellow
