@@ -152,7 +152,7 @@ Partial Public Class Karty
     ''' </summary>
     Private Sub Usuniecie_jednej_karty_ze_sterownika()
         ' On Error Resume Next
-        If Autonumer >= 0 And Autonumer <= 30000 Then Else MsgBox("Nieprawidłowy Autonumer", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
+        If Autonumer >= 1 And Autonumer <= 30000 Then Else MsgBox("Nieprawidłowy Autonumer", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
         If Ktora >= 0 And Ktora <= 200 Then Else MsgBox("Nie podano numeru linii", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
         ' Seven characters is the length of the shortest dotted IPv4 address, such as 1.1.1.1.
         If Len(AdresBR) < 7 Then MsgBox("Nie podano adresu IP", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
