@@ -218,11 +218,16 @@ Partial Public Class Konfiguracja
         ' The controller memory is cleared first, then every row in the database, and only then is
         ' the timer started.
         Kasowanie_Kart_LAN()
+        If Blad_Odczytu_Danych = "tak" Then
+            MsgBox("błąd odczytu danych", MsgBoxStyle.Critical, "Zalvanix")
+            Exit Sub
+        End If
         Dim Pole As String
         Dim Sql_tekst As String
         Dim BazaS = New ADODB.Connection
-        BazaS.Open(string_bazy)
         Dim Liczba_osob As New ADODB.Recordset
+        On Error GoTo Blad_bazy
+        BazaS.Open(string_bazy)
         Sql_tekst = "SELECT * FROM hotel ORDER BY Lp"
         Liczba_osob.ActiveConnection = BazaS
         ' A static cursor with optimistic locking lets Update write each row as the loop moves
@@ -243,9 +248,14 @@ Partial Public Class Konfiguracja
         Liczba_osob.Close()
         BazaS.Close()
         Timer_kasowanie_kart.Enabled = True
+        Exit Sub
+Blad_bazy:
+        If (Liczba_osob.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then Liczba_osob.Close()
+        If (BazaS.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then BazaS.Close()
+        MsgBox(Err.Description, MsgBoxStyle.Critical, "Zalvanix")
     End Sub
     Private Sub Kasowanie_zdarzen()
-        On Error Resume Next
+        On Error GoTo 0
         Kasowanie_Zdarzen_LAN()
     End Sub
     Private Sub DS2400_kasowanie_zdarzen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DS2400_kasowanie_zdarzen.Click
@@ -256,6 +266,10 @@ Partial Public Class Konfiguracja
         ' cleared.
         If Odpowiedz = 1 Then
             Kasowanie_zdarzen()
+            If Err.Number <> 0 Or Blad_Odczytu_Danych = "tak" Then
+                MsgBox("błąd odczytu danych", MsgBoxStyle.Critical, "Zalvanix")
+                Exit Sub
+            End If
         Else
             Exit Sub
         End If
