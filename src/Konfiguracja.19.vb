@@ -55,6 +55,13 @@ ProwadzacyWile:
         Od16A = ""
         Od17A = ""
         Od18A = ""
+        Od19A = ""
+        Od20A = ""
+        Od21A = ""
+        Od22A = ""
+        Od23A = ""
+        Od24A = ""
+        Od25A = ""
         Przyszlo_LAN = ""
         Dim t1 As Threading.Thread
         Dim RemoteHostUni As System.Net.IPEndPoint
@@ -92,13 +99,13 @@ ProwadzacyWile:
         ' Chr and Encoding.Default both follow the system ANSI code page, so on a single-byte code
         ' page each value 0–255 is sent as that same byte.
         SendBuffer = System.Text.Encoding.Default.GetBytes(Polecenie)
-        Client.Send(SendBuffer, SendBuffer.Length, RemoteHostUni)
 ZnowWait:
         Przyszlo_LAN = ""
+        Client.Send(SendBuffer, SendBuffer.Length, RemoteHostUni)
         CzasStart = DateAndTime.Timer
 CzekajWork:
         ' Each attempt waits at most two seconds, measured by Timer.
-        If DateAndTime.Timer >= CzasStart + 2 Then GoTo CzasZnowWysyalc
+        If (DateAndTime.Timer - CzasStart + 86401) Mod 86400 >= 3 Then GoTo CzasZnowWysyalc
         ' Keeps the form responsive while the loop polls Przyszlo_LAN.
         Application.DoEvents()
         ' A reply is accepted only once at least 25 characters have arrived and the first is 0xEB,
