@@ -66,7 +66,7 @@ Partial Public Class Konfiguracja
 
         RS_hotelgate.Open(SQL, Połączenie_hotelgate, OpcjeOdczytu, OpcjeBlokady)
 
-        Do While Not RS_hotelgate.EOF
+        Do While RS_hotelgate.State = ADODB.ObjectStateEnum.adStateOpen AndAlso Not RS_hotelgate.EOF
 
             Kontrolery.Rows.Add(RS_hotelgate.Fields("Num").Value, RS_hotelgate.Fields("Nazwa").Value)
 
