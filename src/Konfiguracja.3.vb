@@ -23,7 +23,7 @@ Partial Public Class Konfiguracja
         Ktora = "999"
         Tasma.Value = 0
         ' A disabled grid raises no Click, so a second load cannot start while this one runs. It
-        ' is re-enabled after the one-second pause at the end.
+        ' is re-enabled after the one-second pause at the end, or when the address is missing.
         Kontrolery.Enabled = False
 
         ' wyczyszczenie pol
@@ -105,7 +105,7 @@ Partial Public Class Konfiguracja
 
         Me.Refresh()
 
-        ' The Linia value is used both for the range check and as the Num prefix in the query.
+        ' The Linia value is used both for the range check and as the Num in the query.
         Ktora = Kontrolery.CurrentRow.Cells("Linia").Value
         ' Ktora was preset to "999". If reading the current row fails it keeps that value, which
         ' lies outside 0 to 200, so nothing is loaded or tested.
@@ -115,10 +115,9 @@ Partial Public Class Konfiguracja
             Dim SQL_Hotel As String
             DB_Hotel.Open(string_bazy)
 
-            ' LIKE with a trailing % is a prefix match. For Ktora 1 it also matches Num values
-            ' beginning with 1, such as 12 or 150, and the fields are read from the first row
-            ' returned.
-            SQL_Hotel = "SELECT * FROM hotelgate WHERE [Num] LIKE '" & Ktora & "%' "
+            ' LIKE without a wildcard matches the whole Num value only, so for Ktora 1 it does not
+            ' match Num values such as 12 or 150. The fields are read from the first row returned.
+            SQL_Hotel = "SELECT * FROM hotelgate WHERE [Num] LIKE '" & Ktora & "' "
 
             RS_Hotel = New ADODB.Recordset
             RS_Hotel.ActiveConnection = DB_Hotel
@@ -181,6 +180,8 @@ Partial Public Class Konfiguracja
                 Test_linii_LAN_NOWY()
             Else
                 MsgBox("Proszę wpisać adres IP", vbCritical, "Zalvanix")
+                DB_Hotel.Close()
+                Kontrolery.Enabled = True
                 Exit Sub
             End If
 
@@ -192,10 +193,10 @@ Partial Public Class Konfiguracja
                 ' are joined with a colon for Godzina.
                 Kontrolery.CurrentRow.Cells("Data").Value = "20" & Od6A & "-" & Od7A & "-" & Od8A
                 Kontrolery.CurrentRow.Cells("Godzina").Value = Od9A & ":" & Od10A
-                ' The record is reopened with the same prefix query to clear Status and store Od2A
+                ' The record is reopened with the same query to clear Status and store Od2A
                 ' in Typ. Typ receives Od2A as returned, including values that no branch below
                 ' recognises.
-                SQL_Hotel = "SELECT * FROM hotelgate WHERE [Num] LIKE '" & Ktora & "%' "
+                SQL_Hotel = "SELECT * FROM hotelgate WHERE [Num] LIKE '" & Ktora & "' "
                 RS_Hotel = New ADODB.Recordset
                 RS_Hotel.ActiveConnection = DB_Hotel
                 RS_Hotel.Open(SQL_Hotel, DB_Hotel, 3, 3)
@@ -640,7 +641,9 @@ Partial Public Class Konfiguracja
                 DS2400HLn55.Text = Nazwa55
                 DS2400HLn66.Text = Nazwa66
                 DS2400HLn77.Text = Nazwa77
-                DS2400HLn0_rodzaj.Text = Rodzaj_0
+                If Od8A <> "55" Then
+                    DS2400HLn0_rodzaj.Text = Rodzaj_0
+                End If
                 DS2400HLn1_rodzaj.Text = Rodzaj_1
                 DS2400HLn2_rodzaj.Text = Rodzaj_2
                 DS2400HLn3_rodzaj.Text = Rodzaj_3
