@@ -30,7 +30,7 @@ Partial Public Class Konfiguracja
         Polecenie = "dodaj linie"
     End Sub
     Private Sub Klawisz_usun_linie_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Klawisz_usun_linie.Click
-        On Error Resume Next
+        On Error GoTo Blad_usuwania
         Frame2400.Visible = False
         Dim Opcja As Integer = MsgBox("Czy chcesz usunąc ostatnią linię", MsgBoxStyle.OkCancel, "Zalvanix")
         If Opcja = 1 Then
@@ -50,6 +50,9 @@ Partial Public Class Konfiguracja
             Linie = Nothing
             Wpisz_nazwy_kontrolerow()
         End If
+        Exit Sub
+Blad_usuwania:
+        MsgBox("Nie udało się usunąć linii: " & Err.Description, 16, "Zalvanix")
     End Sub
     Private Sub Klawisz_Ustaw_czas_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Klawisz_Ustaw_czas.Click
         On Error Resume Next
