@@ -15,9 +15,9 @@ Partial Public Class Konfiguracja
     ''' otherwise it updates the row selected by Ktora according to TypBR.
     ''' </summary>
     Private Sub Klawisz_Zapisz_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_Zapisz.Click
-        ' Any failing statement is skipped and execution goes on with the next one. A failed Open
-        ' or Update still ends with the list refreshed, Polecenie set to "nic" and the frames
-        ' hidden.
+        ' Any failing statement in the port conversion below is skipped. After it, a failed Open,
+        ' field write or Update shows a message and ends the save before Polecenie is reset and
+        ' the frames are hidden.
         On Error Resume Next
         Dim P1 As String = ""
         Dim P2 As String = ""
@@ -35,6 +35,7 @@ Partial Public Class Konfiguracja
         ' P1 is the high byte and P2 the low byte. Only the first four hex digits are read.
         P1 = Mid(H1, 1, 2)
         P2 = Mid(H1, 3, 2)
+        On Error GoTo Blad_zapisu
         Informacja.Visible = False
 
         ' "dodaj linie" means a new row is appended. Any other value updates an existing row.
@@ -88,10 +89,10 @@ Partial Public Class Konfiguracja
             ' controls.
             If TypBR = "C0" Or TypBR = "CD" Then
 
-                ' LIKE matches every Num that starts with Ktora, so Ktora "1" also matches 10, 11
-                ' and so on. The assignments below change only the first row returned. If no row
-                ' matches, the field writes fail and On Error Resume Next skips them.
-                Dim sZapytanie22 As String = "SELECT * FROM hotelgate WHERE [Num] LIKE '" & Ktora & "%' "
+                ' LIKE without a wildcard matches only the Num equal to Ktora. The assignments
+                ' below change only the first row returned. If no row matches, the field writes
+                ' fail and the save stops with a message.
+                Dim sZapytanie22 As String = "SELECT * FROM hotelgate WHERE [Num] LIKE '" & Ktora & "' "
                 Dim oConnection22 As New ADODB.Connection
                 oConnection22.Open(string_bazy)
                 Dim oRecordset22 As New ADODB.Recordset
@@ -180,7 +181,7 @@ Partial Public Class Konfiguracja
                     MsgBox("proszę zaznaczyć rodzaj przejścia L7", MsgBoxStyle.Critical, "Zalvanix")
                     Exit Sub
                 Else
-                    Dim sZapytanie22 As String = "SELECT * FROM hotelgate WHERE [Num] LIKE '" & Ktora & "%' "
+                    Dim sZapytanie22 As String = "SELECT * FROM hotelgate WHERE [Num] LIKE '" & Ktora & "' "
                     Dim oConnection22 As New ADODB.Connection
                     oConnection22.Open(string_bazy)
                     Dim oRecordset22 As New ADODB.Recordset
@@ -479,7 +480,7 @@ Partial Public Class Konfiguracja
                 End If
 
             ElseIf TypBR = "E2" Then
-                Dim sZapytanie22 As String = "SELECT * FROM hotelgate WHERE [Num] LIKE '" & Ktora & "%' "
+                Dim sZapytanie22 As String = "SELECT * FROM hotelgate WHERE [Num] LIKE '" & Ktora & "' "
                 Dim oConnection22 As New ADODB.Connection
                 oConnection22.Open(string_bazy)
                 Dim oRecordset22 As New ADODB.Recordset
@@ -546,7 +547,7 @@ Partial Public Class Konfiguracja
                 Frame2400S.Visible = False
 
             ElseIf TypBR = "E3" Then
-                Dim sZapytanie22 As String = "SELECT * FROM hotelgate WHERE [Num] LIKE '" & Ktora & "%' "
+                Dim sZapytanie22 As String = "SELECT * FROM hotelgate WHERE [Num] LIKE '" & Ktora & "' "
                 Dim oConnection22 As New ADODB.Connection
                 oConnection22.Open(string_bazy)
                 Dim oRecordset22 As New ADODB.Recordset
@@ -616,7 +617,7 @@ Partial Public Class Konfiguracja
 
                 ' For any other TypBR only the name is saved. Address and line settings stay as
                 ' they are.
-                Dim sZapytanie22 As String = "SELECT * FROM hotelgate WHERE [Num] LIKE '" & Ktora & "%' "
+                Dim sZapytanie22 As String = "SELECT * FROM hotelgate WHERE [Num] LIKE '" & Ktora & "' "
                 Dim oConnection22 As New ADODB.Connection
                 oConnection22.Open(string_bazy)
                 Dim oRecordset22 As New ADODB.Recordset
@@ -640,6 +641,9 @@ Partial Public Class Konfiguracja
         Frame2430.Visible = False
         Kontrolery.RowsDefaultCellStyle.SelectionBackColor = Color.White
         Refresh()
+        Exit Sub
+Blad_zapisu:
+        MsgBox(Err.Description, MsgBoxStyle.Critical, "Zalvanix")
     End Sub
 
 
