@@ -143,7 +143,7 @@ Ominpowtorz:
         ' Timer is rounded into an Integer here, so the wait lasts between about 1.5 and 2.5
         ' seconds.
         CzasStart = DateAndTime.Timer
-        Do While CzasStart + 2 > DateAndTime.Timer
+        Do While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
             Application.DoEvents()
             ' Each reply value is read from two characters holding one hex digit each, so 18
             ' values need 36 characters after offset m. The offset moves one character per pass
