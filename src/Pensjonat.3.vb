@@ -86,6 +86,8 @@ Partial Public Class Pensjonat
         Od16A = ""
         Od17A = ""
         Od18A = ""
+        Od24A = ""
+        Od25A = ""
 
 
         Przyszlo_LAN = ""
@@ -220,6 +222,7 @@ Partial Public Class Pensjonat
         ' load them.
         Adr = New IPEndPoint(IPAddress.Parse(AdresBR), CInt(PortBR))
 
+        Przyszlo_LAN = ""
         ' Started before Send so the receive thread is already running when the unit answers.
         T = New Threading.Thread(AddressOf Receivedata)
         T.IsBackground = True
@@ -228,7 +231,6 @@ Partial Public Class Pensjonat
         Bys = System.Text.Encoding.Default.GetBytes(Polecenie_LAN)
         Client.Send(Bys, Bys.Length, Adr)
 
-        Przyszlo_LAN = ""
         CzasStart = CInt(DateAndTime.Timer)
         ' CInt rounds the timer to the nearest second, so the wait is between about 1.5 and 2.5 s.
         ' For example, Timer 100.6 gives a start of 101, so the loop runs until 103, which is 2.4
