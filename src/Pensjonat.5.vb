@@ -172,7 +172,7 @@ Partial Public Class Pensjonat
         ' Timer counts seconds since midnight, so the loop waits about two seconds. DoEvents keeps
         ' the form responsive while it waits.
         CzasStart = CInt(DateAndTime.Timer)
-        While CzasStart + 2 > DateAndTime.Timer
+        While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
             Application.DoEvents()
             ' A reply is taken only once at least 25 characters are present and the first one is
             ' EB, the same lead byte as the command.
