@@ -223,7 +223,7 @@ Partial Public Class Pensjonat
         recosetowy1.ActiveConnection = AdoConnect1
         ' Cursor type 3 is a static cursor, so RecordCount gives the real row count below.
         recosetowy1.Open(STR_SQL1, AdoConnect1, 3, 3)
-        If recosetowy1.RecordCount > 0 Then
+        If recosetowy1.State = ADODB.ObjectStateEnum.adStateOpen AndAlso recosetowy1.RecordCount > 0 Then
             While Not recosetowy1.EOF
 
                 Dim zmienna1 As String
@@ -274,7 +274,7 @@ Partial Public Class Pensjonat
         Dim ktory_wiersz As Integer
         ktory_wiersz = 0
 
-        While Not recosetowy.EOF
+        While recosetowy.State = ADODB.ObjectStateEnum.adStateOpen AndAlso Not recosetowy.EOF
 
             ' Values fill columns by position: date, Dz_tyg, then L00G0 to L00G7.
             Tabela_rezerwacje.Rows.Add(recosetowy.Fields("Data").Value, recosetowy.Fields("Dz_tyg").Value, recosetowy.Fields("L00G0").Value, recosetowy.Fields("L00G1").Value, recosetowy.Fields("L00G2").Value, recosetowy.Fields("L00G3").Value, recosetowy.Fields("L00G4").Value, recosetowy.Fields("L00G5").Value, recosetowy.Fields("L00G6").Value, recosetowy.Fields("L00G7").Value)
