@@ -145,7 +145,7 @@ Public Class PinKod
             ' NumKarty must be exactly 8 characters for card login. Mid(szyfr, 2) strips the "A"
             ' again.
             If Len(szyfr) = "9" Then
-                If Logowanie_karta.Checked = True Then
+                If Logowanie_karta.Checked = True And StatusPinBrakDostepu.Checked = False Then
                     rs.Fields("PinKarta").Value = Mid(szyfr, 2)
                 Else
                     rs.Fields("PinKarta").Value = ""
