@@ -152,7 +152,7 @@ Partial Public Class Recepcja
             'czas start
             CzasStart = Microsoft.VisualBasic.DateAndTime.Timer
 
-            Do Until CzasStart + 2 <= Microsoft.VisualBasic.DateAndTime.Timer
+            Do Until (Microsoft.VisualBasic.DateAndTime.Timer - CzasStart + 86401) Mod 86400 >= 3
                 ' This keeps the form responsive during the roughly 2 s wait for a reply.
                 Application.DoEvents()
 
@@ -252,9 +252,10 @@ Partial Public Class Recepcja
 
 
         ' A 55 in byte 7 means the function is on. Bytes 8–10 are printed as hex text after "20",
-        ' so byte 0x15 shows as "15". With no reply at all Od7A is empty, so a timeout also shows
-        ' the "switched off" message.
-        If (Od7A) = "55" Then
+        ' so byte 0x15 shows as "15". A failed read, with no valid reply, is reported on its own.
+        If Blad_Odczytu_Danych = "tak" Then
+            MsgBox("błąd odczytu danych", MsgBoxStyle.Critical, "Zalvanix")
+        ElseIf (Od7A) = "55" Then
             MsgBox("pokój wolny do:  20" & Od8A & "-" & Od9A & "-" & Od10A, MsgBoxStyle.Information, "Zalvanix")
         Else
             MsgBox("funkcja  >>> pokój wolny <<< jest wyłączona", MsgBoxStyle.Information, "Zalvanix")
