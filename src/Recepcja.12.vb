@@ -142,7 +142,7 @@ Partial Public Class Recepcja
             CzasStart = DateAndTime.Timer
             ' Each attempt waits at most 2 seconds for a reply while DoEvents keeps the form
             ' responsive.
-            While CzasStart + 2 > DateAndTime.Timer
+            While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
                 Application.DoEvents()
                 ' A reply counts only once at least 25 characters have arrived and the first byte
                 ' is EB.
