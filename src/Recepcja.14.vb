@@ -18,8 +18,8 @@ Partial Public Class Recepcja
     ''' whether the PIN is stored.
     ''' </summary>
     Private Sub Klawisz_sprawdz_PIN_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_sprawdz_PIN.Click
-        ' Any run-time error below is skipped and the next statement runs, so the retries and the
-        ' final message still happen.
+        ' Run-time errors up to closing the old client are skipped; any later one ends the check
+        ' with a communication error message.
         On Error Resume Next
 
         ' The entrance index must be between 0 and 199.
@@ -45,6 +45,7 @@ Partial Public Class Recepcja
         ' The client is rebound on every press to a local port with the same number as the
         ' controller's port.
         Client.Close()                                                          'zamknięcie portu
+        On Error GoTo Blad_komunikacji
         Client = New UdpClient(CInt(ogolne_PortBR))                                   'portu czytania
 
         Blad_Odczytu_Danych = "nie"
@@ -213,7 +214,7 @@ Partial Public Class Recepcja
             ' Timer counts seconds since midnight, and storing it in an Integer rounds it. So the
             ' wait lasts between 1.5 and 2.5 seconds.
             CzasStart = DateAndTime.Timer
-            Do While CzasStart + 2 > DateAndTime.Timer                              'czeka 2 sekundy na odpowiedz
+            Do While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3      'czeka 2 sekundy na odpowiedz
 
                 Application.DoEvents()                                              'umozliwia wyswietlanie wartosci
 
@@ -311,7 +312,9 @@ Partial Public Class Recepcja
         ' The result check below compares reply bytes 10 and 11 with the room number text.
         Me.Refresh()
 
-805:    If (Od10A & Od11A) = R_numer.Text Then
+805:    If (Od24A & Od25A) <> (Dec_Hex(CRC_H) & Dec_Hex(CRC_L)) Then
+            MsgBox("brak poprawnej odpowiedzi", MsgBoxStyle.Critical, "Zalvanix")
+        ElseIf (Od10A & Od11A) = R_numer.Text Then
             MsgBox("PIN otwiera przejście", MsgBoxStyle.Information, "Zalvanix")
         Else
             MsgBox("PIN nie jest wpisany", MsgBoxStyle.Critical, "Zalvanix")
@@ -320,6 +323,13 @@ Partial Public Class Recepcja
 
         ' Only these copies are reset. ogolne_Ktora and ogolne_KtoryGS keep their values for the
         ' next check.
+        Ktora = "999"
+        KtoryGS = "99"
+        Exit Sub
+
+Blad_komunikacji:
+        Tasma.Value = 0
+        MsgBox("błąd komunikacji", MsgBoxStyle.Critical, "Zalvanix")
         Ktora = "999"
         KtoryGS = "99"
 
