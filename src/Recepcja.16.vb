@@ -41,7 +41,7 @@ Partial Public Class Recepcja
             Dim G_S As String
             Dim j As Integer = 0
 
-            For j = 0 To Tabela_Pokoje.RowCount
+            For j = 0 To Tabela_Pokoje.RowCount - 1
 
                 Linijka = Tabela_Pokoje.Rows(j).Cells("Linia").Value
                 Numer_customer = Tabela_Pokoje.Rows(j).Cells("GS").Value
