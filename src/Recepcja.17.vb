@@ -18,12 +18,18 @@ Partial Public Class Recepcja
 
 
         ' Types starting with E are read by the X variant. The checks below must come after this
-        ' call, because they use the Od fields.
+        ' call, because they use the Od fields. A read that fails, or never starts, ends here.
+        Blad_Odczytu_Danych = "tak"
         If Mid(TypBR, 1, 1) = "E" Then
             Co_na_adresie_LAN_X()
         Else
             Co_na_adresie_LAN()
 
+        End If
+        If Blad_Odczytu_Danych = "tak" Then
+            Tasma.Value = 0
+            MsgBox("błąd odczytu danych", MsgBoxStyle.Critical, "Zalvanix")
+            Exit Sub
         End If
 
         Tasma.Value = 0
@@ -223,7 +229,7 @@ Partial Public Class Recepcja
 
         On Error Resume Next
         ' Weryfikacja Autonumer - pozycja w pliku Karty.dat
-        If Autonumer >= 0 And Autonumer <= 30000 Then
+        If Autonumer >= 1 And Autonumer <= 30000 Then
         Else
             MsgBox("Nieprawidłowy Autonumer", MsgBoxStyle.Critical, "Zalvanix")
             Exit Sub
@@ -259,14 +265,13 @@ Partial Public Class Recepcja
             Wpisz_na_adresie_LAN()
         End If
 
-        ' The bar is reset only after the write returns. On Error Resume Next lets this run even
-        ' if the write failed.
+        ' The bar is reset only after the write returns.
         Tasma.Value = 0
 
-        ' Success means the fields after the write equal Karta followed by Uprawnienia. If either
-        ' value above changes, this string must change with it, or every erase will be reported as
-        ' failed.
-        If Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A = "FFFFFFFF7F0024FF" Then
+        ' Success means the write got a valid reply and the fields after it equal Karta followed by
+        ' Uprawnienia. If either value above changes, this string must change with it, or every
+        ' erase will be reported as failed.
+        If Blad_Odczytu_Danych = "nie" And Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A = "FFFFFFFF7F0024FF" Then
             MsgBox("Polecenie zostało wykonane", MsgBoxStyle.Information, "Zalvanix")
         Else
             MsgBox("Polecenie nie zostało wykonane", MsgBoxStyle.Critical, "Zalvanix")
