@@ -18,9 +18,11 @@ Partial Public Class Recepcja
         Dim cn As ADODB.Connection
         Dim rs As ADODB.Recordset
         Dim SQLtext As String
+        Dim BladUsuwania As Boolean = False
         Do
             Tasma.Value = "0"
             SQLtext = "SELECT * FROM hotelgate WHERE [Num] LIKE '" & k & "'"
+            Err.Clear()
             cn = New ADODB.Connection
             cn.Open(string_bazy)
             rs = New ADODB.Recordset
@@ -28,7 +30,7 @@ Partial Public Class Recepcja
             rs.Open(SQLtext, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
             ' Both zero and duplicate rows for a Num end the loop through the value 999.
-            If rs.RecordCount = 1 Then
+            If Err.Number = 0 AndAlso rs.RecordCount = 1 Then
                 Ktora = k
                 TypBR = rs.Fields("Typ").Value
                 RodzajBR = rs.Fields("Rodzaj").Value
@@ -36,6 +38,7 @@ Partial Public Class Recepcja
                 PortBR = rs.Fields("Port").Value
                 StatusBR = rs.Fields("Status").Value
             Else
+                If Err.Number <> 0 Then BladUsuwania = True
                 Ktora = "999"
             End If
             rs.Close()
@@ -46,6 +49,8 @@ Partial Public Class Recepcja
             ' is still closed at Etykieta01.
             If Ktora = "999" Then GoTo Etykieta01
 
+            ' Only errors of the card record from here on count as a failed withdrawal.
+            Err.Clear()
             SQLtext = "SELECT * FROM hotel WHERE [Lp] LIKE '" & Autonumer & "' ORDER BY Lp"
             rs = New ADODB.Recordset
             rs.ActiveConnection = cn
@@ -57,12 +62,14 @@ Partial Public Class Recepcja
             rs.Fields("L" & Ktora).Value = "7F002400"
             rs.Fields("Wazna").Value = ""
             rs.Update()
+            If Err.Number <> 0 Then BladUsuwania = True
             rs.Close()
 Etykieta01:
             cn.Close()
 
             If Ktora <> "999" Then
                 Call Wpisanie_jednej_karty_do_jednego_sterownika()
+                If Blad_Odczytu_Danych = "tak" Then BladUsuwania = True
                 Tasma.Value = "0"
             Else
                 Exit Do
@@ -70,7 +77,11 @@ Etykieta01:
             k = k + 1
         Loop
 
-        MsgBox("Karta została usunięta ze wszystkich urządzeń", MsgBoxStyle.Information, "Zalvanix")
+        If BladUsuwania Then
+            MsgBox("Nie udało się usunąć karty ze wszystkich urządzeń", MsgBoxStyle.Critical, "Zalvanix")
+        Else
+            MsgBox("Karta została usunięta ze wszystkich urządzeń", MsgBoxStyle.Information, "Zalvanix")
+        End If
         Tasma.Value = "0"
 
     End Sub
@@ -229,13 +240,14 @@ Etykieta02:
         txtRekord.Refresh()
 
         SQLtext = "SELECT * FROM hotelgate WHERE [Num] LIKE '" & Ktora & "' "
+        Err.Clear()
         cn = New ADODB.Connection
         cn.Open(string_bazy)
         rs = New ADODB.Recordset
         rs.ActiveConnection = cn
         rs.Open(SQLtext, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
-        If rs.RecordCount = 1 Then
+        If Err.Number = 0 AndAlso rs.RecordCount = 1 Then
             AdresBR = rs.Fields("Adres").Value
             PortBR = rs.Fields("Port").Value
             TypBR = rs.Fields("Typ").Value
