@@ -9,7 +9,7 @@ Partial Public Class Recepcja
 
 
     Private Sub Czytanie_linii_LAN()
-        On Error Resume Next
+        On Error GoTo 2099
         Tasma.Value = 0
         Tasma.Maximum = 11
         Dim WszystkieBajty As Byte()
@@ -204,6 +204,12 @@ Partial Public Class Recepcja
         GoTo 2001
 2050:
         Tasma.Value = "0"
+        Exit Sub
+2099:
+        Blad_Odczytu_Danych = "tak"
+        FileClose(1)
+        If Br IsNot Nothing Then Br.Abort()
+        Tasma.Value = 0
     End Sub
 
 End Class
