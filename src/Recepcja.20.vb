@@ -27,7 +27,7 @@ Partial Public Class Recepcja
         ' the read and are not renewed per block. The eleventh failure ends the whole read.
         RETRY = 10         'ILE RAZY PRÓBOWAĆ  ODCZYTAĆ
         '-------------------------------------------
-        Tasma.Maximum = 4
+        Tasma.Maximum = 10
         Tasma.Value = CStr("0")
         Adres_HHI = CStr("0")
         Adres_HI = CStr("0")
@@ -88,16 +88,16 @@ CzytajOd1:
         ' code page.
         dane = Chr(Hex_Dec(NaglowekA)) & Chr(Hex_Dec(NaglowekB)) & Chr(Hex_Dec(Rozkaz)) & Chr(Hex_Dec(Centrala)) & Chr(Hex_Dec(AdrHHI)) & Chr(Hex_Dec(hHh)) & Chr(Hex_Dec(hHl)) & Chr(Hex_Dec(dd12)) & Chr(Hex_Dec(dd13)) & Chr(Hex_Dec(Dane1)) & Chr(Hex_Dec(Dane2)) & Chr(Hex_Dec(Dane3)) & Chr(Hex_Dec(Dane4)) & Chr(Hex_Dec(Dane5)) & Chr(Hex_Dec(Dane6)) & Chr(Hex_Dec(Dane7)) & Chr(Hex_Dec(Dane8)) & Chr(Hex_Dec(Dane9)) & Chr(Hex_Dec(Dane10)) & Chr(Hex_Dec(Dane11)) & Chr(Hex_Dec(Dane12)) & Chr(Hex_Dec(Dane13)) & Chr(Hex_Dec(Dane14)) & Chr(Hex_Dec(CrcH)) & Chr(Hex_Dec(CrcL))
         Dim EndPoint As New System.Net.IPEndPoint(System.Net.IPAddress.Parse(AdresBR), PortBR)
+        Przyszlo_LAN = ""
         T1 = New System.Threading.Thread(AddressOf Receivedata)
         T1.IsBackground = True
         T1.Start()
         sendbytes = System.Text.Encoding.Default.GetBytes(dane)
         Client.Send(sendbytes, sendbytes.Length, EndPoint)
-        Przyszlo_LAN = ""
         ' Timer is seconds since midnight, and storing it in an Integer rounds it, so the wait
         ' lasts about 1.5 to 2.5 seconds.
         CzasStart = Microsoft.VisualBasic.Timer
-        While CzasStart + 2 > Microsoft.VisualBasic.Timer
+        While (Microsoft.VisualBasic.Timer - CzasStart + 86401) Mod 86400 < 3
             ' Keeps the form responding while Przyszlo_LAN is polled.
             System.Windows.Forms.Application.DoEvents()
             If Len(Przyszlo_LAN) > 24 Then
@@ -192,12 +192,14 @@ CzytajOd1:
         txtRekord.Text = Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & Od24A & Od25A
         txtRekord.Refresh()
         '---------TXT------------------------------------------
+        Err.Clear()
         FileOpen(1, FolderPlikow & "\Rptxt\" & DataDzisiejsza & ".txt", OpenMode.Append)
         PrintLine(1, Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & Od24A & Od25A)
         FileClose(1)
         FileOpen(2, FolderPlikow & "\tmp.txt", OpenMode.Append)
         PrintLine(2, Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & Od24A & Od25A)
         FileClose(2)
+        If Err.Number <> 0 Then Blad_Odczytu_Danych = "tak" : Exit Sub
         '---------TXT------------------------------------------
         If Mid(TypBR, 1, 1) = "E" Then      'esprit
             ' Each record takes 16 addresses of the address HHI:HI:LO. Since 16 divides 256, LO
