@@ -112,15 +112,15 @@ Partial Public Class Recepcja
         ' Timer is a Double in seconds and CzasStart is an Integer, so the start is rounded. From
         ' 100.4 the loop ends at 101.0 after 0.6 s; from 100.6 it ends at 102.0 after 1.4 s.
         CzasStart = DateAndTime.Timer
-        Do Until CzasStart + 1 <= DateAndTime.Timer
+        Do Until (DateAndTime.Timer - CzasStart + 86401) Mod 86400 >= 2
             Application.DoEvents()
             ' Needs 36 characters from iDana + 1 on, enough for the 18 two-byte values.
             If Len(Przyszlo_LAN) > 35 + iDana Then
                 ' Hex does not pad to two digits, so the three-part text "EBC" matches only the
                 ' bytes 0E 0B 0C.
                 If Hex(Asc(Mid(Przyszlo_LAN, iDana + 1, 1))) & Hex(Asc(Mid(Przyszlo_LAN, iDana + 2, 1))) & Hex(Asc(Mid(Przyszlo_LAN, iDana + 3, 1))) = "EBC" Then
-                    ' Each value joins two unpadded Hex strings: bytes 01 0A and bytes 00 1A both
-                    ' give "1A" before Hex_Dec.
+                    ' Each reply byte carries one hex digit (00 to 0F), so two unpadded Hex digits
+                    ' make one value: bytes 01 0A give "1A" before Hex_Dec.
                     Od1A = (Hex(Asc(Mid(Przyszlo_LAN, iDana + 1, 1))) & Hex(Asc(Mid(Przyszlo_LAN, iDana + 2, 1))))
                     Od2A = (Hex(Asc(Mid(Przyszlo_LAN, iDana + 3, 1))) & Hex(Asc(Mid(Przyszlo_LAN, iDana + 4, 1))))
                     Od3A = (Hex(Asc(Mid(Przyszlo_LAN, iDana + 5, 1))) & Hex(Asc(Mid(Przyszlo_LAN, iDana + 6, 1))))
