@@ -115,7 +115,7 @@ Partial Public Class Recepcja
             ' Timer is a Double in seconds, and storing it in an Integer rounds it. At 100.7 the
             ' wait ends at 103 (2.3 s); at 100.3 it ends at 102 (1.7 s).
             CzasStart = DateAndTime.Timer
-            Do While CzasStart + 2 > DateAndTime.Timer
+            Do While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
                 ' This keeps the form and Tasma repainting while the reply is polled.
                 Application.DoEvents()
                 ' A full reply is 36 characters from the current offset, so this check keeps every
