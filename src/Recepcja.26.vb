@@ -174,7 +174,7 @@ PonawiajNadawanieLAN:
         Client.Send(ODP, ODP.Length, sendEP)
         ' Timer is truncated to Integer here, so the wait lasts roughly 1.5 to 2.5 seconds.
         CzasStart = DateAndTime.Timer
-        Do While CzasStart + 2 > DateAndTime.Timer
+        Do While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
             Application.DoEvents()
             ' A full reply is at least 25 characters and must begin with the &HEB marker.
             If Len(Przyszlo_LAN) > 24 Then
