@@ -110,7 +110,7 @@ Partial Public Class Recepcja
             R_pokoj.Text = Tabela_rezerwacje.Columns(kolumna).HeaderText
             ' Finds the room in Tabela_Pokoje by the column header and takes its line and GS
             ' values from that row.
-            For i = 0 To Tabela_Pokoje.Rows.Count()
+            For i = 0 To Tabela_Pokoje.Rows.Count() - 1
                 If Tabela_Pokoje.Rows(i).Cells("Pokoj").Value = R_pokoj.Text Then
                     Tabela_Pokoje.Rows(i).Selected = True
                     Tabela_Pokoje.RowsDefaultCellStyle.SelectionBackColor = System.Drawing.Color.Yellow
@@ -152,7 +152,7 @@ Partial Public Class Recepcja
             R_data.Text = Tabela_rezerwacje.Rows(wiersz).Cells(0).Value
             R_pokoj.Text = Tabela_rezerwacje.Columns(kolumna).HeaderText
 
-            For i = 0 To Tabela_Pokoje.Rows.Count()
+            For i = 0 To Tabela_Pokoje.Rows.Count() - 1
                 If Tabela_Pokoje.Rows(i).Cells("Pokoj").Value = R_pokoj.Text Then
                     Tabela_Pokoje.Rows(i).Selected = True
                     Tabela_Pokoje.RowsDefaultCellStyle.SelectionBackColor = System.Drawing.Color.Yellow
