@@ -143,7 +143,7 @@ Partial Public Class Recepcja
         ' Timer counts seconds since midnight and CInt rounds it, so the wait is roughly 1.5 to
         ' 2.5 seconds.
         CzasStart = CInt(DateAndTime.Timer)
-        Do While CzasStart + 2 > DateAndTime.Timer
+        Do While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
             ' Keeps the form responsive while the reply is awaited.
             Application.DoEvents()
             ' Only a reply of at least 25 characters whose first byte is EB is parsed; anything
