@@ -15,7 +15,7 @@ Partial Public Class Recepcja
         On Error Resume Next
         Dim R_DATA_ As Date
 
-        If Len(ogolne_Ktora) > 0 And ogolne_Ktora < 200 Then
+        If Len(ogolne_Ktora) > 0 AndAlso ogolne_Ktora < 200 Then
             ' ok
         Else
             MsgBox("proszę wskazać przejście", MsgBoxStyle.Critical, "Zalvanix")
@@ -138,7 +138,7 @@ Partial Public Class Recepcja
             CzasStart = DateAndTime.Timer
             ' Waits about 2 seconds for the reply. DoEvents keeps the form responsive meanwhile. A
             ' reply shorter than 25 characters, or not starting with EB, keeps the wait going.
-            Do While CzasStart + 2 > DateAndTime.Timer
+            Do While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
                 Application.DoEvents()
                 If Len(Przyszlo_LAN) > 24 Then
                     If Hex(Asc(Mid(Przyszlo_LAN, 1, 1))) = "EB" Then
