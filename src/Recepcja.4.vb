@@ -43,7 +43,7 @@ Partial Public Class Recepcja
                 ' contributes exactly eight, Ln0 to Ln7, whether or not they are shown.
                 If RS.Fields("Typ").Value = "E1" And RS.Fields("Rodzaj").Value = "32" Then
                     Linie.Add(Dec_Hex(RS.Fields("Num").Value))
-                    Me.Tabela_rezerwacje.Columns.Add(RS.Fields("Ln0").Value, RS.Fields("Ln0").Value)
+                    Me.Tabela_rezerwacje.Columns.Add("" & RS.Fields("Ln0").Value, "" & RS.Fields("Ln0").Value)
                     Me.Tabela_rezerwacje.Columns.Item(RS.Fields("Ln0").Value).width = 60
                     Me.Tabela_rezerwacje.Columns.Item(RS.Fields("Ln0").Value).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
                     ' Concatenating onto "a" gives just "a" when Ln0 is empty or a database null.
@@ -51,49 +51,49 @@ Partial Public Class Recepcja
                     ' column is still added so that the positions of the later columns do not
                     ' shift.
                     If "a" & RS.Fields("Ln0").Value = "a" Or RS.Fields("Ln0_rodzaj").Value = "P" Or RS.Fields("Ln0_rodzaj").Value = "X" Then
-                        Me.Tabela_rezerwacje.Columns.Item(RS.Fields("Ln0").Value).Visible = False
+                        Me.Tabela_rezerwacje.Columns.Item(Me.Tabela_rezerwacje.Columns.Count - 1).Visible = False
                     End If
-                    Me.Tabela_rezerwacje.Columns.Add(RS.Fields("Ln1").Value, RS.Fields("Ln1").Value)
+                    Me.Tabela_rezerwacje.Columns.Add("" & RS.Fields("Ln1").Value, "" & RS.Fields("Ln1").Value)
                     Me.Tabela_rezerwacje.Columns.Item(RS.Fields("Ln1").Value).width = 60
                     Me.Tabela_rezerwacje.Columns.Item(RS.Fields("Ln1").Value).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
                     If "a" & RS.Fields("Ln1").Value = "a" Or RS.Fields("Ln1_rodzaj").Value = "P" Or RS.Fields("Ln1_rodzaj").Value = "X" Then
-                        Me.Tabela_rezerwacje.Columns.Item(RS.Fields("Ln1").Value).Visible = False
+                        Me.Tabela_rezerwacje.Columns.Item(Me.Tabela_rezerwacje.Columns.Count - 1).Visible = False
                     End If
-                    Me.Tabela_rezerwacje.Columns.Add(RS.Fields("Ln2").Value, RS.Fields("Ln2").Value)
+                    Me.Tabela_rezerwacje.Columns.Add("" & RS.Fields("Ln2").Value, "" & RS.Fields("Ln2").Value)
                     Me.Tabela_rezerwacje.Columns.Item(RS.Fields("Ln2").Value).width = 60
                     Me.Tabela_rezerwacje.Columns.Item(RS.Fields("Ln2").Value).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
                     If "a" & RS.Fields("Ln2").Value = "a" Or RS.Fields("Ln2_rodzaj").Value = "P" Or RS.Fields("Ln2_rodzaj").Value = "X" Then
-                        Me.Tabela_rezerwacje.Columns.Item(RS.Fields("Ln2").Value).Visible = False
+                        Me.Tabela_rezerwacje.Columns.Item(Me.Tabela_rezerwacje.Columns.Count - 1).Visible = False
                     End If
-                    Me.Tabela_rezerwacje.Columns.Add(RS.Fields("Ln3").Value, RS.Fields("Ln3").Value)
+                    Me.Tabela_rezerwacje.Columns.Add("" & RS.Fields("Ln3").Value, "" & RS.Fields("Ln3").Value)
                     Me.Tabela_rezerwacje.Columns.Item(RS.Fields("Ln3").Value).width = 60
                     Me.Tabela_rezerwacje.Columns.Item(RS.Fields("Ln3").Value).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
                     If "a" & RS.Fields("Ln3").Value = "a" Or RS.Fields("Ln3_rodzaj").Value = "P" Or RS.Fields("Ln3_rodzaj").Value = "X" Then
-                        Me.Tabela_rezerwacje.Columns.Item(RS.Fields("Ln3").Value).Visible = False
+                        Me.Tabela_rezerwacje.Columns.Item(Me.Tabela_rezerwacje.Columns.Count - 1).Visible = False
                     End If
-                    Me.Tabela_rezerwacje.Columns.Add(RS.Fields("Ln4").Value, RS.Fields("Ln4").Value)
+                    Me.Tabela_rezerwacje.Columns.Add("" & RS.Fields("Ln4").Value, "" & RS.Fields("Ln4").Value)
                     Me.Tabela_rezerwacje.Columns.Item(RS.Fields("Ln4").Value).width = 60
                     Me.Tabela_rezerwacje.Columns.Item(RS.Fields("Ln4").Value).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
                     If "a" & RS.Fields("Ln4").Value = "a" Or RS.Fields("Ln4_rodzaj").Value = "P" Or RS.Fields("Ln4_rodzaj").Value = "X" Then
-                        Me.Tabela_rezerwacje.Columns.Item(RS.Fields("Ln4").Value).Visible = False
+                        Me.Tabela_rezerwacje.Columns.Item(Me.Tabela_rezerwacje.Columns.Count - 1).Visible = False
                     End If
-                    Me.Tabela_rezerwacje.Columns.Add(RS.Fields("Ln5").Value, RS.Fields("Ln5").Value)
+                    Me.Tabela_rezerwacje.Columns.Add("" & RS.Fields("Ln5").Value, "" & RS.Fields("Ln5").Value)
                     Me.Tabela_rezerwacje.Columns.Item(RS.Fields("Ln5").Value).width = 60
                     Me.Tabela_rezerwacje.Columns.Item(RS.Fields("Ln5").Value).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
                     If "a" & RS.Fields("Ln5").Value = "a" Or RS.Fields("Ln5_rodzaj").Value = "P" Or RS.Fields("Ln5_rodzaj").Value = "X" Then
-                        Me.Tabela_rezerwacje.Columns.Item(RS.Fields("Ln5").Value).Visible = False
+                        Me.Tabela_rezerwacje.Columns.Item(Me.Tabela_rezerwacje.Columns.Count - 1).Visible = False
                     End If
-                    Me.Tabela_rezerwacje.Columns.Add(RS.Fields("Ln6").Value, RS.Fields("Ln6").Value)
+                    Me.Tabela_rezerwacje.Columns.Add("" & RS.Fields("Ln6").Value, "" & RS.Fields("Ln6").Value)
                     Me.Tabela_rezerwacje.Columns.Item(RS.Fields("Ln6").Value).width = 60
                     Me.Tabela_rezerwacje.Columns.Item(RS.Fields("Ln6").Value).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
                     If "a" & RS.Fields("Ln6").Value = "a" Or RS.Fields("Ln6_rodzaj").Value = "P" Or RS.Fields("Ln6_rodzaj").Value = "X" Then
-                        Me.Tabela_rezerwacje.Columns.Item(RS.Fields("Ln6").Value).Visible = False
+                        Me.Tabela_rezerwacje.Columns.Item(Me.Tabela_rezerwacje.Columns.Count - 1).Visible = False
                     End If
-                    Me.Tabela_rezerwacje.Columns.Add(RS.Fields("Ln7").Value, RS.Fields("Ln7").Value)
+                    Me.Tabela_rezerwacje.Columns.Add("" & RS.Fields("Ln7").Value, "" & RS.Fields("Ln7").Value)
                     Me.Tabela_rezerwacje.Columns.Item(RS.Fields("Ln7").Value).width = 60
                     Me.Tabela_rezerwacje.Columns.Item(RS.Fields("Ln7").Value).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
                     If "a" & RS.Fields("Ln7").Value = "a" Or RS.Fields("Ln7_rodzaj").Value = "P" Or RS.Fields("Ln7_rodzaj").Value = "X" Then
-                        Me.Tabela_rezerwacje.Columns.Item(RS.Fields("Ln7").Value).Visible = False
+                        Me.Tabela_rezerwacje.Columns.Item(Me.Tabela_rezerwacje.Columns.Count - 1).Visible = False
                     End If
                 End If
                 RS.MoveNext()
