@@ -29,7 +29,7 @@ Namespace Hotel
             Dim rs As New ADODB.Recordset
             rs.ActiveConnection = Połączenie
             rs.Open(Source:=Polecenie, ActiveConnection:=Połączenie, CursorType:=CursorTypeEnum.adOpenStatic, LockType:=LockTypeEnum.adLockOptimistic)
-            Do Until rs.EOF
+            Do Until rs.State <> ObjectStateEnum.adStateOpen OrElse rs.EOF
                 ' An E2 device adds no rooms; it only shows the deposit button, and nothing here
                 ' hides that button again.
                 If rs.Fields("Typ").Value <> "E2" Then
