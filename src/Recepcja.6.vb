@@ -19,6 +19,10 @@ Partial Public Class Recepcja
         My_Recordset = New ADODB.Recordset
         My_Recordset.ActiveConnection = My_Connection
         My_Recordset.Open(zapytanie, My_Connection, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
+        If Err.Number <> 0 Then
+            My_Connection.Close()
+            Exit Sub
+        End If
         Do While My_Recordset.EOF = False
             ' A line is shown if it is marked "X" or if it belongs to the room in R_pokoj.
             If (My_Recordset.Fields("Ln0_rodzaj").Value = "X") Or (My_Recordset.Fields("Ln0").Value = R_pokoj.Text) Then
@@ -156,6 +160,12 @@ Partial Public Class Recepcja
         My_Recordset.Open(zapyt, My_Connection, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
         Bajt_ktory = "0"
         Bajt = ""
+        If Err.Number <> 0 Or My_Recordset.RecordCount <> 1 Then
+            My_Recordset.Close()
+            My_Connection.Close()
+            MsgBox("Karta nie została wpisana do urządzenia", MsgBoxStyle.Critical, "Zalvanix")
+            Exit Sub
+        End If
         ' The stored permission is used only when exactly one card row matches the code.
         If My_Recordset.RecordCount = "1" Then
             Karta = My_Recordset.Fields("NumKarty").Value
@@ -231,6 +241,10 @@ Partial Public Class Recepcja
         My_Recordset.Update()
         My_Recordset.Close()
         My_Connection.Close()
+        If Err.Number <> 0 Then
+            MsgBox("Karta nie została wpisana do urządzenia", MsgBoxStyle.Critical, "Zalvanix")
+            Exit Sub
+        End If
 
         Wpisanie_jednej_karty_do_jednego_sterownika()
         Me.Refresh()
