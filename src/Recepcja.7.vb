@@ -13,7 +13,7 @@ Partial Public Class Recepcja
     ''' </summary>
 
     Private Sub Klawisz_Usun_karte_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_Usun_karte.Click
-        ' Errors do not stop this handler. A failing statement is skipped and the next one runs.
+        ' Outside the database part, errors do not stop this handler. A failing statement is skipped and the next one runs.
         On Error Resume Next
         Uprawnienia = "0"
         ' KtoryGS picks one of eight bit flags (0..7). Ktora picks the room column L0..L199. Both
@@ -34,6 +34,7 @@ Partial Public Class Recepcja
             Exit Sub
         End If
         Zapytanie = "SELECT * FROM hotel WHERE [Lp] LIKE '" & Autonumer & "' ORDER BY Lp"
+        On Error GoTo Blad
         Polaczenie = New ADODB.Connection
         Polaczenie.Open(Zmienne_publiczne.string_bazy)
         Rekordy = New ADODB.Recordset
@@ -56,6 +57,11 @@ Partial Public Class Recepcja
             Else
                 Uprawnienia = Mid(Uprawnienia, 2, 8)
             End If
+        Else
+            Rekordy.Close()
+            Polaczenie.Close()
+            MsgBox("Nieznana karta", MsgBoxStyle.Critical, "Zalvanix")
+            Exit Sub
         End If
         ' Characters 7-8 hold eight flags. KtoryGS 0 clears the 8th bit character and 7 clears the
         ' 1st. For example, Bity "11111111" with KtoryGS 2 gives "11111011".
@@ -89,6 +95,7 @@ Partial Public Class Recepcja
         Rekordy.Update()
         Rekordy.Close()
         Polaczenie.Close()
+        On Error Resume Next
         Wpisanie_jednej_karty_do_jednego_sterownika()
         Me.Refresh()
         ' Three reply layouts are accepted. In the first, the card is in fragments 4-7 and the
@@ -103,6 +110,9 @@ Partial Public Class Recepcja
         Else
             MsgBox("Karta nie została usunięta", MsgBoxStyle.Critical, "Zalvanix")
         End If
+        Exit Sub
+Blad:
+        MsgBox("Karta nie została usunięta", MsgBoxStyle.Critical, "Zalvanix")
     End Sub
 
     Private Sub Klawisz_Usun_ze_wszystkich_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_Usun_ze_wszystkich.Click
@@ -261,6 +271,7 @@ Partial Public Class Recepcja
         Godzina = Mid(CStr(Teraz.Hour + 100), 2, 2)
         ' cboDoba.Text is padded the same way and used as the hour part of the expiry.
         Doba = Mid(CStr(cboDoba.Text + 100), 2, 2)
+        On Error GoTo Blad
         Dim Rekordy As ADODB.Recordset
         ' Only rows with a Wazna value starting with "20" are checked. Cleared rows are skipped.
         Dim Zapytanie As String = "SELECT * FROM hotel WHERE [Wazna] LIKE '" & 20 & "%' ORDER BY Lp"
@@ -294,11 +305,14 @@ Partial Public Class Recepcja
                         Bramki.Open(ZapytanieBramki, Polaczenie, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
                         If Bramki.RecordCount = 1 Then
                             Ktora = Numer
+                            ' A null device field is skipped, as before; only database errors end the sweep.
+                            On Error Resume Next
                             TypBR = Bramki.Fields("Typ").Value
                             RodzajBR = Bramki.Fields("Rodzaj").Value
                             AdresBR = Bramki.Fields("Adres").Value
                             PortBR = Bramki.Fields("Port").Value
                             StatusBR = Bramki.Fields("Status").Value
+                            On Error GoTo Blad
                             Dim Kolumna As String = "0"
                             Kolumna = "L" & Ktora
                             ' Column L<n> is reset and Wazna cleared for each gate, so the card is
@@ -311,7 +325,9 @@ Partial Public Class Recepcja
                         End If
                         Bramki.Close()
                         If Not (Ktora = "999") Then
+                            On Error Resume Next
                             Wpisanie_jednej_karty_do_jednego_sterownika()
+                            On Error GoTo Blad
                             Tasma.Value = "0"
                         Else
                             Exit Do
@@ -326,6 +342,9 @@ Partial Public Class Recepcja
         Polaczenie.Close()
         Sleep(300)
         MsgBox("Polecenie wykonane", MsgBoxStyle.Information, "Zalvanix")
+        Exit Sub
+Blad:
+        MsgBox("Polecenie nie zostało wykonane", MsgBoxStyle.Critical, "Zalvanix")
     End Sub
 
     Private Sub Klawisz_rezerwacje_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_rezerwacje.Click
