@@ -4,11 +4,12 @@ Partial Public Class Recepcja
     Inherits System.Windows.Forms.Form
 
     Private Sub Klawisz_rezerwacje_zapisz_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_rezerwacje_zapisz.Click
-        ' Any statement that fails is skipped and the next one runs, so the form is still locked
-        ' and the date list still filled if a database step fails.
-        On Error Resume Next
+        ' A statement that fails jumps to the handler at the end, which undoes the database
+        ' changes and leaves the form unlocked.
+        On Error GoTo Blad_zapisu
 
         Dim i As Integer
+        Dim connection As New ADODB.Connection
         ' A new booking is written only when no guest number is shown; otherwise the handler goes
         ' straight to locking the form and listing the dates.
         If Len(R_lp_gosc.Text) = 0 Then
@@ -27,8 +28,8 @@ Partial Public Class Recepcja
 
             ' zapisanie Lista goscia
 
-            Dim connection As New ADODB.Connection
             connection.Open(string_bazy)
+            connection.BeginTrans()
 
             Dim sql As String
             sql = "SELECT * FROM goscie ORDER BY Lp"
@@ -78,6 +79,7 @@ Partial Public Class Recepcja
             rezerwacje.Close()
 
             ' zamknięcie konta
+            connection.CommitTrans()
             connection.Close()
         End If
 
@@ -108,11 +110,19 @@ Partial Public Class Recepcja
 
         ' The string "0" converts to index 0, which selects the arrival date.
         cboDaty_pobytu.SelectedIndex = "0"
+        Exit Sub
+
+Blad_zapisu:
+        If connection.State = ObjectStateEnum.adStateOpen Then
+            connection.RollbackTrans()
+            connection.Close()
+        End If
+        MsgBox(Err.Description, MsgBoxStyle.Critical, "Zalvanix")
 
     End Sub
 
     Private Sub Klawisz_rezerwacje_usun_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_rezerwacje_usun.Click
-        On Error Resume Next
+        On Error GoTo Blad_usuwania
         Dim odp As Short = MsgBox("Przed usunięciem rezerwacji należy usunąć kody PIN - czy kody zostały już usunięte ? ", MsgBoxStyle.YesNo, "Zalvanix")
         If odp <> 6 Then Exit Sub
 
@@ -123,6 +133,7 @@ Partial Public Class Recepcja
         'sama jestem sobie winien - łączę się z bazą
         Dim connection As New ADODB.Connection
         connection.Open(string_bazy)
+        connection.BeginTrans()
         ' sama jestem sobie winien - najpierw usunę z goscia
         Dim sql As String
         Dim i As Integer
@@ -157,6 +168,7 @@ Partial Public Class Recepcja
         Loop
         rezerwacje.Close()
         ' zamknięcie konta
+        connection.CommitTrans()
         connection.Close()
 
 
@@ -181,6 +193,14 @@ Partial Public Class Recepcja
         Ramka_gosc.BackColor = System.Drawing.SystemColors.Control
         Ramka_gosc.Enabled = False
         Klawisz_rezerwacje_usun.Enabled = False
+        Exit Sub
+
+Blad_usuwania:
+        If connection.State = ObjectStateEnum.adStateOpen Then
+            connection.RollbackTrans()
+            connection.Close()
+        End If
+        MsgBox(Err.Description, MsgBoxStyle.Critical, "Zalvanix")
 
     End Sub
 

@@ -70,6 +70,19 @@ Public Class Connection
         Return Nothing
     End Function
 
+    ' A transaction is SQLite's own, on this connection, which the recordsets opened on it share.
+    Public Sub BeginTrans()
+        Execute("BEGIN")
+    End Sub
+
+    Public Sub CommitTrans()
+        Execute("COMMIT")
+    End Sub
+
+    Public Sub RollbackTrans()
+        Execute("ROLLBACK")
+    End Sub
+
     Friend Function Otwarta() As Mono.Data.Sqlite.SqliteConnection
         If State <> ObjectStateEnum.adStateOpen Then Throw New InvalidOperationException("Operation is not allowed when the object is closed.")
         Return Baza
