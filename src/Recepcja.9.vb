@@ -178,7 +178,7 @@ WYSYLAJ:
         ' becomes 101, so the wait lasts until 103, about 2.4 seconds.
         CzasStart = Microsoft.VisualBasic.Timer
 CzekajNaOdpowiedz:
-        If CzasStart + 2 > Microsoft.VisualBasic.Timer Then
+        If (Microsoft.VisualBasic.Timer - CzasStart + 86401) Mod 86400 < 3 Then
             ' Lets the form repaint and process events while polling.
             System.Windows.Forms.Application.DoEvents()
             ' Parsing starts only once at least 25 characters are present and the first is 0xEB.
@@ -259,7 +259,9 @@ KONIEC_CZEKANIA:
             ' 2, 3 and 4.
             If Ilosc_prob = 0 Then
                 Blad_Odczytu_Danych = "tak"
-                GoTo SPRAWDZAM_SUME
+                Tasma.Value = 0
+                MsgBox("błąd odczytu danych", 16, "Zalvanix")
+                Exit Sub
             End If
             Ilosc_prob = Ilosc_prob - 1
             Tasma.Value = Tasma.Maximum - Ilosc_prob
@@ -269,8 +271,6 @@ KONIEC_CZEKANIA:
             GoTo WYSYLAJ
         End If
 
-
-SPRAWDZAM_SUME:
 
         Tasma.Value = 0
         ' In byte 5, FF means temperature control is off. Otherwise byte 5 is shown as its Dec_Hex
