@@ -176,6 +176,7 @@ Partial Public Class Start
         ' 150%.
         RK = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Control Panel\Desktop\", True)
         WartosciczczB = CStr(RK.GetValue("LogPixels"))
+        RK.Close()
 
         NewValueR = "96"
         If WartosciczczB = NewValueR Then
