@@ -102,7 +102,7 @@ Partial Public Class Start
             CzasStart = CInt(DateAndTime.Timer)
             ' CzasStart is rounded by CInt, so each wait lasts roughly 1.5 to 2.5 seconds rather
             ' than exactly 2.
-            Do While CzasStart + 2 > DateAndTime.Timer
+            Do While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
                 ' Keeps the form responsive while polling for the reply.
                 Application.DoEvents()
 
