@@ -24,7 +24,9 @@ Public Class frmWaiterNew
             If (OpenFileD.ShowDialog() = DialogResult.OK) Then
                 ' The picture loads before the path is set, so an unreadable file throws here and
                 ' leaves both the path and the picture unchanged.
+                Dim oldImage As Image = picWaiter.Image
                 picWaiter.Image = Image.FromFile(OpenFileD.FileName)
+                If oldImage IsNot Nothing Then oldImage.Dispose()
                 txtImagePath.Text = OpenFileD.FileName
             End If
         Catch hi As Exception
@@ -117,7 +119,9 @@ Public Class frmWaiterNew
         txtAddress.Text = ""
         txtContactNo.Text = ""
         txtImagePath.Text = ""
+        Dim savedImage As Image = picWaiter.Image
         picWaiter.Image = Nothing
+        If savedImage IsNot Nothing Then savedImage.Dispose()
 
         txtWaiterName.Focus()
     End Sub
