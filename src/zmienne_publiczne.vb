@@ -2,7 +2,15 @@ Imports System.Net.Sockets
 Imports Microsoft.VisualBasic
 Namespace Hotel
 Module Zmienne_publiczne
-    Public Client As UdpClient = New UdpClient(1007)
+    Public Client As UdpClient = UtworzKlienta()
+
+    Private Function UtworzKlienta() As UdpClient
+        Try
+            Return New UdpClient(1007)
+        Catch ex As SocketException
+            Return New UdpClient()
+        End Try
+    End Function
     Public Osoba As String
     Public StatusPin As String
     Public Nazwa_serwera As String = ""
