@@ -114,7 +114,7 @@ ponows:
         Dim i1 As Integer = "0"
         ' Timer counts seconds, so with rounding the wait lasts between about 1.5 and 2.5 s.
         CzasStart = System.Math.Round(DateAndTime.Timer)
-        While CzasStart + 2 > DateAndTime.Timer
+        While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
             Application.DoEvents()
             ' Needs 36 characters from offset i1; i1 moves one character at a time until the
             ' header text matches.

@@ -103,7 +103,7 @@ Ponow:
         ' CzasStart is an Integer, so the fraction of Timer is rounded off and the wait for a
         ' reply lasts between about 1.5 and 2.5 seconds.
         CzasStart = DateAndTime.Timer
-        Do While CzasStart + 2 > DateAndTime.Timer
+        Do While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
 
 
             ' This keeps the form responsive while the reply is awaited on another thread.

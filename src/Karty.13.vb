@@ -204,7 +204,7 @@ Partial Public Class Karty
             ' Timer counts seconds since midnight. The value is stored as an Integer, so the wait
             ' lasts about 2 seconds.
             CzasStart = DateAndTime.Timer
-            Do While CzasStart + 2 > DateAndTime.Timer
+            Do While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
                 ' DoEvents keeps the form responsive and lets the reply arrive during the wait.
                 System.Windows.Forms.Application.DoEvents()
                 ' A reply is parsed only when it has at least 25 characters and starts with EB.

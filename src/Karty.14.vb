@@ -49,7 +49,7 @@ Partial Public Class Karty
             ' Timer is rounded into an Integer, so the wait lasts roughly half a second to a
             ' second and a half.
             CzasStart = DateAndTime.Timer
-            Do Until CzasStart + 1 <= DateAndTime.Timer
+            Do Until (DateAndTime.Timer - CzasStart + 86401) Mod 86400 >= 2
                 Windows.Forms.Application.DoEvents()
                 ' The test requires 36 characters from this offset, two for each of the 18 values.
                 If Len(Przyszlo_LAN) > (35 + licz_bajtow) Then

@@ -120,7 +120,7 @@ Wyslij:
         ' Timer counts seconds since midnight as a Double. Storing it in an Integer rounds it, so
         ' the real wait is about 1.5 to 2.5 seconds.
         CzasStart = DateAndTime.Timer
-        While CzasStart + 2 > DateAndTime.Timer
+        While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
             Application.DoEvents()
             ' More than 24 characters are needed before parsing starts. Only the first 25 are
             ' used.

@@ -141,7 +141,7 @@ Partial Public Class Karty
             CzasStart = DateAndTime.Timer
             ' Waits about two seconds per attempt. DoEvents keeps the form responsive while
             ' Przyszlo_LAN fills.
-            While CzasStart + 2 > DateAndTime.Timer
+            While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
                 Application.DoEvents()
                 ' Decoding waits until 36 characters are available from the current scan position.
                 If Len(Przyszlo_LAN) > 35 + Punkt Then

@@ -145,7 +145,7 @@ Partial Public Class Karty
             Client.Send(SendBytes, SendBytes.Length, IPPort)
             CzasStart = DateAndTime.Timer
             ' Timer counts seconds, so each attempt waits about 2 seconds for a reply.
-            Do While CzasStart + 2 > DateAndTime.Timer
+            Do While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
                 Application.DoEvents()
                 ' A reply is only taken once it has at least 25 characters and starts with EB.
                 If Len(Przyszlo_LAN) > 24 Then

@@ -87,7 +87,7 @@ BLAD_DANYCH_PONOWNY_ODCZYT:
         CzasStart = DateAndTime.Timer
 LABKARTY:
 
-        If CzasStart + 2 <= DateAndTime.Timer Then GoTo czekaj44ab5bu
+        If (DateAndTime.Timer - CzasStart + 86401) Mod 86400 >= 3 Then GoTo czekaj44ab5bu
         ' Keeps the form responsive while Przyszlo_LAN is polled in this loop.
         Application.DoEvents()
         ' At least 36 characters must follow Pozycja, enough for 18 two-character pairs.

@@ -124,7 +124,7 @@ Partial Public Class Karty
             CzasStart = DateAndTime.Timer
             ' CzasStart is an Integer, so Timer's seconds are rounded. At Timer 100.4 the wait is
             ' about 1.6 s, and at 100.6 it is about 2.4 s.
-            Do While (CzasStart + 2) > DateAndTime.Timer
+            Do While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
                 ' DoEvents keeps the form responsive and repainting during the busy wait.
                 Application.DoEvents()
                 ' A reply is parsed only when it has at least 25 characters and starts with EB.

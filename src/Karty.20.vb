@@ -113,7 +113,7 @@ TuProba:
         CzasStart = DateAndTime.Timer
         ' Waits about two seconds of Timer, keeping the form responsive while Receivedata fills
         ' Przyszlo_LAN.
-        While CzasStart + 2 > DateAndTime.Timer
+        While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
             Application.DoEvents()
 
             ' At least 36 characters must exist from the current offset, one full 18-field reply.

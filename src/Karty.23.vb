@@ -93,7 +93,7 @@ Partial Public Class Karty
         Przyszlo_LAN = ""
         CzasStart = CInt(DateAndTime.Timer)
         ' Timer counts seconds, so this waits about 2 seconds while still pumping UI events.
-        Do Until CzasStart + 2 <= DateAndTime.Timer
+        Do Until (DateAndTime.Timer - CzasStart + 86401) Mod 86400 >= 3
             Application.DoEvents()
             If Len(Przyszlo_LAN) > 24 Then
                 ' Asc reads only the first character, so this tests whether the reply starts with

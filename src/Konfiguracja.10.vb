@@ -101,7 +101,7 @@ Partial Public Class Konfiguracja
         Tasma.Value = 1
         Me.Refresh()
 
-        While CzasStart + 2 > DateAndTime.Timer
+        While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
             ' This keeps the form responsive and lets the progress bar repaint while polling
             ' Przyszlo_LAN.
             Application.DoEvents()

@@ -112,7 +112,7 @@ TaPetla:
         Przyszlo_LAN = ""
         ' CzasStart is an Integer, so Timer is rounded and the wait is not exactly two seconds.
         CzasStart = DateAndTime.Timer
-        While (CzasStart + 2) > DateAndTime.Timer
+        While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
             ' DoEvents keeps the form responsive during the busy wait.
             Application.DoEvents()
 

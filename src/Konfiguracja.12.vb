@@ -125,7 +125,7 @@ Partial Public Class Konfiguracja
             ' Timer is 10.4, CzasStart is 10 and the wait ends at 12, after 1.6 s; if Timer is
             ' 10.6, CzasStart is 11 and the wait lasts 2.4 s.
             CzasStart = DateAndTime.Timer
-            Do While CzasStart + 2 > DateAndTime.Timer
+            Do While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
                 ' Lets the form repaint and handle input during the wait.
                 Application.DoEvents()
                 ' More than 24 characters means the full 25-byte reply is present.

@@ -65,7 +65,7 @@ PONOW_TRANSMISJE:
         CzasStart = DateAndTime.Timer
         ' CzasStart holds Timer rounded to whole seconds, so the wait lasts roughly 1.5 to 2.5
         ' seconds.
-        Do While CzasStart + 2 > DateAndTime.Timer
+        Do While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
             Application.DoEvents()
             ' Requires at least 36 characters from the current offset, so every read in the block
             ' below stays inside the string.

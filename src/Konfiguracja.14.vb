@@ -99,7 +99,7 @@ ddd:
         CzasStart = DateAndTime.Timer
         ' CzasStart holds Timer rounded to whole seconds, so the window lasts about 1.5 to 2.5 s.
         ' DoEvents keeps the form responsive meanwhile.
-        Do While CzasStart + 2 > DateAndTime.Timer
+        Do While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
             Application.DoEvents()
             ' Needs 36 characters from offset n + 1 so all 18 two-character fields fit. n moves
             ' one character at a time to find the frame start.

@@ -125,7 +125,7 @@ Ponow:
         ' window lasts about 1.5 to 2.5 seconds.
         CzasStart = DateAndTime.Timer
 Odbieranie:
-        While (CzasStart + 2) > DateAndTime.Timer
+        While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
             ' Keeps the window responsive while this loop polls Przyszlo_LAN.
             Application.DoEvents()
 

@@ -139,7 +139,7 @@ Partial Public Class Konfiguracja
             ' CzasStart holds Timer rounded to whole seconds, so the wait lasts roughly 1.5 to 2.5
             ' seconds.
             CzasStart = DateAndTime.Timer
-            Do While CzasStart + 2 > DateAndTime.Timer
+            Do While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
                 ' Keeps the form responsive while the reply is awaited on this thread.
                 Application.DoEvents()
                 ' Parses only a reply of at least 25 characters, the full frame length.

@@ -115,7 +115,7 @@ x1:
         ' Timer counts seconds since midnight. CzasStart is an Integer, so the wait lasts roughly
         ' 1.5 to 2.5 seconds.
         CzasStart = DateAndTime.Timer
-        Do While CzasStart + 2 > DateAndTime.Timer
+        Do While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
             ' Keeps the form and progress bar responsive while waiting.
             Application.DoEvents()
             ' A full 25-byte reply is required before it is parsed.

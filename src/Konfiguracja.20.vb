@@ -220,7 +220,7 @@ RED:
         ' Timer counts seconds since midnight, and CInt rounds, so the wait lasts roughly 1.5 to
         ' 2.5 seconds.
         CzasStart = CInt(DateAndTime.Timer)
-        Do While CzasStart + 2 > DateAndTime.Timer
+        Do While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
             Application.DoEvents()
 
             ' A reply is only parsed once at least 25 characters have arrived, which is one full

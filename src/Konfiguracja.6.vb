@@ -252,7 +252,7 @@ Partial Public Class Konfiguracja
         ' Timer() counts seconds since midnight, so this waits about 2 seconds. DoEvents keeps the
         ' form responsive while Przyszlo_LAN is polled.
         CzasStart = DateAndTime.Timer()
-        Do While CzasStart + 2 > DateAndTime.Timer()
+        Do While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
             Application.DoEvents()
             ' A reply needs at least 25 characters, and its first character must be 0xEB. Asc
             ' reads only the first character of the two taken.

@@ -163,7 +163,7 @@ Partial Public Class Konfiguracja
         CzasStart = DateAndTime.Timer
         Dim Odbior As String
         Odbior = ""
-        While CzasStart + 2 > DateAndTime.Timer
+        While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
             ' Keeps the window repainting during the wait. It also lets other form events run
             ' inside this loop.
             Application.DoEvents()

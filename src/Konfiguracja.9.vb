@@ -162,7 +162,7 @@ Partial Public Class Konfiguracja
             ' Timer is seconds since midnight as a Double. Storing it in an Integer rounds it, so
             ' the wait lasts between about 1.5 and 2.5 s, e.g. 10.4 gives 10 and waits until 12.
             CzasStart = DateAndTime.Timer
-            Do While CzasStart + 2 > DateAndTime.Timer
+            Do While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
                 ' DoEvents keeps the form responsive and repaints the bar during the wait.
                 Application.DoEvents()
                 ' A full reply has at least 25 characters, and only the first 25 are used.

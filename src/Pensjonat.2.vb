@@ -170,7 +170,7 @@ Partial Public Class Pensjonat
         ' Timer counts seconds since midnight. DoEvents keeps the form responsive while
         ' Przyszlo_LAN fills.
         CzasStart = DateAndTime.Timer
-        Do While CzasStart + 2 > DateAndTime.Timer
+        Do While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
             Application.DoEvents()
             ' Parsing waits for at least 25 characters starting with EB. A shorter or differently
             ' headed buffer keeps the loop waiting until the two seconds pass.

@@ -235,7 +235,7 @@ Partial Public Class Pensjonat
         ' CInt rounds the timer to the nearest second, so the wait is between about 1.5 and 2.5 s.
         ' For example, Timer 100.6 gives a start of 101, so the loop runs until 103, which is 2.4
         ' s. DoEvents keeps the form responsive while the reply is awaited.
-        Do While CzasStart + 2 > DateAndTime.Timer
+        Do While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
             Application.DoEvents()
             ' A full reply is 25 bytes; shorter input keeps waiting.
             If Len(Przyszlo_LAN) > 24 Then

@@ -204,7 +204,7 @@ Partial Public Class Pensjonat
         ' Timer counts in seconds, so the reply is awaited for about two seconds. DoEvents keeps
         ' the form responsive while Przyszlo_LAN is polled.
         CzasStart = DateAndTime.Timer
-        Do While DateAndTime.Timer < CzasStart + 2
+        Do While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
             Application.DoEvents()
             ' Only a reply of at least 25 characters that starts with EB is accepted; anything
             ' else keeps the wait going.

@@ -95,7 +95,7 @@ Partial Public Class Pensjonat
         'Czekamy na nadejscie potwierdzenia
 
         CzasStart = DateAndTime.Timer
-        Do While CzasStart + 2 > DateAndTime.Timer
+        Do While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
             ' This keeps the window responsive while waiting.
             System.Windows.Forms.Application.DoEvents()
             ' Only a reply of at least 25 bytes that starts with EB is accepted; otherwise Od1A to

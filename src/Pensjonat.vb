@@ -213,7 +213,7 @@ Partial Public Class Pensjonat
 
         ' Timer counts seconds since midnight. DoEvents keeps the form responsive while the
         ' background thread fills Przyszlo_LAN.
-        Do While CzasStart + 2 > DateAndTime.Timer
+        Do While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
             System.Windows.Forms.Application.DoEvents()
             ' More than 24 characters means a full 25-byte reply, which must start with the same
             ' EB marker as the request.

@@ -171,7 +171,7 @@ Partial Public Class Pensjonat
         Nadac = System.Text.Encoding.Default.GetBytes(do_wyslania_)
         Client.Send(Nadac, Nadac.Length, Udp_out)
         CzasStart = DateAndTime.Timer
-        Do While CzasStart + 2 > DateAndTime.Timer
+        Do While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
             Application.DoEvents()
             If Len(Przyszlo_LAN) > 24 Then
                 If Hex(Asc(Mid(Przyszlo_LAN, 1, 1))) = "EB" Then

@@ -90,7 +90,7 @@ Od_Nowa:
         ' reply.
         CzasStart = DateAndTime.Timer
 Trwa_Odczyt_BR:
-        If DateAndTime.Timer < CzasStart + 2 Then
+        If (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3 Then
             ' Keeps the form responsive while this handler polls on the UI thread.
             Application.DoEvents()
 

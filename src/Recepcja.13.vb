@@ -124,7 +124,7 @@ Partial Public Class Recepcja
         ' Timer counts seconds since midnight and CInt rounds it, so the wait lasts roughly 1.5 to
         ' 2.5 s; e.g. a start at 100.6 rounds to 101 and the loop runs until 103.
         CzasStart = CInt(DateAndTime.Timer)
-        Do While CzasStart + 2 > DateAndTime.Timer
+        Do While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
             System.Windows.Forms.Application.DoEvents()
             ' A reply needs at least 25 characters and must start with EB; anything shorter or
             ' different keeps the loop waiting.

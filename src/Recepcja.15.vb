@@ -231,7 +231,7 @@ Petla_Pierwsza:
         'czekanie an dane
         CzasStart = DateAndTime.Timer
         ' Waits about two seconds per attempt; DoEvents keeps the form responsive meanwhile.
-        Do Until (CzasStart + 2) <= DateAndTime.Timer
+        Do Until (DateAndTime.Timer - CzasStart + 86401) Mod 86400 >= 3
 
             Application.DoEvents()
 

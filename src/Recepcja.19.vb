@@ -63,7 +63,7 @@ Partial Public Class Recepcja
         CzasStart = DateAndTime.Timer
 2003:
         'Odebranie danych z UDP
-        While CzasStart + 2 > DateAndTime.Timer 'niech dziala tak przez 2 sekundy
+        While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3 'niech dziala tak przez 2 sekundy
             Application.DoEvents()
 
 

@@ -109,7 +109,7 @@ start:
         CzasStart = DateAndTime.Timer
 
 ts:
-        Do While CzasStart + 2 > DateAndTime.Timer
+        Do While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
 
             Application.DoEvents()
 

@@ -181,7 +181,7 @@ Partial Public Class Recepcja
             ' CInt rounds Timer to the nearest second, so the wait lasts 1.5 to 2.5 s: Timer 100.4
             ' gives 100 and waits until 102, while Timer 100.6 gives 101 and waits until 103.
             CzasStart = CInt(Microsoft.VisualBasic.DateAndTime.Timer)
-            Do Until CzasStart + 2 <= Microsoft.VisualBasic.DateAndTime.Timer
+            Do Until (DateAndTime.Timer - CzasStart + 86401) Mod 86400 >= 3
                 ' Keeps the form responsive and painting while the loop polls for the reply.
                 Application.DoEvents()
                 ' A reply counts only once it has at least 25 characters and its first byte is EB,

@@ -111,7 +111,7 @@ anotheronePMGO:
         ' rounded. For example, 100.4 gives 100 and the wait ends at 102.0, after about 1.6 s. The
         ' window lies between 1.5 and 2.5 s.
         CzasStart = DateAndTime.Timer
-        Do Until CzasStart + 2 <= DateAndTime.Timer
+        Do Until (DateAndTime.Timer - CzasStart + 86401) Mod 86400 >= 3
             Application.DoEvents()
 
             ' A reply needs at least 25 characters and a first byte of EB. Anything else keeps the

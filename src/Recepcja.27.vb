@@ -119,7 +119,7 @@ nowa_proba:
 
 proba:
         ' Two-second window counted in Timer seconds, while DoEvents keeps the form responsive.
-        While CzasStart + 2 > DateAndTime.Timer
+        While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
 
             Application.DoEvents()
 

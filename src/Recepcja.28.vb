@@ -148,7 +148,7 @@ Partial Public Class Recepcja
             ' Cleared right after sending so that only data arriving for this attempt is parsed.
             Przyszlo_LAN = ""
             CzasStart = DateAndTime.Timer
-            Do While CzasStart + 2 > DateAndTime.Timer
+            Do While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
                 ' Keeps the form responsive and repainting while this loop waits about two
                 ' seconds.
                 Application.DoEvents()

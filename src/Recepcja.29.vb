@@ -132,7 +132,7 @@ ponow:
 
         ' DoEvents keeps the form responsive while this loop polls Przyszlo_LAN for up to two
         ' seconds.
-        Do Until CzasStart + 2 <= DateAndTime.Timer
+        Do Until (DateAndTime.Timer - CzasStart + 86401) Mod 86400 >= 3
             Application.DoEvents()
 
             ' A frame is 36 characters read as 18 two-character fields, so at least 36 must be

@@ -309,7 +309,7 @@ Partial Public Class Recepcja
             CzasStart = DateAndTime.Timer
             ' CzasStart holds Timer rounded to a whole second, so the wait lasts roughly 1.5 to
             ' 2.5 seconds. DoEvents keeps the form responsive meanwhile.
-            Do Until CzasStart + 2 <= DateAndTime.Timer
+            Do Until (DateAndTime.Timer - CzasStart + 86401) Mod 86400 >= 3
                 Application.DoEvents()
                 ' A reply must be at least 25 characters long and begin with byte &HEB.
                 If Len(Przyszlo_LAN) > 24 Then

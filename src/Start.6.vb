@@ -387,7 +387,7 @@ Retry:
         ' lasts between about 1.5 and 2.5 seconds.
         CzasStart = DateAndTime.Timer
 
-        While (CzasStart + 2) > (DateAndTime.Timer)
+        While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
             System.Windows.Forms.Application.DoEvents()
 
             'Tutaj IF sprawdzenia czy jest to komenda odebrana

@@ -108,7 +108,7 @@ TULAJ:
 
         ' Timer is seconds since midnight, rounded into an Integer here, so the wait runs 0.5 to
         ' 1.5 s. At Timer 100.6, CzasStart is 101 and waiting ends at 102, 1.4 s later.
-        Do While CzasStart + 1 > DateAndTime.Timer
+        Do While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 2
             ' Keeps the form responsive during the busy wait.
             Application.DoEvents()
             ' A reply needs 36 characters from the current offset, two for each of the 18 values,

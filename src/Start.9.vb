@@ -88,7 +88,7 @@ leci:
         ' Timer is seconds since midnight and CInt rounds it. Timer 100.4 waits until 102, about
         ' 1.6 s. Timer 100.6 waits until 103, about 2.4 s.
         CzasStart = DateAndTime.Timer
-        While CzasStart + 2 > DateAndTime.Timer
+        While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
             Application.DoEvents()
             ' Waits for at least 25 characters. Anything past the 25th is ignored.
             If Len(Przyszlo_LAN) > 24 Then
