@@ -271,9 +271,9 @@ Partial Public Class Recepcja
         Tasma.Value = 0
 
         ' The static cursor reports a real record count, so an empty result skips the loop.
-        If Baza_karta_recordset.RecordCount > 0 Then
+        If Baza_karta_recordset.State = ObjectStateEnum.adStateOpen AndAlso Baza_karta_recordset.RecordCount > 0 Then
             Do While Baza_karta_recordset.EOF = False
-                Dim Wazna As String = Baza_karta_recordset.Fields("Wazna").Value
+                Dim Wazna As String = "" & Baza_karta_recordset.Fields("Wazna").Value
                 Tabela_Karty.Rows.Add(Baza_karta_recordset.Fields("Lp").Value, Baza_karta_recordset.Fields("NumKarty").Value, Baza_karta_recordset.Fields("Nazwisko").Value, Baza_karta_recordset.Fields("Typ").Value, Wazna)
                 ' The bar advances by one step for each card row added.
                 Tasma.Value = Tasma.Value + 1

@@ -37,7 +37,7 @@ Partial Public Class Recepcja
 
         ' With a static cursor RecordCount is the real number of records, so the loop is skipped
         ' when the setup table is empty.
-        If RS.RecordCount > 0 Then
+        If RS.State = ADODB.ObjectStateEnum.adStateOpen AndAlso RS.RecordCount > 0 Then
             Do While RS.EOF = False
                 ' Only records of type E1 and kind 32 produce room columns. Every such record
                 ' contributes exactly eight, Ln0 to Ln7, whether or not they are shown.
@@ -123,7 +123,7 @@ Partial Public Class Recepcja
         RS_rezerwacje.Open(zapytanie_rezerwacje, obiekt_bazy, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
         ' Rows were cleared at the start, so r is the index of the row just added in this pass.
         Dim r As Integer = 0
-        Do While RS_rezerwacje.EOF = False
+        Do While RS_rezerwacje.State = ADODB.ObjectStateEnum.adStateOpen AndAlso RS_rezerwacje.EOF = False
             ' Each room record adds 8 columns after the two fixed ones, filled from its own
             ' L<hex Num>G0 to G7 fields.
             Dim Wiersz As New List(Of Object) From {RS_rezerwacje.Fields("Data").Value, RS_rezerwacje.Fields("Dz_tyg").Value}
