@@ -23,7 +23,7 @@ Partial Public Class Recepcja
         On Error Resume Next
 
         ' The entrance index must be between 0 and 199.
-        If ogolne_Ktora >= 0 And ogolne_Ktora < 200 Then                   'zakres dla Ktora
+        If Len(ogolne_Ktora) > 0 AndAlso ogolne_Ktora >= 0 And ogolne_Ktora < 200 Then                   'zakres dla Ktora
         Else
             MsgBox("proszę wskazać przejście", MsgBoxStyle.Critical, "Zalvanix")
             Exit Sub                                                        'wyscie z podprogramu

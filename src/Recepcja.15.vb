@@ -18,7 +18,7 @@ Partial Public Class Recepcja
 
         ' Accepts only door indexes 0 to 199, which keeps the value sent in the single door byte
         ' below 200.
-        If ogolne_Ktora < 200 And ogolne_Ktora >= 0 Then
+        If Len(ogolne_Ktora) > 0 AndAlso ogolne_Ktora < 200 And ogolne_Ktora >= 0 Then
             console.beep
         Else
             TerazMsgBox = True

@@ -14,7 +14,7 @@ Partial Public Class Recepcja
         On Error Resume Next
         ' Sets every row back to a white background and leaves no row selected.
         Dim m_Wiersz As Integer = 0
-        For m_Wiersz = 0 To Tabela_Pokoje.RowCount
+        For m_Wiersz = 0 To Tabela_Pokoje.RowCount - 1
             Tabela_Pokoje.Rows(m_Wiersz).Selected = True
             Tabela_Pokoje.Rows(m_Wiersz).DefaultCellStyle.BackColor = Color.White
             Tabela_Pokoje.Rows(m_Wiersz).Selected = False
@@ -27,7 +27,7 @@ Partial Public Class Recepcja
         On Error Resume Next
         ' Sets every card row back to a white background and leaves no row selected.
         Dim m_Wiersz As Integer = 0
-        For m_Wiersz = 0 To Tabela_Karty.RowCount
+        For m_Wiersz = 0 To Tabela_Karty.RowCount - 1
             Tabela_Karty.Rows(m_Wiersz).Selected = True
             Tabela_Karty.Rows(m_Wiersz).DefaultCellStyle.BackColor = Color.White
             Tabela_Karty.Rows(m_Wiersz).Selected = False
@@ -42,7 +42,7 @@ Partial Public Class Recepcja
         Czy_PIN_juz_jest_wpisany = "err"
         ' The door number is held as text and converted for the comparison; only 0 to 199 is
         ' accepted.
-        If ogolne_Ktora >= 0 And ogolne_Ktora < 200 Then
+        If Len(ogolne_Ktora) > 0 AndAlso ogolne_Ktora >= 0 And ogolne_Ktora < 200 Then
         Else
             MsgBox("proszę wskazać przejście", MsgBoxStyle.Critical, "Zalvanix")
             Exit Sub
