@@ -139,14 +139,14 @@ Partial Public Class Recepcja
 
             hostServer = New System.Net.IPEndPoint(System.Net.IPAddress.Parse(AdresBR), PortBR)
             ' The receiving thread starts before the send so that an early reply is not lost. As a
-            ' background thread, it does not keep the process alive on exit.
+            ' background thread, it does not keep the process alive on exit. The buffer is cleared
+            ' first so that only data arriving for this attempt is parsed.
+            Przyszlo_LAN = ""
             Thread = New System.Threading.Thread(AddressOf Receivedata)
             Thread.IsBackground = True
             Thread.Start()
             Dane_Wysylane = System.Text.Encoding.Default.GetBytes(Napis)
             Client.Send(Dane_Wysylane, Dane_Wysylane.Length, hostServer)
-            ' Cleared right after sending so that only data arriving for this attempt is parsed.
-            Przyszlo_LAN = ""
             CzasStart = DateAndTime.Timer
             Do While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
                 ' Keeps the form responsive and repainting while this loop waits about two

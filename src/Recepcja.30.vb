@@ -83,6 +83,7 @@ Partial Public Class Recepcja
         Endpoint = New System.Net.IPEndPoint(IPAddress.Parse(AdresBR), PortBR)
         ' A new background thread waits for one datagram per attempt, so the form stays responsive
         ' and the process can exit while it blocks.
+        Przyszlo_LAN = ""
         ThreadReceive = New Thread(New ThreadStart(AddressOf Receivedata))
         ThreadReceive.IsBackground = True
         ThreadReceive.Start()
@@ -90,7 +91,6 @@ Partial Public Class Recepcja
         sendBytes = System.Text.Encoding.Default.GetBytes(ZdarzenieHEX)
 
         Client.Send(sendBytes, sendBytes.Length, Endpoint)
-        Przyszlo_LAN = ""
         CzasStart = CInt(DateAndTime.Timer)
         ' Timer counts seconds, so this waits about 2 seconds while still pumping UI events.
         Do Until (DateAndTime.Timer - CzasStart + 86401) Mod 86400 >= 3
