@@ -257,7 +257,7 @@ Public Class Administracja
 
         ' One AddNew and Update per source row. Field names are copied one by one, so a column
         ' added to hotelgate must be added both here and in the CREATE TABLE above.
-        While Not (Tb_oryginalne_dane_gate.EOF)
+        While Tb_oryginalne_dane_gate.State = "1" AndAlso Not (Tb_oryginalne_dane_gate.EOF)
             Tb_kopiowane_dane_gate.AddNew()
             Tb_kopiowane_dane_gate.Fields("Num").Value = Tb_oryginalne_dane_gate.Fields("Num").Value
             Tb_kopiowane_dane_gate.Fields("Nazwa").Value = Tb_oryginalne_dane_gate.Fields("Nazwa").Value
@@ -347,7 +347,7 @@ Public Class Administracja
 
         ' A column added to hotel must be listed here, in the CREATE TABLE above, and in the
         ' restore loop.
-        While Not (Tb_oryginalne_dane_User.EOF)
+        While Tb_oryginalne_dane_User.State = "1" AndAlso Not (Tb_oryginalne_dane_User.EOF)
             Tb_kopiowane_dane_User.AddNew()
             Tb_kopiowane_dane_User.Fields("Nazwisko").Value = Tb_oryginalne_dane_User.Fields("Nazwisko").Value
             Tb_kopiowane_dane_User.Fields("NumKarty").Value = Tb_oryginalne_dane_User.Fields("NumKarty").Value
@@ -553,7 +553,7 @@ Public Class Administracja
 
         ' Appends each backup row into the live hotelgate table. Lp is not copied, so the live
         ' IDENTITY column assigns new numbers.
-        While Not (Tb_kopiowane_dane_gate.EOF)
+        While Tb_kopiowane_dane_gate.State = "1" AndAlso Not (Tb_kopiowane_dane_gate.EOF)
             Tb_oryginalne_dane_gate.AddNew()
             Tb_oryginalne_dane_gate.Fields("Num").Value = Tb_kopiowane_dane_gate.Fields("Num").Value
             Tb_oryginalne_dane_gate.Fields("Nazwa").Value = Tb_kopiowane_dane_gate.Fields("Nazwa").Value
@@ -643,7 +643,7 @@ Public Class Administracja
 
         ' Same append from the backup into the live hotel table. The field list must stay in step
         ' with the backup loop and with the CREATE TABLE.
-        While Not (Tb_kopiowane_dane_User.EOF)
+        While Tb_kopiowane_dane_User.State = "1" AndAlso Not (Tb_kopiowane_dane_User.EOF)
             Tb_oryginalne_dane_User.AddNew()
             Tb_oryginalne_dane_User.Fields("Nazwisko").Value = Tb_kopiowane_dane_User.Fields("Nazwisko").Value
             Tb_oryginalne_dane_User.Fields("NumKarty").Value = Tb_kopiowane_dane_User.Fields("NumKarty").Value

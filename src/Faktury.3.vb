@@ -322,7 +322,8 @@ Partial Public Class Faktury
                 Nr_produkty_rs.Open(Sql, Nr_produkty_konto, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
             End With
 
-            If Nr_produkty_rs.RecordCount = "0" Then
+            If Nr_produkty_rs.State <> 1 Then
+            ElseIf Nr_produkty_rs.RecordCount = "0" Then
                 Tekst1 = "tak"
             Else
                 txtKodProduktu.Text = ""
@@ -385,7 +386,7 @@ Partial Public Class Faktury
             txtProduktZapas.Text = ""
             TabelaProdukty.Visible = True
 
-            If Nr_produkty_rs.RecordCount > 0 Then
+            If Nr_produkty_rs.State = 1 AndAlso Nr_produkty_rs.RecordCount > 0 Then
                 While Not Nr_produkty_rs.EOF
                     Me.TabelaProdukty.Rows.Add(Nr_produkty_rs.Fields("Lp").Value, Nr_produkty_rs.Fields("Nazwa").Value, Nr_produkty_rs.Fields("Jm").Value, Nr_produkty_rs.Fields("Netto").Value, Nr_produkty_rs.Fields("VAT").Value, Nr_produkty_rs.Fields("Brutto").Value, Nr_produkty_rs.Fields("Zapas").Value)
                     Nr_produkty_rs.MoveNext()

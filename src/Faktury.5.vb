@@ -242,7 +242,7 @@ Partial Public Class Faktury
             ' The rows are read in Lp order. A row whose KodProduktu is "xxx" is the totals row:
             ' it gets a separator line and no Lp number, and the loop stops there, so rows after
             ' it are never printed.
-            While OTW8333.EOF = False
+            While OTW8333.State = 1 AndAlso OTW8333.EOF = False
                 ktoreKW = ""
                 ktoreKW = OTW8333.Fields("KodProduktu").Value
                 If ktoreKW = "xxx" Then     'podpisy

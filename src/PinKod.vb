@@ -27,7 +27,7 @@ Public Class PinKod
         rs = New ADODB.Recordset
         rs.ActiveConnection = db
         rs.Open(Sql, db, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
-        If rs.RecordCount > 0 Then
+        If rs.State = ADODB.ObjectStateEnum.adStateOpen AndAlso rs.RecordCount > 0 Then
             Do Until rs.EOF
                 ' Lp fills both the first column and the hidden-purpose KodPrac column.
                 ' TabelaZA_Click reads KodPrac back as the record key.

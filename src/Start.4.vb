@@ -122,7 +122,7 @@ Partial Public Class Start
         rs1.Open(sql1, db, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
 
 
-        While rs1.EOF = False
+        While rs1.State = ObjectStateEnum.adStateOpen AndAlso rs1.EOF = False
             ' Each Ln0 to Ln7 column holds the trailing 1 to 4 characters of a room number. The
             ' "A" prefix turns an empty or Null field into length 1, which no branch matches, so
             ' unused columns are skipped. A field of length n is compared with the last n
