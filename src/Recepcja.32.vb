@@ -12,8 +12,8 @@ Partial Public Class Recepcja
     ''' prefixes are counted but not stored.
     ''' </summary>
     Private Sub Analiza_HOTEL()
-        ' Any failing statement is skipped, so a bad entry or a database error leaves a missing or
-        ' partial row instead of raising an exception.
+        ' Errors while counting are skipped; once the import starts, an error closes the files
+        ' and is reported.
         On Error Resume Next
         Dim Ile_Lini As Integer
         Ile_Lini = 0
@@ -32,6 +32,7 @@ Partial Public Class Recepcja
         FileClose(1)
         ' Returns before the database is opened when the file's first entry is already short.
         If Ile_Lini = 0 Then Exit Sub
+        On Error GoTo BladImportu
         Tasma.Minimum = 0
         Tasma.Maximum = Ile_Lini
         Tasma.Value = 0
@@ -46,7 +47,7 @@ Partial Public Class Recepcja
         FileOpen(1, Zmienne_publiczne.FolderPlikow & "\tmp.txt", OpenMode.Input)
         Do
             Dim Pobierz_Linie_Pliku As String = ""
-            Input(1, Pobierz_Linie_Pliku)
+            If Not EOF(1) Then Input(1, Pobierz_Linie_Pliku)
             If Len(Pobierz_Linie_Pliku) > 10 Then
                 ' EB layout by character position: Typ 3-4, Linia 5-6, card 7-14, date 15-20, time
                 ' 21-24, Zdarz 25-26.
@@ -98,6 +99,16 @@ Partial Public Class Recepcja
         Baza_Hotel_Logow.Close()
         FileClose(1)
         Tasma.Value = 0
+        Exit Sub
+BladImportu:
+        Dim Blad As String = Err.Description
+        On Error GoTo -1
+        On Error Resume Next
+        Zbiot_rekordow.Close()
+        Baza_Hotel_Logow.Close()
+        FileClose(1)
+        Tasma.Value = 0
+        MsgBox("Błąd importu: " & Blad, MsgBoxStyle.Critical, "Zalvanix")
     End Sub
 
     ''' <summary>
