@@ -250,6 +250,26 @@ Public Class KartyTests
         End Using
     End Sub
 
+    ''' <summary>After a card is deleted the Lp numbers have a gap; the room's cards are still matched by Lp, not by grid row.</summary>
+    <Fact>
+    Public Sub Karty_pokoju_wskazuja_wlasciwa_karte_gdy_w_Lp_jest_luka()
+        Baza.Nowa()
+        Sterowniki()
+        Baza.Dodaj("hotel", "Lp", 1, "Nazwisko", "Lis", "NumKarty", "55667788", "Typ", "G")
+        Baza.Dodaj("hotel", "Lp", 3, "Nazwisko", "Nowak", "NumKarty", "1A2B3C4D", "Typ", "G")
+        Baza.Dodaj("hotel", "Lp", 4, "Nazwisko", "Kowal", "NumKarty", "0000000C", "Typ", "G")
+        Using New Urzadzenia()
+            Okna.Na_UI(Sub()
+                           Dim Okno = Otworz()
+                           Komunikat(Okno, Okno.Klawisz_Wpisz_karte, "Nowak", "102", DialogResult.Yes)
+                           Wskaz(Okno, Okno.Tabela_Pokoje, "Pokój", "102")
+                           Okno.Klawisz_SprawdzeniePrzejscia.PerformClick()
+                           Assert.Equal({"Nowak"}, Okno.Tabela_Karty.Rows.Cast(Of DataGridViewRow).Where(Function(w) w.DefaultCellStyle.BackColor = System.Drawing.Color.Yellow).Select(Function(w) CStr(w.Cells("Nazwisko").Value)))
+                           Okno.Dispose()
+                       End Sub)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Zdarzenia_z_obu_sterownikow_trafiaja_do_raportu_i_sa_kasowane_a_zegary_ustawione()
         Baza.Nowa()

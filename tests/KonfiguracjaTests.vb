@@ -192,6 +192,18 @@ Public Class KonfiguracjaTests
         Assert.Equal({"E1", "E2", "E3", "C0", "CD"}, Baza.Wiersze("SELECT * FROM hotelgate ORDER BY Lp", "Typ"))
     End Sub
 
+    ''' <summary>A line with no address is refused with a message, and the grid stays usable for the next line.</summary>
+    <Fact>
+    Public Sub Linia_bez_adresu_nie_blokuje_listy()
+        Baza.Nowa()
+        Baza.Dodaj("hotelgate", "Num", "1", "Nazwa", "Brama", "Adres", "")
+        W_oknie(Sub(Okno)
+                    Wybierz(Okno, 0)
+                    Assert.Equal("Proszę wpisać adres IP", Okna.Pobierz_komunikaty().Split("|"c).Last().Trim())
+                    Assert.True(Okno.Kontrolery.Enabled)
+                End Sub)
+    End Sub
+
     <Fact>
     Public Sub Zapisz_zapisuje_ustawienia_w_bazie_i_parametry_w_sterowniku()
         Ze_sterownikami("E1:10.77.0.2:1008",

@@ -115,6 +115,30 @@ Public Class RecepcjaTests
         Assert.Contains("czy usunąć rezerwację od dnia " & Dzien(1) & " pokoju 201 na 2 dni", Okna.Pobierz_komunikaty())
     End Sub
 
+    ''' <summary>A stay running past the last calendar row is not saved in part: the guest and cells are rolled back and the guest frame stays open.</summary>
+    <Fact>
+    Public Sub Rezerwacja_dluzsza_niz_kalendarz_nie_zapisuje_sie_w_czesci()
+        Baza.Nowa()
+        Sterownik("0", "E1", "32", "10.0.0.2", "5001", "201")
+        For d = 0 To 21
+            Baza.Dodaj("rezerwacje", "Data", Dzien(d), "Dz_tyg", CStr(CInt(Today.AddDays(d).DayOfWeek)))
+        Next
+        Okna.Na_UI(Sub()
+                       Dim Okno = Otworz()
+                       Okno.Klawisz_rezerwacje.PerformClick()
+                       Okno.Rezerwacja_od_dnia.Value = Today
+                       Czekaj(Function() Not Okno.Timer_wpisanie_rezerwacji.Enabled)
+                       Kliknij_rezerwacje(Okno, "201", 19)
+                       Okno.R_dni.Text = "5"
+                       Okna.Odpowiedzi.Enqueue(DialogResult.Yes)
+                       Okno.Klawisz_rezerwacje_zapisz.PerformClick()
+                       Assert.Empty(Baza.Wiersze("SELECT * FROM goscie", "Lp"))
+                       Assert.All(Baza.Wiersze("SELECT * FROM rezerwacje", "L00G0"), Sub(w) Assert.Equal("", w))
+                       Assert.True(Okno.Ramka_gosc.Enabled)
+                       Okno.Dispose()
+                   End Sub)
+    End Sub
+
     ''' <summary>Edition 56 lists the rooms of an E1 of kind 30 and of a C0, both on the stand-ins.</summary>
     Private Shared Sub Sterowniki_E_i_C()
         Baza.Nowa()
@@ -157,6 +181,27 @@ Public Class RecepcjaTests
                            Okna.Wywolaj(Okno, "Tabela_Pokoje_Click")
                            Okno.Klawisz_Sprawdz_karte.PerformClick()
                            Assert.EndsWith("Karta została usunięta ze wszystkich urządzeń | Karta nie otwiera tego pokoju", Okna.Pobierz_komunikaty())
+                           Okno.Dispose()
+                       End Sub)
+        End Using
+    End Sub
+
+    ''' <summary>An E1 that does not answer: checking the card and blocking it everywhere report the failure.</summary>
+    <Fact>
+    Public Sub Gdy_sterownik_E_milczy_sprawdzenie_i_blokada_karty_zglaszaja_blad()
+        Sterowniki_E_i_C()
+        Using New Urzadzenia("C0:10.77.0.3:1007")
+            Okna.Na_UI(Sub()
+                           Dim Okno = Otworz()
+                           Wybierz(Okno.Tabela_Karty, "NumKarty", "1A2B3C4D")
+                           Okna.Wywolaj(Okno, "Tabela_Karty_Click")
+                           Wybierz(Okno.Tabela_Pokoje, "Pokoj", "102")
+                           Okna.Wywolaj(Okno, "Tabela_Pokoje_Click")
+                           Okna.Pobierz_komunikaty()
+                           Okno.Klawisz_Sprawdz_karte.PerformClick()
+                           Assert.Equal("błąd odczytu danych", Okna.Pobierz_komunikaty())
+                           Okno.Klawisz_Usun_ze_wszystkich.PerformClick()
+                           Assert.EndsWith("Nie udało się usunąć karty ze wszystkich urządzeń", Okna.Pobierz_komunikaty())
                            Okno.Dispose()
                        End Sub)
         End Using

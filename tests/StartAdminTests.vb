@@ -79,6 +79,18 @@ Public Class StartAdminTests
                        Okno.Dispose()
                    End Sub)
         Assert.Equal({Hotel.SzyfrowaniePin("5678")}, Baza.Wiersze("SELECT * FROM hotel WHERE [Lp] = " & Lp, "PinKod"))
+        ' "Brak dostępu" takes away card login too, although the row click ticks it again.
+        Okna.Na_UI(Sub()
+                       Dim Okno As New Hotel.PinKod()
+                       Okno.Show()
+                       Okno.TabelaZA.CurrentCell = Okno.TabelaZA.Rows(0).Cells(1)
+                       Okna.Wywolaj(Okno, "TabelaZA_Click")
+                       Okno.Klawisz_Zmiany.PerformClick()
+                       Okno.StatusPinBrakDostepu.Checked = True
+                       Okno.Klawisz_Zapisz.PerformClick()
+                       Okno.Dispose()
+                   End Sub)
+        Assert.Equal({";;"}, Baza.Wiersze("SELECT * FROM hotel WHERE [Lp] = " & Lp, "PinStatus", "PinKod", "PinKarta"))
     End Sub
     <Fact>
     Public Sub Start_otwiera_Recepcje_lub_Pensjonat_i_Administracje_tylko_dla_statusu_0_i_1()
@@ -144,6 +156,20 @@ Public Class StartAdminTests
                    End Sub)
         Assert.Equal({"Kowalski"}, Baza.Wiersze("SELECT * FROM hotel", "Nazwisko"))
         Assert.EndsWith("dane zostały skopowane", Okna.Pobierz_komunikaty())
+        ' A supervisor (status 1) may open Administracja but not restore over the live database.
+        Hotel.Zmienne_publiczne.StatusPin = "1"
+        Baza.Dodaj("hotel", "Nazwisko", "Nowak")
+        Okna.Na_UI(Sub()
+                       Dim Okno As New Hotel.Administracja()
+                       Okno.Show()
+                       Okna.Odpowiedzi.Enqueue(DialogResult.Yes)
+                       Dialogi.Pliki.Enqueue(Kopia)
+                       Okno.Klawisz_odzyskiwanie_bazy.PerformClick()
+                       Dialogi.Pliki.Clear()
+                       Okno.Dispose()
+                   End Sub)
+        Assert.Equal({"Kowalski", "Nowak"}, Baza.Wiersze("SELECT * FROM hotel ORDER BY Lp", "Nazwisko"))
+        Assert.Equal("Nie masz uprawnień do uruchomienia tej funkcji", Okna.Pobierz_komunikaty())
     End Sub
 
     <Fact>
