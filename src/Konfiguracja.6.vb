@@ -322,7 +322,7 @@ Partial Public Class Konfiguracja
         SQL = ""
         ' Ktora is still the selected line, so its row gets the new address, as in Zmien_IP_stare.
         If Ktora >= 0 And Ktora <= 250 Then
-            SQL = "SELECT * FROM hotelgate WHERE [Num] LIKE '" & Ktora & "%' "
+            SQL = "SELECT * FROM hotelgate WHERE [Num] LIKE '" & Ktora & "' "
         End If
 
         Dim cn As ADODB.Connection

@@ -277,9 +277,8 @@ Partial Public Class Konfiguracja
         Rozkaz1 = ""
         ' Outside 0..250 the query text stays empty.
         If Ktora >= 0 And Ktora <= 250 Then
-            ' LIKE with a trailing % matches every Num that starts with these digits. Ktora = 1
-            ' matches 1, 10, 15 and 100, and only the first row returned is updated.
-            Rozkaz1 = "SELECT * FROM hotelgate WHERE [Num] LIKE '" & Ktora & "%' "
+            ' LIKE without a wildcard matches only the Num equal to Ktora.
+            Rozkaz1 = "SELECT * FROM hotelgate WHERE [Num] LIKE '" & Ktora & "' "
         End If
 
         Dim Polaczenie As New ADODB.Connection
