@@ -87,6 +87,7 @@ Partial Public Class Konfiguracja
 
         c = New System.Net.IPEndPoint(System.Net.IPAddress.Parse(KodIP.Text), KodPort.Text)
 
+        Przyszlo_LAN = ""
         ' The receiver starts before the send so an early reply is not missed. As a background
         ' thread it does not keep the program alive.
         ReceiveThread = New System.Threading.Thread(AddressOf Receivedata)
@@ -95,7 +96,6 @@ Partial Public Class Konfiguracja
 
         sendBytes = System.Text.Encoding.Default.GetBytes(PakietDoWyslania)
         Client.Send(sendBytes, sendBytes.Length, c)
-        Przyszlo_LAN = ""
         ' Timer counts seconds, so the loop waits two seconds from here.
         CzasStart = DateAndTime.Timer
         Tasma.Value = 1

@@ -97,6 +97,7 @@ TaPetla:
 
         Dim ep As New IPEndPoint(IPAddress.Parse(AdresBR), 1007)
         Dim rthread As System.Threading.Thread
+        Przyszlo_LAN = ""
         ' Each attempt starts its own background receive thread, and it is aborted once the wait
         ' ends.
         rthread = New System.Threading.Thread(AddressOf Receivedata)
@@ -109,7 +110,6 @@ TaPetla:
 
         tablica = "0"
         'Spradzamy czy w buforze jest wiadomosc komunikat 'ACK'
-        Przyszlo_LAN = ""
         ' CzasStart is an Integer, so Timer is rounded and the wait is not exactly two seconds.
         CzasStart = DateAndTime.Timer
         While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3

@@ -111,6 +111,7 @@ Partial Public Class Konfiguracja
             WYSLIJ_LAN = Chr(Hex_Dec(Bajt1)) & Chr(Hex_Dec(Bajt2)) & Chr(Hex_Dec(Bajt3)) & Chr(Hex_Dec(Bajt4)) & Chr(Hex_Dec(Bajt5)) & Chr(Hex_Dec(Bajt6)) & Chr(Hex_Dec(Bajt7)) & Chr(Hex_Dec(Bajt8)) & Chr(Hex_Dec(Bajt9)) & Chr(Hex_Dec(Bajt10)) & Chr(Hex_Dec(Bajt11)) & Chr(Hex_Dec(Bajt12)) & Chr(Hex_Dec(Bajt13)) & Chr(Hex_Dec(Bajt14)) & Chr(Hex_Dec(Bajt15)) & Chr(Hex_Dec(Bajt16)) & Chr(Hex_Dec(Bajt17)) & Chr(Hex_Dec(Bajt18)) & Chr(Hex_Dec(Bajt19)) & Chr(Hex_Dec(Bajt20)) & Chr(Hex_Dec(Bajt21)) & Chr(Hex_Dec(Bajt22)) & Chr(Hex_Dec(Bajt23)) & Chr(Hex_Dec(Bajt24)) & Chr(Hex_Dec(Bajt25))
 
             EP = New IPEndPoint(IPAddress.Parse(AdresBR), KodPort.Text)
+            Przyszlo_LAN = ""
             ' The thread is started before Send, and the wait loop below only reads Przyszlo_LAN.
             Czas = New Thread(AddressOf Receivedata)
             ' As a background thread it does not keep the process alive after the form closes.
@@ -120,7 +121,6 @@ Partial Public Class Konfiguracja
             aaa = Encoding.Default.GetBytes(WYSLIJ_LAN)
             Client.Send(aaa, aaa.Length, EP)
 
-            Przyszlo_LAN = ""
             ' Timer counts seconds since midnight, and storing it in an Integer rounds it. If
             ' Timer is 10.4, CzasStart is 10 and the wait ends at 12, after 1.6 s; if Timer is
             ' 10.6, CzasStart is 11 and the wait lasts 2.4 s.

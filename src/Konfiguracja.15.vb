@@ -111,6 +111,7 @@ Ponow:
 
         Remote = New System.Net.IPEndPoint(System.Net.IPAddress.Parse(AdresBR), KodPort.Text)
 
+        Przyszlo_LAN = ""
         ' The receiving thread starts before the send, so a fast reply is not missed.
         t = New System.Threading.Thread(AddressOf Receivedata) ' ta funkcja dziala teraz niezaleznie
         t.IsBackground = True
@@ -118,8 +119,6 @@ Ponow:
 
         sendbytes = System.Text.Encoding.Default.GetBytes(SendString)
         Client.Send(sendbytes, sendbytes.Length, Remote)
-
-        Przyszlo_LAN = ""
 
         ' Timer counts seconds since midnight and storing it in an Integer rounds it, so the
         ' window lasts about 1.5 to 2.5 seconds.

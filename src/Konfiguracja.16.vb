@@ -129,13 +129,13 @@ Partial Public Class Konfiguracja
             ' code page each character turns back into its own byte value.
             Cap = Chr(Hex_Dec(Par_Start)) & Chr(Hex_Dec(Par_Start_Adres_Temperatura)) & Chr(Hex_Dec(Par_kod_cmd)) & Chr(Hex_Dec(Par_nr_par_L)) & Chr(Hex_Dec(Par_nr_par_H)) & Chr(Hex_Dec(Par_param1)) & Chr(Hex_Dec(Par_param2)) & Chr(Hex_Dec(Par_param3)) & Chr(Hex_Dec(Par_param4)) & Chr(Hex_Dec(Par_param5)) & Chr(Hex_Dec(Par_param6)) & Chr(Hex_Dec(Par_param7)) & Chr(Hex_Dec(Par_param8)) & Chr(Hex_Dec(Par_param9)) & Chr(Hex_Dec(Par_param10)) & Chr(Hex_Dec(Par_param11)) & Chr(Hex_Dec(Par_param12)) & Chr(Hex_Dec(Par_param13)) & Chr(Hex_Dec(Par_param14)) & Chr(Hex_Dec(Par_param15)) & Chr(Hex_Dec(Par_param16)) & Chr(Hex_Dec(Par_param17)) & Chr(Hex_Dec(Par_param18)) & Chr(Hex_Dec(CRC_Hx)) & Chr(Hex_Dec(CRC_Lx))
             Dim IP_Net As New IPEndPoint(IPAddress.Parse(AdresBR), KodPort.Text)
+            Przyszlo_LAN = ""
             ' The receive thread starts before the send so that a fast reply is not missed.
             Dim ReceiveThread As New System.Threading.Thread(New ThreadStart(AddressOf Receivedata))
             ReceiveThread.IsBackground = True
             ReceiveThread.Start()
             SendBuffer = System.Text.Encoding.Default.GetBytes(Cap)
             Client.Send(SendBuffer, SendBuffer.Length, IP_Net)
-            Przyszlo_LAN = ""
             ' CzasStart holds Timer rounded to whole seconds, so the wait lasts roughly 1.5 to 2.5
             ' seconds.
             CzasStart = DateAndTime.Timer

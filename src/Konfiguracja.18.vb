@@ -103,13 +103,13 @@ Dane:
 
         Dim dane_do_wyslania As String = (Chr(Hex_Dec(StartA)) & Chr(Hex_Dec(StartB)) & Chr(Hex_Dec(JakieDane)) & Chr(Hex_Dec(Adres_Karty)) & Chr(Hex_Dec(DaneField1)) & Chr(Hex_Dec(DaneField2)) & Chr(Hex_Dec(DaneField3)) & Chr(Hex_Dec(DaneField4)) & Chr(Hex_Dec(DaneField5)) & Chr(Hex_Dec(DaneField6)) & Chr(Hex_Dec(DaneField7)) & Chr(Hex_Dec(DaneField8)) & Chr(Hex_Dec(DaneField9)) & Chr(Hex_Dec(DaneField10)) & Chr(Hex_Dec(DaneField11)) & Chr(Hex_Dec(DaneField12)) & Chr(Hex_Dec(DaneField13)) & Chr(Hex_Dec(DaneField14)) & Chr(Hex_Dec(DaneField15)) & Chr(Hex_Dec(DaneField16)) & Chr(Hex_Dec(DaneField17)) & Chr(Hex_Dec(DaneField18)) & Chr(Hex_Dec(DaneField19)) & Chr(Hex_Dec(DaneField23)) & Chr(Hex_Dec(DaneField24)))
         Dim sendEP As IPEndPoint = New IPEndPoint(IPAddress.Parse(AdresBR), KodPort.Text)
+        Przyszlo_LAN = ""
         ' The receive thread starts before the send, so an early reply is not missed.
         Dim receiveThread As New Thread(AddressOf Receivedata)
         receiveThread.IsBackground = True
         receiveThread.Start()
         buf = Encoding.Default.GetBytes(dane_do_wyslania)
         Client.Send(buf, buf.Length, sendEP)
-        Przyszlo_LAN = ""
 
 x1:
         ' Timer counts seconds since midnight. CzasStart is an Integer, so the wait lasts roughly

@@ -203,6 +203,7 @@ RED:
         LiczbaCCITTdoPoliczeniaASCII = Od1ASCII & Od2ASCII & Od3ASCII & Od4ASCII & Od5ASCII & Od6ASCII & Od7ASCII & Od8ASCII & Od9ASCII & Od10ASCII & Od11ASCII & Od12ASCII & Od13ASCII & Od14ASCII & Od15ASCII & Od16ASCII & Od17ASCII & Od18ASCII & Od19ASCII & Od20ASCII & Od21ASCII & Od22ASCII & Od23ASCII & Od24ASCII & Od25ASCII
 
         remoteIPEndPoint = New System.Net.IPEndPoint(System.Net.IPAddress.Parse(AdresBR), CType(KodPort.Text, Int32))
+        Przyszlo_LAN = ""
         ' The receiver starts before Send so that an early reply is not missed. It runs as a
         ' background thread so it does not keep the process alive at exit.
         T = New Threading.Thread(AddressOf Receivedata)
@@ -214,8 +215,6 @@ RED:
 
         Data = System.Text.Encoding.Default.GetBytes(LiczbaCCITTdoPoliczeniaASCII)
         Client.Send(Data, Data.Length, remoteIPEndPoint)
-
-        Przyszlo_LAN = ""
 
         ' Timer counts seconds since midnight, and CInt rounds, so the wait lasts roughly 1.5 to
         ' 2.5 seconds.
