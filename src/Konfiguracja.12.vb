@@ -66,6 +66,8 @@ Partial Public Class Konfiguracja
             Od16A = ""
             Od17A = ""
             Od18A = ""
+            Od24A = ""
+            Od25A = ""
 
             Przyszlo_LAN = ""
 

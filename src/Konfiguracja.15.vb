@@ -60,6 +60,8 @@ Ponow:
         Od16A = ""
         Od17A = ""
         Od18A = ""
+        Od24A = ""
+        Od25A = ""
 
         Przyszlo_LAN = ""
 

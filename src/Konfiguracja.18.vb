@@ -63,6 +63,8 @@ login:
         Od16A = ""
         Od17A = ""
         Od18A = ""
+        Od24A = ""
+        Od25A = ""
         Przyszlo_LAN = ""
 
         ' The frame is 25 bytes: EB BB 55, the lock address, 19 zero data bytes, then the two CRC

@@ -71,6 +71,8 @@ RED:
         Od16A = ""
         Od17A = ""
         Od18A = ""
+        Od24A = ""
+        Od25A = ""
         Przyszlo_LAN = ""
 
         Dim T As Threading.Thread
