@@ -331,6 +331,10 @@ Brawo:
         If x = 1 Then
 
             X_Kasowanie_Zdarzen_RAM()
+            If Blad_Odczytu_Danych = "tak" Then
+                MsgBox("błąd odczytu danych", MsgBoxStyle.Critical, "Zalvanix")
+                Exit Sub
+            End If
         Else
             Exit Sub
         End If
@@ -351,6 +355,10 @@ Brawo:
 
         If x = 1 Then
             X_Kasowanie_PIN()
+            If Blad_Odczytu_Danych = "tak" Then
+                MsgBox("błąd odczytu danych", MsgBoxStyle.Critical, "Zalvanix")
+                Exit Sub
+            End If
         Else
             Exit Sub
         End If
@@ -388,6 +396,10 @@ Brawo:
         If x = 1 Then
 
             X_Kasowanie_Zdarzen_RAM()
+            If Blad_Odczytu_Danych = "tak" Then
+                MsgBox("błąd odczytu danych", MsgBoxStyle.Critical, "Zalvanix")
+                Exit Sub
+            End If
         Else
             Exit Sub
         End If
@@ -407,6 +419,10 @@ Brawo:
 
         If x = 1 Then
             X_Kasowanie_Kart()
+            If Blad_Odczytu_Danych = "tak" Then
+                MsgBox("błąd odczytu danych", MsgBoxStyle.Critical, "Zalvanix")
+                Exit Sub
+            End If
         Else
             Exit Sub
         End If
@@ -428,6 +444,10 @@ Brawo:
         If x = 1 Then
 
             X_Kasowanie_PIN()
+            If Blad_Odczytu_Danych = "tak" Then
+                MsgBox("błąd odczytu danych", MsgBoxStyle.Critical, "Zalvanix")
+                Exit Sub
+            End If
         Else
             Exit Sub
         End If
@@ -446,6 +466,10 @@ Brawo:
         If x = 1 Then
 
             X_Kasowanie_Zdarzen_RAM()
+            If Blad_Odczytu_Danych = "tak" Then
+                MsgBox("błąd odczytu danych", MsgBoxStyle.Critical, "Zalvanix")
+                Exit Sub
+            End If
         Else
             Exit Sub
         End If
@@ -467,6 +491,10 @@ Brawo:
 
         If x = 1 Then
             X_Kasowanie_Kart()
+            If Blad_Odczytu_Danych = "tak" Then
+                MsgBox("błąd odczytu danych", MsgBoxStyle.Critical, "Zalvanix")
+                Exit Sub
+            End If
 
         Else
             Exit Sub
