@@ -219,7 +219,7 @@ Wyj_Od_wyszuk_karty:
 
         PytanieKasa.Open(Licznik_na_razie, ConKasa, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
         Dim Nr_karty_z_bazy As String = "0"
-        Do Until PytanieKasa.EOF
+        Do Until PytanieKasa.State <> ADODB.ObjectStateEnum.adStateOpen OrElse PytanieKasa.EOF
             ' For example, Ktora = 3 selects column L3. That column is reset in every row of the
             ' hotel table.
             Nr_karty_z_bazy = "L" & Ktora & ""

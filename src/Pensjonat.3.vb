@@ -325,7 +325,7 @@ Partial Public Class Pensjonat
                 .ActiveConnection = Conn
                 .Open(SQL, Conn, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
 
-                Do While Not RS.EOF
+                Do While RS.State = ADODB.ObjectStateEnum.adStateOpen AndAlso Not RS.EOF
                     .Delete(AffectEnum.adAffectCurrent)
                     .Update()
                     .MoveNext()

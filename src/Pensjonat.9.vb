@@ -95,7 +95,7 @@ Partial Public Class Pensjonat
         Dim recosetowy1 As New ADODB.Recordset
         recosetowy1.ActiveConnection = AdoConnect1
         recosetowy1.Open("SELECT * FROM piny ORDER BY Lp", AdoConnect1, 3, 3)
-        While Not recosetowy1.EOF
+        While recosetowy1.State = ADODB.ObjectStateEnum.adStateOpen AndAlso Not recosetowy1.EOF
             If "" & recosetowy1.Fields("Dep_linia").Value = CStr(Ktora) Then
                 Tabela_Piny.Rows.Add(recosetowy1.Fields("Lp").Value, recosetowy1.Fields("Data").Value, recosetowy1.Fields("Skr_numer").Value, recosetowy1.Fields("Pin").Value, _
                     recosetowy1.Fields("Dep_linia").Value, recosetowy1.Fields("Dep_AdresBR").Value, recosetowy1.Fields("Dep_PortBR").Value)
@@ -117,7 +117,7 @@ Partial Public Class Pensjonat
         Dim recosetowy1 As New ADODB.Recordset
         recosetowy1.ActiveConnection = AdoConnect1
         recosetowy1.Open("SELECT * FROM hotel WHERE [Typ] = 'G' ORDER BY Lp", AdoConnect1, 3, 3)
-        While Not recosetowy1.EOF
+        While recosetowy1.State = ADODB.ObjectStateEnum.adStateOpen AndAlso Not recosetowy1.EOF
             Tabela_Karty.Rows.Add(recosetowy1.Fields("Lp").Value, recosetowy1.Fields("NumKarty").Value, recosetowy1.Fields("Nazwisko").Value, _
                 recosetowy1.Fields("L" & Ktora).Value, recosetowy1.Fields("Wazna").Value)
             recosetowy1.MoveNext()
@@ -157,7 +157,7 @@ Partial Public Class Pensjonat
         Dim recosetowy1 As New ADODB.Recordset
         recosetowy1.ActiveConnection = AdoConnect1
         recosetowy1.Open("SELECT * FROM hotelgate ORDER BY Lp", AdoConnect1, 3, 3)
-        While Not recosetowy1.EOF
+        While recosetowy1.State = ADODB.ObjectStateEnum.adStateOpen AndAlso Not recosetowy1.EOF
             If recosetowy1.Fields("Typ").Value = "E2" Then
                 Tabela_Depozytory.Rows.Add(recosetowy1.Fields("Nazwa").Value, recosetowy1.Fields("Num").Value, recosetowy1.Fields("Adres").Value, recosetowy1.Fields("Port").Value)
             End If
