@@ -227,7 +227,7 @@ Partial Public Class Pensjonat
             While Not recosetowy1.EOF
 
                 Dim zmienna1 As String
-                zmienna1 = recosetowy1.Fields("Wazna").Value
+                zmienna1 = "" & recosetowy1.Fields("Wazna").Value
                 ' Values fill columns by position: Lp, NumKarty, Nazwisko, Typ, Wazna.
                 Tabela_Karty.Rows.Add(recosetowy1.Fields("Lp").Value, recosetowy1.Fields("NumKarty").Value, recosetowy1.Fields("Nazwisko").Value, recosetowy1.Fields("Typ").Value, zmienna1)
                 recosetowy1.MoveNext()
