@@ -9,9 +9,10 @@ Partial Public Class Pensjonat
                                                 ByVal e As System.EventArgs) _
                                                 Handles Klawisz_rezerwacje_zapisz.Click
 
-        ' Under On Error Resume Next a failing step does not stop the handler, so the later steps,
-        ' including the refresh and the date list, still run.
-        On Error Resume Next
+        ' A step that fails jumps to the handler at the end, which undoes the database changes and
+        ' leaves the form unlocked.
+        On Error GoTo Blad_zapisu
+        Dim polaczenie As New ADODB.Connection
         ' The database is written only when no guest number is loaded. Otherwise only the refresh
         ' and the date list below run.
         If Len(R_lp_gosc.Text) = 0 Then
@@ -28,14 +29,13 @@ Partial Public Class Pensjonat
             Dim SQLGosc1 As String
             Dim SQLGosc2 As String
             Dim i As Integer
-            Dim polaczenie As ADODB.Connection
 
             ' The start date and PIN are stored in the user settings under the application title.
             SaveSetting(My.Application.Info.Title, "Properties", "ostatnia_data", R_data.Text)
             SaveSetting(My.Application.Info.Title, "Properties", "ostatni_PIN", R_numer.Text)
 
-            polaczenie = New ADODB.Connection
             polaczenie.Open(string_bazy)
+            polaczenie.BeginTrans()
             'wpis gościa do listy gości
             SQLGosc1 = "SELECT * FROM goscie ORDER BY Lp"
             Rekord1 = New ADODB.Recordset
@@ -86,6 +86,7 @@ Partial Public Class Pensjonat
                 i = i - 1
             Loop
             Rekord2.Close()
+            polaczenie.CommitTrans()
             polaczenie.Close()
         End If
 
@@ -110,14 +111,22 @@ Partial Public Class Pensjonat
 
         ' The arrival date is selected.
         cboDaty_pobytu.SelectedIndex = "0"
+        Exit Sub
 
+Blad_zapisu:
+        If polaczenie.State = ADODB.ObjectStateEnum.adStateOpen Then
+            polaczenie.RollbackTrans()
+            polaczenie.Close()
+        End If
+        MsgBox(Err.Description, MsgBoxStyle.Critical, "Zalvanix")
     End Sub
 
     Private Sub Klawisz_rezerwacje_usun_Click(ByVal sender As System.Object, _
                                               ByVal e As System.EventArgs) _
                                               Handles Klawisz_rezerwacje_usun.Click
 
-        On Error Resume Next
+        On Error GoTo Blad_usuwania
+        Dim polaczenie As New ADODB.Connection
         Dim odpowiedz As Short
         ' The PIN codes must be removed before the booking, so the user has to confirm this first.
         odpowiedz = MsgBox("Przed usunięciem rezerwacji należy usunąć kody PIN - czy kody zostały już usunięte ? ", MsgBoxStyle.YesNo, "Zalvanix")
@@ -126,15 +135,14 @@ Partial Public Class Pensjonat
         odpowiedz = MsgBox("czy usunąć rezerwację od dnia " & R_data.Text & " pokoju " & R_pokoj.Text & " na " & R_dni.Text & " dni", MsgBoxStyle.YesNo, "Zalvanix")
         If odpowiedz <> MsgBoxResult.Yes Then Exit Sub
 
-        Dim polaczenie As ADODB.Connection
         Dim Rekord1 As ADODB.Recordset
         Dim Rekord2 As ADODB.Recordset
         Dim SQLGosc1 As String
         Dim SQLGosc2 As String
         Dim i As Integer
         'usuniecie gościa z listy gości
-        polaczenie = New ADODB.Connection
         polaczenie.Open(string_bazy)
+        polaczenie.BeginTrans()
         ' Single quotes are doubled so a quote in the date or PIN cannot end the SQL string
         ' literal.
         SQLGosc1 = "SELECT * FROM goscie WHERE [Data] like '" & Replace(R_data.Text, "'", "''") & "' AND [Numer] like '" & Replace(R_numer.Text, "'", "''") & "'  ORDER BY Lp"
@@ -173,6 +181,7 @@ Partial Public Class Pensjonat
             i = i - 1
         Loop
         Rekord2.Close()
+        polaczenie.CommitTrans()
         polaczenie.Close()
         Wpisz_rezerwacje()
         R_lp_gosc.Text = ""
@@ -193,6 +202,14 @@ Partial Public Class Pensjonat
         Ramka_gosc.BackColor = System.Drawing.SystemColors.Control
         Ramka_gosc.Enabled = False
         Klawisz_rezerwacje_usun.Enabled = False
+        Exit Sub
+
+Blad_usuwania:
+        If polaczenie.State = ADODB.ObjectStateEnum.adStateOpen Then
+            polaczenie.RollbackTrans()
+            polaczenie.Close()
+        End If
+        MsgBox(Err.Description, MsgBoxStyle.Critical, "Zalvanix")
     End Sub
 
     ''' <summary>
