@@ -334,7 +334,7 @@ Partial Public Class Karty
 
             Do While rstListaKart.EOF <> True
 
-                Waznosc = rstListaKart.Fields("Wazna").Value
+                Waznosc = "" & rstListaKart.Fields("Wazna").Value
 
                 Tabela_Karty.Rows.Add(rstListaKart.Fields("Lp").Value, rstListaKart.Fields("Nazwisko").Value, rstListaKart.Fields("Typ").Value, Waznosc, rstListaKart.Fields("NumKarty").Value)
 

@@ -72,7 +72,7 @@ Partial Public Class Karty
 
                 While Rekord.EOF = False
 
-                    Waznosc = Rekord.Fields("Wazna").Value
+                    Waznosc = "" & Rekord.Fields("Wazna").Value
 
                     ' Values go in by position, so the grid's column order must be Lp, surname,
                     ' type, validity, card number.
