@@ -276,7 +276,7 @@ omin:
         rs.ActiveConnection = conn
         rs.Open(Sql, conn, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
 
-        If rs.RecordCount > 0 Then
+        If rs.State = ObjectStateEnum.adStateOpen AndAlso rs.RecordCount > 0 Then
             Do Until rs.EOF
                 Dim slow As String = rs.Fields("Wazna").Value
                 ' With an empty hour box, cards expiring today or later are skipped.

@@ -25,7 +25,7 @@ Partial Public Class Karty
             ' optimistic, which lets the row be updated.
             rs.Open(Zapytanie, po1, 3, 3)
 
-            If rs.RecordCount = 1 Then
+            If rs.State = ADODB.ObjectStateEnum.adStateOpen AndAlso rs.RecordCount = 1 Then
                 Ktora = i
                 TypBR = rs.Fields("Typ").Value
                 AdresBR = rs.Fields("Adres").Value
@@ -138,7 +138,7 @@ Partial Public Class Karty
             rs = New ADODB.Recordset
             rs.ActiveConnection = po1
             rs.Open(Zapytanie, po1, 3, 3)
-            If rs.RecordCount = 1 Then
+            If rs.State = ADODB.ObjectStateEnum.adStateOpen AndAlso rs.RecordCount = 1 Then
 
                 TypBR = rs.Fields("Typ").Value
                 AdresBR = rs.Fields("Adres").Value
@@ -397,7 +397,7 @@ Pocz:
         rs.ActiveConnection = po1
         rs.Open(Zapytanie, po1, 3, 3)
 
-        If rs.RecordCount = 1 Then
+        If rs.State = ADODB.ObjectStateEnum.adStateOpen AndAlso rs.RecordCount = 1 Then
             AdresBR = rs.Fields("Adres").Value
             PortBR = rs.Fields("Port").Value
             TypBR = rs.Fields("Typ").Value
