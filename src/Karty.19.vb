@@ -120,7 +120,6 @@ Partial Public Class Karty
             receiveThread.Start()
             ByteToSend = Encoding.[Default].GetBytes(SayHello)
             Client.Send(ByteToSend, ByteToSend.Length, RemoteIpEndPoint)
-            Przyszlo_LAN = ""
             CzasStart = DateAndTime.Timer
             ' CzasStart is an Integer, so Timer's seconds are rounded. At Timer 100.4 the wait is
             ' about 1.6 s, and at 100.6 it is about 2.4 s.

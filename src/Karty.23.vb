@@ -90,7 +90,6 @@ Partial Public Class Karty
         sendBytes = System.Text.Encoding.Default.GetBytes(ZdarzenieHEX)
 
         Client.Send(sendBytes, sendBytes.Length, Endpoint)
-        Przyszlo_LAN = ""
         CzasStart = CInt(DateAndTime.Timer)
         ' Timer counts seconds, so this waits about 2 seconds while still pumping UI events.
         Do Until (DateAndTime.Timer - CzasStart + 86401) Mod 86400 >= 3
