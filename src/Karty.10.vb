@@ -24,9 +24,8 @@ Partial Public Class Karty
         Dim ip_odbior As Thread
         Dim Bufor() As Byte
 
-        ' Any runtime error is skipped and execution continues with the next statement, so the
-        ' loop does not stop on a failed call.
-        On Error Resume Next
+        ' A runtime error ends the reading, sets Blad_Odczytu_Danych to "tak" and is shown.
+        On Error GoTo Blad_Czytania
         Client.Close()
 
         Client = New UdpClient(1007)
@@ -243,7 +242,11 @@ CALaZATRZYMANIAMG:
 CALaZATRZYMANIAGSUP:
 
         Tasma.Value = "0"
+        Exit Sub
 
+Blad_Czytania:
+        Blad_Odczytu_Danych = "tak"
+        MsgBox(Err.Description, MsgBoxStyle.Critical, "Zalvanix")
     End Sub
 
 End Class
