@@ -8,8 +8,8 @@ Partial Public Class Karty
 
 #Region "wpisz kartę"
     Private Sub Klawisz_Wpisz_karte_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_Wpisz_karte.Click
-        ' Any runtime error is skipped and execution resumes at the next statement, so the
-        ' readback check at the end is the only report of a failed write.
+        ' Any runtime error is skipped and execution resumes at the next statement, so besides the
+        ' card lookup the readback check at the end is the only report of a failed write.
         On Error Resume Next
         ' On E2 controllers this button writes staff cards only; guest cards are refused before
         ' any database access.
@@ -48,6 +48,12 @@ Partial Public Class Karty
             Dim nazwa_pola As String = "0"
             Dim uprawnienia_karty As String = ""
 
+            If rs.RecordCount <> 1 Then
+                rs.Close()
+                conn.Close()
+                MsgBox("Karta nie została wpisana do urządzenia", MsgBoxStyle.Critical, "Zalvanix")
+                Exit Sub
+            End If
             If rs.RecordCount = 1 Then
                 Karta = rs.Fields("NumKarty").Value
                 nazwa_pola = "L" & Ktora
@@ -157,6 +163,12 @@ Partial Public Class Karty
             Dim nazwa_pola As String = "0"
             Dim uprawnienia_karty As String = ""
 
+            If rs.RecordCount <> 1 Then
+                rs.Close()
+                conn.Close()
+                MsgBox("Karta nie została wpisana do urządzenia", MsgBoxStyle.Critical, "Zalvanix")
+                Exit Sub
+            End If
             If rs.RecordCount = 1 Then
                 Karta = rs.Fields("NumKarty").Value
                 nazwa_pola = "L" & Ktora
