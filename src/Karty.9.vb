@@ -4,12 +4,13 @@ Partial Public Class Karty
 
 
     Private Sub Usuniecie_jednej_karty_ze_wszystkich_sterownikow()
-        ' Errors are ignored here, so a failed query or write does not stop the loop and the
-        ' closing message still appears.
+        ' Errors do not stop the loop; a failed database step or controller write turns the
+        ' closing message into a failure report.
         On Error Resume Next
         Uprawnienia = "7F002400"
         Dim i As Integer = "0"
         Dim po1 As ADODB.Connection
+        Dim BladUsuwania As Boolean = False
         Do
             Tasma.Value = "0"
 
@@ -32,6 +33,7 @@ Partial Public Class Karty
                 PortBR = rs.Fields("Port").Value
                 StatusBR = rs.Fields("Status").Value
             Else
+                If rs.State <> ADODB.ObjectStateEnum.adStateOpen Then BladUsuwania = True
                 Ktora = "999"
             End If
             rs.Close()
@@ -41,12 +43,14 @@ Partial Public Class Karty
 
                 ' Autonumer must already hold the card's Lp, set when the card was looked up.
                 Dim Zapytanie1 = "SELECT * FROM hotel WHERE [Lp] LIKE '" & Autonumer & "' ORDER BY Lp"
+                ' Only errors of the card record from here on count as a failed withdrawal.
+                Err.Clear()
                 Dim rs1 As ADODB.Recordset
                 rs1 = New ADODB.Recordset
                 rs1.ActiveConnection = po1
                 rs1.Open(Zapytanie1, po1, 3, 3)
-                ' This is read before the count check. When no row matches, the read fails
-                ' silently and Karta keeps its previous value.
+                ' This is read before the count check. When no row matches, the read fails,
+                ' Karta keeps its previous value and the withdrawal is reported as failed.
                 Karta = rs1.Fields("NumKarty").Value
                 Dim Fie As String
                 Fie = "0"
@@ -60,6 +64,7 @@ Partial Public Class Karty
                     Tabela_Karty.CurrentRow.Cells("Ważna").Value = ""
                 End If
                 rs1.Update()
+                If Err.Number <> 0 Then BladUsuwania = True
                 rs1.Close()
             End If
             po1.Close()
@@ -67,6 +72,7 @@ Partial Public Class Karty
             ' not visited.
             If Ktora <> "999" And TypBR <> "B5" Then
                 Wpisanie_jednej_karty_do_jednego_sterownika()
+                If Blad_Odczytu_Danych = "tak" Then BladUsuwania = True
                 Tasma.Value = "0"
             Else
                 Exit Do
@@ -75,7 +81,11 @@ Partial Public Class Karty
         Loop
 
         Tabela_Karty.Refresh()
-        MsgBox("Karta została usunięta ze wszystkich urządzeń", MsgBoxStyle.Information, "Zalvanix")
+        If BladUsuwania Then
+            MsgBox("Nie udało się usunąć karty ze wszystkich urządzeń", MsgBoxStyle.Critical, "Zalvanix")
+        Else
+            MsgBox("Karta została usunięta ze wszystkich urządzeń", MsgBoxStyle.Information, "Zalvanix")
+        End If
         Tasma.Value = "0"
 
     End Sub
