@@ -87,7 +87,7 @@ BLAD_DANYCH_PONOWNY_ODCZYT:
         CzasStart = DateAndTime.Timer
 LABKARTY:
 
-        If (DateAndTime.Timer - CzasStart + 86401) Mod 86400 >= 3 Then GoTo czekaj44ab5bu
+        If (DateAndTime.Timer - CzasStart + 86401) Mod 86400 >= 3 Then GoTo Koniec_czekania
         ' Keeps the form responsive while Przyszlo_LAN is polled in this loop.
         Application.DoEvents()
         ' At least 36 characters must follow Pozycja, enough for 18 two-character pairs.
@@ -140,7 +140,7 @@ LABKARTY:
             End If
         End If
         GoTo labkarty
-czekaj44ab5bu:
+Koniec_czekania:
 Dalej7:
         ' Each attempt starts its own receive thread, so the old one is stopped before a retry or
         ' exit.

@@ -21,7 +21,7 @@ Partial Public Class Konfiguracja
         p = "0"
 ' Each pass clears the decoded fields and the received text, so a reply left from an earlier
 ' attempt cannot pass the check.
-ddd:
+Nowa_proba:
         Od1 = 0
         Od2 = 0
         Od3 = 0
@@ -175,7 +175,7 @@ ddd:
         Client = New UdpClient(1007)
         ' Tasma's Maximum must allow 10.
         Tasma.Value = p
-        GoTo ddd
+        GoTo Nowa_proba
     End Sub
 End Class
 End Namespace

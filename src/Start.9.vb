@@ -34,7 +34,7 @@ Partial Public Class Start
         Dim Licznik As Integer = "4"
 leci:
         ' Clears the reply fields so values left from an earlier attempt are never checked at
-        ' pijrs556.
+        ' Sprawdz_sume.
         Od1 = 0 : Od2 = 0 : Od3 = 0 : Od4 = 0 : Od5 = 0
         Od6 = 0 : Od7 = 0 : Od8 = 0 : Od9 = 0 : Od10 = 0
 
@@ -135,11 +135,11 @@ leci:
                     ' sending.
                     LiczbaCCITTdoPoliczenia = Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & "0000"
                     LICZENIE_CCITT_ELARM()
-                    GoTo pijrs556
+                    GoTo Sprawdz_sume
                 End If
             End If
         End While
-pijrs556:
+Sprawdz_sume:
         If (Od24A & Od25A) = (Dec_Hex(CRC_H) & Dec_Hex(CRC_L)) Then Exit Sub
         ' Gives up after the fourth resend.
         If Licznik = 0 Then Exit Sub
