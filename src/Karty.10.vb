@@ -24,9 +24,8 @@ Partial Public Class Karty
         Dim ip_odbior As Thread
         Dim Bufor() As Byte
 
-        ' Any runtime error is skipped and execution continues with the next statement, so the
-        ' loop does not stop on a failed call.
-        On Error Resume Next
+        ' A runtime error ends the reading, sets Blad_Odczytu_Danych to "tak" and is shown.
+        On Error GoTo Blad_Czytania
         Client.Close()
 
         Client = New UdpClient(1007)
@@ -114,7 +113,7 @@ ponows:
         Dim i1 As Integer = "0"
         ' Timer counts seconds, so with rounding the wait lasts between about 1.5 and 2.5 s.
         CzasStart = System.Math.Round(DateAndTime.Timer)
-        While CzasStart + 2 > DateAndTime.Timer
+        While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
             Application.DoEvents()
             ' Needs 36 characters from offset i1; i1 moves one character at a time until the
             ' header text matches.
@@ -243,7 +242,11 @@ CALaZATRZYMANIAMG:
 CALaZATRZYMANIAGSUP:
 
         Tasma.Value = "0"
+        Exit Sub
 
+Blad_Czytania:
+        Blad_Odczytu_Danych = "tak"
+        MsgBox(Err.Description, MsgBoxStyle.Critical, "Zalvanix")
     End Sub
 
 End Class

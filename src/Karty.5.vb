@@ -8,8 +8,8 @@ Partial Public Class Karty
 
 #Region "wpisz kartę"
     Private Sub Klawisz_Wpisz_karte_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_Wpisz_karte.Click
-        ' Any runtime error is skipped and execution resumes at the next statement, so the
-        ' readback check at the end is the only report of a failed write.
+        ' Any runtime error is skipped and execution resumes at the next statement, so besides the
+        ' card lookup the readback check at the end is the only report of a failed write.
         On Error Resume Next
         ' On E2 controllers this button writes staff cards only; guest cards are refused before
         ' any database access.
@@ -48,6 +48,12 @@ Partial Public Class Karty
             Dim nazwa_pola As String = "0"
             Dim uprawnienia_karty As String = ""
 
+            If rs.RecordCount <> 1 Then
+                rs.Close()
+                conn.Close()
+                MsgBox("Karta nie została wpisana do urządzenia", MsgBoxStyle.Critical, "Zalvanix")
+                Exit Sub
+            End If
             If rs.RecordCount = 1 Then
                 Karta = rs.Fields("NumKarty").Value
                 nazwa_pola = "L" & Ktora
@@ -157,6 +163,12 @@ Partial Public Class Karty
             Dim nazwa_pola As String = "0"
             Dim uprawnienia_karty As String = ""
 
+            If rs.RecordCount <> 1 Then
+                rs.Close()
+                conn.Close()
+                MsgBox("Karta nie została wpisana do urządzenia", MsgBoxStyle.Critical, "Zalvanix")
+                Exit Sub
+            End If
             If rs.RecordCount = 1 Then
                 Karta = rs.Fields("NumKarty").Value
                 nazwa_pola = "L" & Ktora
@@ -187,10 +199,10 @@ Partial Public Class Karty
             rs.Fields(nazwa_pola).Value = Uprawnienia
 
             If Bezterminowa.Checked = False Then
-                ' This takes the first 10 characters of the date as text in the current culture.
+                ' This builds the date as year, month and day with two-digit month and day.
                 ' The expiry scan reads it as yyyy-MM-dd.
-                rs.Fields("Wazna").Value = Mid(Do_dnia.Value, 1, 10)
-                Tabela_Karty.CurrentRow.Cells("Ważna").Value = Mid(Do_dnia.Value, 1, 10)
+                rs.Fields("Wazna").Value = Do_dnia.Value.Year & "-" & Mid((Do_dnia.Value.Month + 100), 2, 2) & "-" & Mid((Do_dnia.Value.Day + 100), 2, 2)
+                Tabela_Karty.CurrentRow.Cells("Ważna").Value = Do_dnia.Value.Year & "-" & Mid((Do_dnia.Value.Month + 100), 2, 2) & "-" & Mid((Do_dnia.Value.Day + 100), 2, 2)
             Else
                 rs.Fields("Wazna").Value = ""
                 Tabela_Karty.CurrentRow.Cells("Ważna").Value = ""
@@ -276,7 +288,7 @@ omin:
         rs.ActiveConnection = conn
         rs.Open(Sql, conn, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
 
-        If rs.RecordCount > 0 Then
+        If rs.State = ObjectStateEnum.adStateOpen AndAlso rs.RecordCount > 0 Then
             Do Until rs.EOF
                 Dim slow As String = rs.Fields("Wazna").Value
                 ' With an empty hour box, cards expiring today or later are skipped.

@@ -21,7 +21,7 @@ Partial Public Class Konfiguracja
         p = "0"
 ' Each pass clears the decoded fields and the received text, so a reply left from an earlier
 ' attempt cannot pass the check.
-ddd:
+Nowa_proba:
         Od1 = 0
         Od2 = 0
         Od3 = 0
@@ -99,7 +99,7 @@ ddd:
         CzasStart = DateAndTime.Timer
         ' CzasStart holds Timer rounded to whole seconds, so the window lasts about 1.5 to 2.5 s.
         ' DoEvents keeps the form responsive meanwhile.
-        Do While CzasStart + 2 > DateAndTime.Timer
+        Do While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
             Application.DoEvents()
             ' Needs 36 characters from offset n + 1 so all 18 two-character fields fit. n moves
             ' one character at a time to find the frame start.
@@ -175,7 +175,7 @@ ddd:
         Client = New UdpClient(1007)
         ' Tasma's Maximum must allow 10.
         Tasma.Value = p
-        GoTo ddd
+        GoTo Nowa_proba
     End Sub
 End Class
 End Namespace

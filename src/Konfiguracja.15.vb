@@ -60,6 +60,8 @@ Ponow:
         Od16A = ""
         Od17A = ""
         Od18A = ""
+        Od24A = ""
+        Od25A = ""
 
         Przyszlo_LAN = ""
 
@@ -111,6 +113,7 @@ Ponow:
 
         Remote = New System.Net.IPEndPoint(System.Net.IPAddress.Parse(AdresBR), KodPort.Text)
 
+        Przyszlo_LAN = ""
         ' The receiving thread starts before the send, so a fast reply is not missed.
         t = New System.Threading.Thread(AddressOf Receivedata) ' ta funkcja dziala teraz niezaleznie
         t.IsBackground = True
@@ -119,13 +122,11 @@ Ponow:
         sendbytes = System.Text.Encoding.Default.GetBytes(SendString)
         Client.Send(sendbytes, sendbytes.Length, Remote)
 
-        Przyszlo_LAN = ""
-
         ' Timer counts seconds since midnight and storing it in an Integer rounds it, so the
         ' window lasts about 1.5 to 2.5 seconds.
         CzasStart = DateAndTime.Timer
 Odbieranie:
-        While (CzasStart + 2) > DateAndTime.Timer
+        While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
             ' Keeps the window responsive while this loop polls Przyszlo_LAN.
             Application.DoEvents()
 

@@ -63,6 +63,8 @@ login:
         Od16A = ""
         Od17A = ""
         Od18A = ""
+        Od24A = ""
+        Od25A = ""
         Przyszlo_LAN = ""
 
         ' The frame is 25 bytes: EB BB 55, the lock address, 19 zero data bytes, then the two CRC
@@ -103,19 +105,19 @@ Dane:
 
         Dim dane_do_wyslania As String = (Chr(Hex_Dec(StartA)) & Chr(Hex_Dec(StartB)) & Chr(Hex_Dec(JakieDane)) & Chr(Hex_Dec(Adres_Karty)) & Chr(Hex_Dec(DaneField1)) & Chr(Hex_Dec(DaneField2)) & Chr(Hex_Dec(DaneField3)) & Chr(Hex_Dec(DaneField4)) & Chr(Hex_Dec(DaneField5)) & Chr(Hex_Dec(DaneField6)) & Chr(Hex_Dec(DaneField7)) & Chr(Hex_Dec(DaneField8)) & Chr(Hex_Dec(DaneField9)) & Chr(Hex_Dec(DaneField10)) & Chr(Hex_Dec(DaneField11)) & Chr(Hex_Dec(DaneField12)) & Chr(Hex_Dec(DaneField13)) & Chr(Hex_Dec(DaneField14)) & Chr(Hex_Dec(DaneField15)) & Chr(Hex_Dec(DaneField16)) & Chr(Hex_Dec(DaneField17)) & Chr(Hex_Dec(DaneField18)) & Chr(Hex_Dec(DaneField19)) & Chr(Hex_Dec(DaneField23)) & Chr(Hex_Dec(DaneField24)))
         Dim sendEP As IPEndPoint = New IPEndPoint(IPAddress.Parse(AdresBR), KodPort.Text)
+        Przyszlo_LAN = ""
         ' The receive thread starts before the send, so an early reply is not missed.
         Dim receiveThread As New Thread(AddressOf Receivedata)
         receiveThread.IsBackground = True
         receiveThread.Start()
         buf = Encoding.Default.GetBytes(dane_do_wyslania)
         Client.Send(buf, buf.Length, sendEP)
-        Przyszlo_LAN = ""
 
 x1:
         ' Timer counts seconds since midnight. CzasStart is an Integer, so the wait lasts roughly
         ' 1.5 to 2.5 seconds.
         CzasStart = DateAndTime.Timer
-        Do While CzasStart + 2 > DateAndTime.Timer
+        Do While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
             ' Keeps the form and progress bar responsive while waiting.
             Application.DoEvents()
             ' A full 25-byte reply is required before it is parsed.
@@ -217,7 +219,7 @@ Wyj_Od_wyszuk_karty:
 
         PytanieKasa.Open(Licznik_na_razie, ConKasa, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
         Dim Nr_karty_z_bazy As String = "0"
-        Do Until PytanieKasa.EOF
+        Do Until PytanieKasa.State <> ADODB.ObjectStateEnum.adStateOpen OrElse PytanieKasa.EOF
             ' For example, Ktora = 3 selects column L3. That column is reset in every row of the
             ' hotel table.
             Nr_karty_z_bazy = "L" & Ktora & ""

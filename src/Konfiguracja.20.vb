@@ -71,6 +71,8 @@ RED:
         Od16A = ""
         Od17A = ""
         Od18A = ""
+        Od24A = ""
+        Od25A = ""
         Przyszlo_LAN = ""
 
         Dim T As Threading.Thread
@@ -203,6 +205,7 @@ RED:
         LiczbaCCITTdoPoliczeniaASCII = Od1ASCII & Od2ASCII & Od3ASCII & Od4ASCII & Od5ASCII & Od6ASCII & Od7ASCII & Od8ASCII & Od9ASCII & Od10ASCII & Od11ASCII & Od12ASCII & Od13ASCII & Od14ASCII & Od15ASCII & Od16ASCII & Od17ASCII & Od18ASCII & Od19ASCII & Od20ASCII & Od21ASCII & Od22ASCII & Od23ASCII & Od24ASCII & Od25ASCII
 
         remoteIPEndPoint = New System.Net.IPEndPoint(System.Net.IPAddress.Parse(AdresBR), CType(KodPort.Text, Int32))
+        Przyszlo_LAN = ""
         ' The receiver starts before Send so that an early reply is not missed. It runs as a
         ' background thread so it does not keep the process alive at exit.
         T = New Threading.Thread(AddressOf Receivedata)
@@ -215,12 +218,10 @@ RED:
         Data = System.Text.Encoding.Default.GetBytes(LiczbaCCITTdoPoliczeniaASCII)
         Client.Send(Data, Data.Length, remoteIPEndPoint)
 
-        Przyszlo_LAN = ""
-
         ' Timer counts seconds since midnight, and CInt rounds, so the wait lasts roughly 1.5 to
         ' 2.5 seconds.
         CzasStart = CInt(DateAndTime.Timer)
-        Do While CzasStart + 2 > DateAndTime.Timer
+        Do While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
             Application.DoEvents()
 
             ' A reply is only parsed once at least 25 characters have arrived, which is one full
@@ -330,6 +331,10 @@ Brawo:
         If x = 1 Then
 
             X_Kasowanie_Zdarzen_RAM()
+            If Blad_Odczytu_Danych = "tak" Then
+                MsgBox("błąd odczytu danych", MsgBoxStyle.Critical, "Zalvanix")
+                Exit Sub
+            End If
         Else
             Exit Sub
         End If
@@ -350,6 +355,10 @@ Brawo:
 
         If x = 1 Then
             X_Kasowanie_PIN()
+            If Blad_Odczytu_Danych = "tak" Then
+                MsgBox("błąd odczytu danych", MsgBoxStyle.Critical, "Zalvanix")
+                Exit Sub
+            End If
         Else
             Exit Sub
         End If
@@ -387,6 +396,10 @@ Brawo:
         If x = 1 Then
 
             X_Kasowanie_Zdarzen_RAM()
+            If Blad_Odczytu_Danych = "tak" Then
+                MsgBox("błąd odczytu danych", MsgBoxStyle.Critical, "Zalvanix")
+                Exit Sub
+            End If
         Else
             Exit Sub
         End If
@@ -406,6 +419,10 @@ Brawo:
 
         If x = 1 Then
             X_Kasowanie_Kart()
+            If Blad_Odczytu_Danych = "tak" Then
+                MsgBox("błąd odczytu danych", MsgBoxStyle.Critical, "Zalvanix")
+                Exit Sub
+            End If
         Else
             Exit Sub
         End If
@@ -427,6 +444,10 @@ Brawo:
         If x = 1 Then
 
             X_Kasowanie_PIN()
+            If Blad_Odczytu_Danych = "tak" Then
+                MsgBox("błąd odczytu danych", MsgBoxStyle.Critical, "Zalvanix")
+                Exit Sub
+            End If
         Else
             Exit Sub
         End If
@@ -445,6 +466,10 @@ Brawo:
         If x = 1 Then
 
             X_Kasowanie_Zdarzen_RAM()
+            If Blad_Odczytu_Danych = "tak" Then
+                MsgBox("błąd odczytu danych", MsgBoxStyle.Critical, "Zalvanix")
+                Exit Sub
+            End If
         Else
             Exit Sub
         End If
@@ -466,6 +491,10 @@ Brawo:
 
         If x = 1 Then
             X_Kasowanie_Kart()
+            If Blad_Odczytu_Danych = "tak" Then
+                MsgBox("błąd odczytu danych", MsgBoxStyle.Critical, "Zalvanix")
+                Exit Sub
+            End If
 
         Else
             Exit Sub

@@ -86,6 +86,8 @@ Partial Public Class Pensjonat
         Od16A = ""
         Od17A = ""
         Od18A = ""
+        Od24A = ""
+        Od25A = ""
 
 
         Przyszlo_LAN = ""
@@ -220,6 +222,7 @@ Partial Public Class Pensjonat
         ' load them.
         Adr = New IPEndPoint(IPAddress.Parse(AdresBR), CInt(PortBR))
 
+        Przyszlo_LAN = ""
         ' Started before Send so the receive thread is already running when the unit answers.
         T = New Threading.Thread(AddressOf Receivedata)
         T.IsBackground = True
@@ -228,12 +231,11 @@ Partial Public Class Pensjonat
         Bys = System.Text.Encoding.Default.GetBytes(Polecenie_LAN)
         Client.Send(Bys, Bys.Length, Adr)
 
-        Przyszlo_LAN = ""
         CzasStart = CInt(DateAndTime.Timer)
         ' CInt rounds the timer to the nearest second, so the wait is between about 1.5 and 2.5 s.
         ' For example, Timer 100.6 gives a start of 101, so the loop runs until 103, which is 2.4
         ' s. DoEvents keeps the form responsive while the reply is awaited.
-        Do While CzasStart + 2 > DateAndTime.Timer
+        Do While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3
             Application.DoEvents()
             ' A full reply is 25 bytes; shorter input keeps waiting.
             If Len(Przyszlo_LAN) > 24 Then
@@ -323,7 +325,7 @@ Partial Public Class Pensjonat
                 .ActiveConnection = Conn
                 .Open(SQL, Conn, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
 
-                Do While Not RS.EOF
+                Do While RS.State = ADODB.ObjectStateEnum.adStateOpen AndAlso Not RS.EOF
                     .Delete(AffectEnum.adAffectCurrent)
                     .Update()
                     .MoveNext()

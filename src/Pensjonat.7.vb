@@ -223,11 +223,11 @@ Partial Public Class Pensjonat
         recosetowy1.ActiveConnection = AdoConnect1
         ' Cursor type 3 is a static cursor, so RecordCount gives the real row count below.
         recosetowy1.Open(STR_SQL1, AdoConnect1, 3, 3)
-        If recosetowy1.RecordCount > 0 Then
+        If recosetowy1.State = ADODB.ObjectStateEnum.adStateOpen AndAlso recosetowy1.RecordCount > 0 Then
             While Not recosetowy1.EOF
 
                 Dim zmienna1 As String
-                zmienna1 = recosetowy1.Fields("Wazna").Value
+                zmienna1 = "" & recosetowy1.Fields("Wazna").Value
                 ' Values fill columns by position: Lp, NumKarty, Nazwisko, Typ, Wazna.
                 Tabela_Karty.Rows.Add(recosetowy1.Fields("Lp").Value, recosetowy1.Fields("NumKarty").Value, recosetowy1.Fields("Nazwisko").Value, recosetowy1.Fields("Typ").Value, zmienna1)
                 recosetowy1.MoveNext()
@@ -274,7 +274,7 @@ Partial Public Class Pensjonat
         Dim ktory_wiersz As Integer
         ktory_wiersz = 0
 
-        While Not recosetowy.EOF
+        While recosetowy.State = ADODB.ObjectStateEnum.adStateOpen AndAlso Not recosetowy.EOF
 
             ' Values fill columns by position: date, Dz_tyg, then L00G0 to L00G7.
             Tabela_rezerwacje.Rows.Add(recosetowy.Fields("Data").Value, recosetowy.Fields("Dz_tyg").Value, recosetowy.Fields("L00G0").Value, recosetowy.Fields("L00G1").Value, recosetowy.Fields("L00G2").Value, recosetowy.Fields("L00G3").Value, recosetowy.Fields("L00G4").Value, recosetowy.Fields("L00G5").Value, recosetowy.Fields("L00G6").Value, recosetowy.Fields("L00G7").Value)

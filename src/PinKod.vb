@@ -27,7 +27,7 @@ Public Class PinKod
         rs = New ADODB.Recordset
         rs.ActiveConnection = db
         rs.Open(Sql, db, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
-        If rs.RecordCount > 0 Then
+        If rs.State = ADODB.ObjectStateEnum.adStateOpen AndAlso rs.RecordCount > 0 Then
             Do Until rs.EOF
                 ' Lp fills both the first column and the hidden-purpose KodPrac column.
                 ' TabelaZA_Click reads KodPrac back as the record key.
@@ -145,7 +145,7 @@ Public Class PinKod
             ' NumKarty must be exactly 8 characters for card login. Mid(szyfr, 2) strips the "A"
             ' again.
             If Len(szyfr) = "9" Then
-                If Logowanie_karta.Checked = True Then
+                If Logowanie_karta.Checked = True And StatusPinBrakDostepu.Checked = False Then
                     rs.Fields("PinKarta").Value = Mid(szyfr, 2)
                 Else
                     rs.Fields("PinKarta").Value = ""

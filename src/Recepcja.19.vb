@@ -9,7 +9,7 @@ Partial Public Class Recepcja
 
 
     Private Sub Czytanie_linii_LAN()
-        On Error Resume Next
+        On Error GoTo 2099
         Tasma.Value = 0
         Tasma.Maximum = 11
         Dim WszystkieBajty As Byte()
@@ -63,7 +63,7 @@ Partial Public Class Recepcja
         CzasStart = DateAndTime.Timer
 2003:
         'Odebranie danych z UDP
-        While CzasStart + 2 > DateAndTime.Timer 'niech dziala tak przez 2 sekundy
+        While (DateAndTime.Timer - CzasStart + 86401) Mod 86400 < 3 'niech dziala tak przez 2 sekundy
             Application.DoEvents()
 
 
@@ -204,6 +204,12 @@ Partial Public Class Recepcja
         GoTo 2001
 2050:
         Tasma.Value = "0"
+        Exit Sub
+2099:
+        Blad_Odczytu_Danych = "tak"
+        FileClose(1)
+        If Br IsNot Nothing Then Br.Abort()
+        Tasma.Value = 0
     End Sub
 
 End Class

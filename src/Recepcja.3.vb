@@ -110,7 +110,7 @@ Partial Public Class Recepcja
             R_pokoj.Text = Tabela_rezerwacje.Columns(kolumna).HeaderText
             ' Finds the room in Tabela_Pokoje by the column header and takes its line and GS
             ' values from that row.
-            For i = 0 To Tabela_Pokoje.Rows.Count()
+            For i = 0 To Tabela_Pokoje.Rows.Count() - 1
                 If Tabela_Pokoje.Rows(i).Cells("Pokoj").Value = R_pokoj.Text Then
                     Tabela_Pokoje.Rows(i).Selected = True
                     Tabela_Pokoje.RowsDefaultCellStyle.SelectionBackColor = System.Drawing.Color.Yellow
@@ -152,7 +152,7 @@ Partial Public Class Recepcja
             R_data.Text = Tabela_rezerwacje.Rows(wiersz).Cells(0).Value
             R_pokoj.Text = Tabela_rezerwacje.Columns(kolumna).HeaderText
 
-            For i = 0 To Tabela_Pokoje.Rows.Count()
+            For i = 0 To Tabela_Pokoje.Rows.Count() - 1
                 If Tabela_Pokoje.Rows(i).Cells("Pokoj").Value = R_pokoj.Text Then
                     Tabela_Pokoje.Rows(i).Selected = True
                     Tabela_Pokoje.RowsDefaultCellStyle.SelectionBackColor = System.Drawing.Color.Yellow
@@ -271,9 +271,9 @@ Partial Public Class Recepcja
         Tasma.Value = 0
 
         ' The static cursor reports a real record count, so an empty result skips the loop.
-        If Baza_karta_recordset.RecordCount > 0 Then
+        If Baza_karta_recordset.State = ObjectStateEnum.adStateOpen AndAlso Baza_karta_recordset.RecordCount > 0 Then
             Do While Baza_karta_recordset.EOF = False
-                Dim Wazna As String = Baza_karta_recordset.Fields("Wazna").Value
+                Dim Wazna As String = "" & Baza_karta_recordset.Fields("Wazna").Value
                 Tabela_Karty.Rows.Add(Baza_karta_recordset.Fields("Lp").Value, Baza_karta_recordset.Fields("NumKarty").Value, Baza_karta_recordset.Fields("Nazwisko").Value, Baza_karta_recordset.Fields("Typ").Value, Wazna)
                 ' The bar advances by one step for each card row added.
                 Tasma.Value = Tasma.Value + 1
