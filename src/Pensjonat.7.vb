@@ -55,51 +55,9 @@ Partial Public Class Pensjonat
 
             Klawisz_rezerwacje_usun.Enabled = False
             Klawisz_rezerwacje_zapisz.Enabled = True
-            ' The two-digit prefix is the hour plus an offset picked by the last digit of the
-            ' seconds: 0 and 6 add 0, 1 and 7 add 30, 2 and 8 add 40, 3 and 9 add 50, 4 adds 60, 5
-            ' adds 70. For example, 14:05:37 gives 130+14=144, then "44", then "4405". The sum
-            ' stays between 100 and 193, so Mid(...,2,2) always yields two digits.
-            If Mid(100 + TimeOfDay.Second, 3, 1) = "0" Then
-                ' The number must stay four characters, because booked cells are later split with
-                ' Mid(...,1,4) into number and day count.
-                R_numer.Text = Mid(100 + TimeOfDay.Hour, 2, 2) & Mid(100 + TimeOfDay.Minute, 2, 2)
-            Else
-                If Mid(100 + TimeOfDay.Second, 3, 1) = "1" Then
-                    R_numer.Text = Mid(130 + TimeOfDay.Hour, 2, 2) & Mid(100 + TimeOfDay.Minute, 2, 2)
-                Else
-                    If Mid(100 + TimeOfDay.Second, 3, 1) = "2" Then
-                        R_numer.Text = Mid(140 + TimeOfDay.Hour, 2, 2) & Mid(100 + TimeOfDay.Minute, 2, 2)
-                    Else
-                        If Mid(100 + TimeOfDay.Second, 3, 1) = "3" Then
-                            R_numer.Text = Mid(150 + TimeOfDay.Hour, 2, 2) & Mid(100 + TimeOfDay.Minute, 2, 2)
-                        Else
-                            If Mid(100 + TimeOfDay.Second, 3, 1) = "4" Then
-                                R_numer.Text = Mid(160 + TimeOfDay.Hour, 2, 2) & Mid(100 + TimeOfDay.Minute, 2, 2)
-                            Else
-                                If Mid(100 + TimeOfDay.Second, 3, 1) = "5" Then
-                                    R_numer.Text = Mid(170 + TimeOfDay.Hour, 2, 2) & Mid(100 + TimeOfDay.Minute, 2, 2)
-                                Else
-                                    If Mid(100 + TimeOfDay.Second, 3, 1) = "6" Then
-                                        R_numer.Text = Mid(100 + TimeOfDay.Hour, 2, 2) & Mid(100 + TimeOfDay.Minute, 2, 2)
-                                    Else
-                                        If Mid(100 + TimeOfDay.Second, 3, 1) = "7" Then
-                                            R_numer.Text = Mid(130 + TimeOfDay.Hour, 2, 2) & Mid(100 + TimeOfDay.Minute, 2, 2)
-                                        Else
-                                            If Mid(100 + TimeOfDay.Second, 3, 1) = "8" Then
-                                                R_numer.Text = Mid(140 + TimeOfDay.Hour, 2, 2) & Mid(100 + TimeOfDay.Minute, 2, 2)
-                                            Else
-                                                If Mid(100 + TimeOfDay.Second, 3, 1) = "9" Then
-                                                    R_numer.Text = Mid(150 + TimeOfDay.Hour, 2, 2) & Mid(100 + TimeOfDay.Minute, 2, 2)
-                                                End If
-                                            End If
-                                        End If
-                                    End If
-                                End If
-                            End If
-                        End If
-                    End If
-                End If
-            End If
+            ' The number must stay four characters, because booked cells are later split with
+            ' Mid(...,1,4) into number and day count.
+            R_numer.Text = Losowy_PIN()
 
             Dim STR_SQL As String
             ' Only the first row by Lp is read into the boxes.

@@ -21,35 +21,7 @@ Partial Public Class Pensjonat
         Dim Nadac As Byte()
         Dim Wpisuje As Integer
         Dim Para As String = ""
-        If Mid(100 + TimeOfDay.Second, 3, 1) = "0" Then
-            Para = Mid(100 + TimeOfDay.Hour, 2, 2) & Mid(100 + TimeOfDay.Minute, 2, 2)
-        ElseIf Mid(100 + TimeOfDay.Second, 3, 1) = "1" Then
-            Para = Mid(130 + TimeOfDay.Hour, 2, 2) & Mid(100 + TimeOfDay.Minute, 2, 2)
-
-        ElseIf Mid(100 + TimeOfDay.Second, 3, 1) = "2" Then
-            Para = Mid(140 + TimeOfDay.Hour, 2, 2) & Mid(100 + TimeOfDay.Minute, 2, 2)
-
-        ElseIf Mid(100 + TimeOfDay.Second, 3, 1) = "3" Then
-            Para = Mid(150 + TimeOfDay.Hour, 2, 2) & Mid(100 + TimeOfDay.Minute, 2, 2)
-
-        ElseIf Mid(100 + TimeOfDay.Second, 3, 1) = "4" Then
-            Para = Mid(160 + TimeOfDay.Hour, 2, 2) & Mid(100 + TimeOfDay.Minute, 2, 2)
-
-        ElseIf Mid(100 + TimeOfDay.Second, 3, 1) = "5" Then
-            Para = Mid(170 + TimeOfDay.Hour, 2, 2) & Mid(100 + TimeOfDay.Minute, 2, 2)
-
-        ElseIf Mid(100 + TimeOfDay.Second, 3, 1) = "6" Then
-            Para = Mid(100 + TimeOfDay.Hour, 2, 2) & Mid(100 + TimeOfDay.Minute, 2, 2)
-
-        ElseIf Mid(100 + TimeOfDay.Second, 3, 1) = "7" Then
-            Para = Mid(130 + TimeOfDay.Hour, 2, 2) & Mid(100 + TimeOfDay.Minute, 2, 2)
-
-        ElseIf Mid(100 + TimeOfDay.Second, 3, 1) = "8" Then
-            Para = Mid(140 + TimeOfDay.Hour, 2, 2) & Mid(100 + TimeOfDay.Minute, 2, 2)
-
-        ElseIf Mid(100 + TimeOfDay.Second, 3, 1) = "9" Then
-            Para = Mid(150 + TimeOfDay.Hour, 2, 2) & Mid(100 + TimeOfDay.Minute, 2, 2)
-        End If
+        Para = Losowy_PIN()
         Pin1 = Mid(Para, 1, 2)
         Pin2 = Mid(Para, 3, 2)
         If Rok_rezerwacji & Miesiac_rezerwacji & Dzien_rezerwacji = "20991231" Then

@@ -57,32 +57,8 @@ Partial Public Class Recepcja
             Klawisz_rezerwacje_usun.Enabled = False
             Klawisz_rezerwacje_zapisz.Enabled = True
 
-            ' The units digit of the current second picks how much is added to the hour before its
-            ' last two digits are taken, and the minute follows zero-padded, so the number is
-            ' always four digits. Example: 09:05:37 gives digit "7", then 130 + 9 = 139 gives
-            ' "39", and 105 gives "05", so the number is "3905". Digits 6 to 9 repeat the offsets
-            ' of 0 to 3.
-            If Mid(100 + TimeOfDay.Second, 3, 1) = "0" Then
-                R_numer.Text = Mid(100 + TimeOfDay.Hour, 2, 2) & Mid(100 + TimeOfDay.Minute, 2, 2)
-            ElseIf Mid(100 + TimeOfDay.Second, 3, 1) = "1" Then
-                R_numer.Text = Mid(130 + TimeOfDay.Hour, 2, 2) & Mid(100 + TimeOfDay.Minute, 2, 2)
-            ElseIf Mid(100 + TimeOfDay.Second, 3, 1) = "2" Then
-                R_numer.Text = Mid(140 + TimeOfDay.Hour, 2, 2) & Mid(100 + TimeOfDay.Minute, 2, 2)
-            ElseIf Mid(100 + TimeOfDay.Second, 3, 1) = "3" Then
-                R_numer.Text = Mid(150 + TimeOfDay.Hour, 2, 2) & Mid(100 + TimeOfDay.Minute, 2, 2)
-            ElseIf Mid(100 + TimeOfDay.Second, 3, 1) = "4" Then
-                R_numer.Text = Mid(160 + TimeOfDay.Hour, 2, 2) & Mid(100 + TimeOfDay.Minute, 2, 2)
-            ElseIf Mid(100 + TimeOfDay.Second, 3, 1) = "5" Then
-                R_numer.Text = Mid(170 + TimeOfDay.Hour, 2, 2) & Mid(100 + TimeOfDay.Minute, 2, 2)
-            ElseIf Mid(100 + TimeOfDay.Second, 3, 1) = "6" Then
-                R_numer.Text = Mid(100 + TimeOfDay.Hour, 2, 2) & Mid(100 + TimeOfDay.Minute, 2, 2)
-            ElseIf Mid(100 + TimeOfDay.Second, 3, 1) = "7" Then
-                R_numer.Text = Mid(130 + TimeOfDay.Hour, 2, 2) & Mid(100 + TimeOfDay.Minute, 2, 2)
-            ElseIf Mid(100 + TimeOfDay.Second, 3, 1) = "8" Then
-                R_numer.Text = Mid(140 + TimeOfDay.Hour, 2, 2) & Mid(100 + TimeOfDay.Minute, 2, 2)
-            ElseIf Mid(100 + TimeOfDay.Second, 3, 1) = "9" Then
-                R_numer.Text = Mid(150 + TimeOfDay.Hour, 2, 2) & Mid(100 + TimeOfDay.Minute, 2, 2)
-            End If
+            ' Four random digits, the guest's PIN on the room doors.
+            R_numer.Text = Losowy_PIN()
 
             Dim Baza_connection As New Connection
             Baza_connection.Open(string_bazy)

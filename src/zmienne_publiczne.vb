@@ -93,6 +93,15 @@ Module Zmienne_publiczne
         Return Liczba
     End Function
 
+    ' Four digits from the system's cryptographic generator, so that a PIN can't be worked out
+    ' from the time it was made.
+    Function Losowy_PIN() As String
+        Dim Bajty(3) As Byte
+        Dim Generator As New System.Security.Cryptography.RNGCryptoServiceProvider
+        Generator.GetBytes(Bajty)
+        Return Mid(10000 + BitConverter.ToUInt32(Bajty, 0) Mod 10000, 2, 4)
+    End Function
+
     Function Hex_Dec(ByVal Znak)
         On Error Resume Next
         Dim a3 As String

@@ -66,6 +66,14 @@ Public Class PensjonatTests
                        Assert.Equal("1", Okno.R_pokoj.Text)
                        Assert.Equal("0", Okno.R_gs.Text)
                        Assert.Matches("^[0-9]{4}$", Okno.R_numer.Text)
+                       ' The number is the guest's PIN, so the clock must not give it: clicks within
+                       ' the same second get different ones.
+                       Dim Numery As New HashSet(Of String)
+                       For i = 1 To 3
+                           Kliknij(Okno.Tabela_rezerwacje, 2, 0)
+                           Numery.Add(Okno.R_numer.Text)
+                       Next
+                       Assert.True(Numery.Count > 1)
                        Assert.True(Okno.Klawisz_rezerwacje_zapisz.Enabled)
                        Kliknij(Okno.Tabela_rezerwacje, 4, 1)
                        Assert.Equal("1234|2|3|Kowalski", String.Join("|", Okno.R_numer.Text, Okno.R_dni.Text, Okno.R_pokoj.Text, Okno.R_nazwisko.Text))
