@@ -252,7 +252,8 @@ Partial Public Class Pensjonat
             Adaptacja = "SELECT * FROM piny WHERE [Lp] like '" & Replace(Lp_tabela_piny, "'", "''") & "' ORDER BY Lp"
             Dim CT As ADODB.Connection
             Dim AT As ADODB.Recordset
-
+            ' A database step that fails jumps to the end, so the PIN isn't reported as removed.
+            On Error GoTo Blad_bazy
             CT = New ADODB.Connection
             CT.Open(string_bazy)
             AT = New ADODB.Recordset
@@ -273,6 +274,9 @@ Partial Public Class Pensjonat
             MsgBox("polecenie nie zostało wykonane", 16, "Zalvanix")
         End If
         Refresh()
+        Exit Sub
+Blad_bazy:
+        MsgBox(Err.Description, 16, "Zalvanix")
     End Sub
 End Class
 End Namespace

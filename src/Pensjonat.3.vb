@@ -318,7 +318,8 @@ Partial Public Class Pensjonat
 
             Dim Conn As New ADODB.Connection
             Dim RS As New ADODB.Recordset
-
+            ' A database step that fails jumps to the end, so the PINs aren't reported as removed.
+            On Error GoTo Blad_bazy
             Conn.Open(string_bazy)
 
             With RS
@@ -345,7 +346,9 @@ Partial Public Class Pensjonat
         End If
 
         MsgBox("Polecenie nie zostało wykonane", vbCritical, "Zalvanix")
-
+        Exit Sub
+Blad_bazy:
+        MsgBox(Err.Description, vbCritical, "Zalvanix")
     End Sub
 
     ''' <summary>

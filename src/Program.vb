@@ -223,7 +223,11 @@ Partial Public Class Pensjonat
             rs.Fields("Skr_numer").Value = Numer_skrytki
             rs.Fields("Dep_AdresBR").Value = AdresBR
             rs.Fields("Dep_PortBR").Value = PortBR
+            ' Only the write is checked (piny has no Dep_nazwa column). It fails when the database
+            ' could not be opened, and then the PIN isn't reported as saved.
+            Err.Clear()
             rs.Update()
+            If Err.Number <> 0 Then MsgBox("Error - proszę powórzyć", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
             rs.Close()
             Polaczenie.Close()
             Wpisz_piny_dla_wybranej_linii()

@@ -191,6 +191,19 @@ Public Class PensjonatTests
         End Using
     End Sub
 
+    ''' <summary>With the database gone once the locker has answered, no PIN is reported as saved or removed.</summary>
+    <Fact>
+    Public Sub Gdy_bazy_brak_PIN_nie_jest_zglaszany_jako_wpisany_ani_usuniety()
+        Using New Urzadzenia(E2)
+            Dim Okno = Depozytor("1A2B3C4D")
+            File.Move("C:\Zalvanix\zalvanix.mdb", "zalvanix.bak")
+            Assert.EndsWith("Error - proszę powórzyć", Wykonaj(Okno, "Klawisz_wpisz_PIN_Click", DialogResult.OK))
+            Assert.EndsWith("zalvanix.mdb'.", Wykonaj(Okno, "Klawisz_usun_PIN_Click"))
+            Assert.EndsWith("zalvanix.mdb'.", Wykonaj(Okno, "Klawisz_usun_PIN_wszystkie_Click", DialogResult.OK))
+            File.Move("zalvanix.bak", "C:\Zalvanix\zalvanix.mdb")
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Usuniecie_wszystkich_PIN_depozytora()
         Using New Urzadzenia(E2)
