@@ -171,8 +171,11 @@ Partial Public Class Karty
         End If
         Tasma.Value = 0
         ' The expected string is Karta followed by Uprawnienia as set above. If either value
-        ' changes, change this literal too, or a successful erase will report failure.
-        If Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A = "FFFFFFFF7F0024FF" Then MsgBox("Polecenie zostało wykonane", MsgBoxStyle.Information, "Zalvanix") Else MsgBox("Polecenie nie zostało wykonane", MsgBoxStyle.Critical, "Zalvanix")
+        ' changes, change this literal too, or a successful erase will report failure. An E-type
+        ' reply holds the card from Od6A and the rights in Od13A to Od16A.
+        Dim Odczyt As String = Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A
+        If Mid(TypBR, 1, 1) = "E" Then Odczyt = Od6A & Od7A & Od8A & Od9A & Od13A & Od14A & Od15A & Od16A
+        If Odczyt = "FFFFFFFF7F0024FF" Then MsgBox("Polecenie zostało wykonane", MsgBoxStyle.Information, "Zalvanix") Else MsgBox("Polecenie nie zostało wykonane", MsgBoxStyle.Critical, "Zalvanix")
     End Sub
 End Class
 End Namespace

@@ -270,8 +270,11 @@ Partial Public Class Recepcja
 
         ' Success means the write got a valid reply and the fields after it equal Karta followed by
         ' Uprawnienia. If either value above changes, this string must change with it, or every
-        ' erase will be reported as failed.
-        If Blad_Odczytu_Danych = "nie" And Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A = "FFFFFFFF7F0024FF" Then
+        ' erase will be reported as failed. An E-type reply holds the card from Od6A and the rights
+        ' in Od13A to Od16A.
+        Dim Odczyt As String = Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A
+        If Mid(TypBR, 1, 1) = "E" Then Odczyt = Od6A & Od7A & Od8A & Od9A & Od13A & Od14A & Od15A & Od16A
+        If Blad_Odczytu_Danych = "nie" And Odczyt = "FFFFFFFF7F0024FF" Then
             MsgBox("Polecenie zostało wykonane", MsgBoxStyle.Information, "Zalvanix")
         Else
             MsgBox("Polecenie nie zostało wykonane", MsgBoxStyle.Critical, "Zalvanix")
