@@ -31,9 +31,9 @@ Partial Public Class Konfiguracja
             Case Else
                 Zmien_IP_stare()
         End Select
-        ' Only the exact reply string here skips the second attempt. Any other content in
-        ' Od1A..Od16A, including empty, makes Zmien_IP_X run.
-        If Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A = "EB0102030405C0A80064060708091011" Then
+        ' Either success reply here skips the second attempt. Any other content in Od1A..Od16A,
+        ' including empty, makes Zmien_IP_X run.
+        If Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A = "EB0102030405C0A80064060708091011" Or Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A = "EBEE0102030405060708091011000000" Then
         Else
             Zmien_IP_X()
         End If

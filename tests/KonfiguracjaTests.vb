@@ -243,7 +243,7 @@ Public Class KonfiguracjaTests
     <Fact>
     Public Sub Zmien_IP_wysyla_na_adres_fabryczny_z_ustawien_i_zapisuje_adres_wybranej_linii()
         SaveSetting(Tytul, "Properties", "AdresFabryczny", "10.77.0.100")
-        Ze_sterownikami("E1:10.77.0.2:1008 E1:10.77.0.100:1007",
+        Ze_sterownikami("E1:10.77.0.2:1008 E1:10.77.0.100:1007 C0:10.77.0.101:1007",
                         Sub(Okno)
                             Wybierz(Okno, 0)
                             Okno.KodIP.Text = "10.77.0.9"
@@ -253,6 +253,14 @@ Public Class KonfiguracjaTests
                             Assert.Contains("new address 10.77.0.9:1008", Dziennik("E1:10.77.0.100:1007"))
                             Okno.Nazwa_urzadzenia.Text = "Brama"
                             Okno.Klawisz_Zapisz.PerformClick()
+                            ' A C0 answers the older frame, which is then enough.
+                            SaveSetting(Tytul, "Properties", "AdresFabryczny", "10.77.0.101")
+                            Wybierz(Okno, 2)
+                            Okno.KodIP.Text = "10.77.0.8"
+                            Okna.Odpowiedzi.Enqueue(DialogResult.OK)
+                            Okno.Klawisz_Zmien_IP.PerformClick()
+                            Assert.EndsWith("Polecenie zostało wykonane", Okna.Pobierz_komunikaty())
+                            Assert.Contains("new address 10.77.0.8", Dziennik("C0:10.77.0.101:1007"))
                         End Sub)
         Assert.Equal("1;Brama;10.77.0.9;1008", Linie()(0))
     End Sub

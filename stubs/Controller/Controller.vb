@@ -50,8 +50,8 @@ Module Sterownik
     ' The reply to one request, or Nothing (no reply) for a frame with a wrong sum or CRC.
     Function Odpowiedz(ByVal r() As Byte) As Byte()
         If r.Length < 18 OrElse r(0) <> &HEB Then Return Nothing
-        If r(1) = &HEE AndAlso r(2) = &HDD AndAlso r(3) = &HCC AndAlso StaraOk(r) Then
-            ' Zmien_IP_stare (Konfiguracja): new address in bytes 10-13; the caller waits for this acknowledgement.
+        If r(1) = &HEE AndAlso r(2) = &HDD AndAlso r(3) = &HCC AndAlso Not RodzinaE AndAlso StaraOk(r) Then
+            ' Zmien_IP_stare (Konfiguracja), C family only: new address in bytes 10-13; the caller waits for this acknowledgement.
             Console.WriteLine("new address {0}.{1}.{2}.{3}", r(9), r(10), r(11), r(12))
             Return ZamknijC(New Byte() {&HEB, &HEE, 1, 2, 3, 4, 5, 6, 7, 8, 9, &H10, &H11, 0, 0, 0, 0, 0})
         End If
@@ -59,8 +59,8 @@ Module Sterownik
         ' Test_linii_LAN sends AF; Test_linii_LAN_NOWY (Konfiguracja) sends the same frame and 7 zero bytes to either family.
         If r(2) = &HAF AndAlso StaraOk(r) Then Return If(RodzinaE, RamkaE(r), RamkaC(r))
         If r.Length = 25 AndAlso Crc(r, 23) = r(23) * 256 + r(24) Then
-            If r(2) = 3 Then
-                ' Zmien_IP_X (Konfiguracja): new address in bytes 10-13, port in 17-18; acknowledged as the caller
+            If r(2) = 3 AndAlso RodzinaE Then
+                ' Zmien_IP_X (Konfiguracja), E family only: new address in bytes 10-13, port in 17-18; acknowledged as the caller
                 ' expects, with the factory address 192.168.0.100 that the controller answers from in PROG mode.
                 Console.WriteLine("new address {0}.{1}.{2}.{3}:{4}", r(9), r(10), r(11), r(12), r(16) * 256 + r(17))
                 Return ZamknijE(New Byte() {&HEB, 1, 2, 3, 4, 5, &HC0, &HA8, 0, &H64, 6, 7, 8, 9, &H10, &H11, 0, 0, 0, 0, 0, 0, 0, 0, 0})
