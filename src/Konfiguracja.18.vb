@@ -10,8 +10,8 @@ Partial Public Class Konfiguracja
 
 
     Private Sub X_Kasowanie_Kart()
-        ' Any failing statement is skipped and the next one runs, so a bad port text, a failed
-        ' send or a database error does not stop the routine.
+        ' Any failing statement is skipped and the next one runs, so a bad port text or a failed
+        ' send ends in the retries and the error message below. A database error is reported.
         On Error Resume Next
 
         Client.Close()
@@ -195,6 +195,7 @@ KONTROLA_CRC1:
         Else
             If licznik = 0 Then
                 Blad_Odczytu_Danych = "tak"
+                MsgBox("błąd odczytu danych", MsgBoxStyle.Critical, "Zalvanix")
                 GoTo Wyj_Od_wyszuk_karty1
             End If
             licznik = licznik - 1
@@ -212,6 +213,7 @@ Wyj_Od_wyszuk_karty:
 
 
         Dim ConKasa As New Connection
+        On Error GoTo Blad_bazy
         ConKasa.Open(string_bazy)
 
         Dim PytanieKasa As New Recordset
@@ -232,7 +234,9 @@ Wyj_Od_wyszuk_karty:
         PytanieKasa.Close()
         ConKasa.Close()
         Tasma.Value = 0
-
+        Exit Sub
+Blad_bazy:
+        MsgBox(Err.Description, MsgBoxStyle.Critical, "Zalvanix")
 Wyj_Od_wyszuk_karty1:
     End Sub
 End Class

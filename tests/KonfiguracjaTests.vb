@@ -310,7 +310,7 @@ Public Class KonfiguracjaTests
                             Stanowisko.Dispose()
                             Okna.Odpowiedzi.Enqueue(DialogResult.OK)
                             Okno.DS2400H_kasowanie_kart.PerformClick()
-                            Assert.DoesNotContain("skasowana", Okna.Pobierz_komunikaty())
+                            Assert.EndsWith("błąd odczytu danych", Okna.Pobierz_komunikaty())
                         End Sub)
         Assert.Equal({"11111111"}, Baza.Wiersze("SELECT * FROM hotel", "L1"))
     End Sub
