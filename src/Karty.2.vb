@@ -151,9 +151,10 @@ Partial Public Class Karty
         Ktora = Tabela_Pokoje.CurrentRow.Cells("Linia").Value
         KtoryGS = Tabela_Pokoje.CurrentRow.Cells("GS").Value
 
-        TypBR = Tabela_Pokoje.CurrentRow.Cells("Typ_BR").Value
-        AdresBR = Tabela_Pokoje.CurrentRow.Cells("Adres_BR").Value
-        PortBR = Tabela_Pokoje.CurrentRow.Cells("Port_BR").Value
+        ' An empty cell reads as "", so the room's line isn't reached at the previous room's address.
+        TypBR = "" & Tabela_Pokoje.CurrentRow.Cells("Typ_BR").Value
+        AdresBR = "" & Tabela_Pokoje.CurrentRow.Cells("Adres_BR").Value
+        PortBR = "" & Tabela_Pokoje.CurrentRow.Cells("Port_BR").Value
 
         Ktory_pokoj = Tabela_Pokoje.CurrentRow.Cells("Pokój").Value
     End Sub

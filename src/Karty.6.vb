@@ -11,9 +11,9 @@ Partial Public Class Karty
     ''' runs on the UI thread, and Application.DoEvents lets Koniec be set to "tak" to stop it.
     ''' </summary>
     Private Sub Klawisz_SprawdzenieKarty_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_SprawdzenieKarty.Click
-        ' Any runtime error resumes at the next statement. A failed cell read or reader call
-        ' therefore leaves the previous values in Ktora, TypBR and the Od fields, and the loop
-        ' carries on with them.
+        ' Any runtime error resumes at the next statement. An empty cell reads as "", and a line
+        ' whose reader call fails is reported and matches no card, so no row is checked against
+        ' the previous line's values.
         On Error Resume Next
         Dim Bity As String
         Dim Stara_linia As Integer
@@ -59,9 +59,9 @@ Partial Public Class Karty
             Else
                 Ktora = Tabela_Pokoje.Rows(Linia_tab).Cells("Linia").Value
                 KtoryGS = Tabela_Pokoje.Rows(Linia_tab).Cells("GS").Value
-                TypBR = Tabela_Pokoje.Rows(Linia_tab).Cells("Typ_BR").Value
-                AdresBR = Tabela_Pokoje.Rows(Linia_tab).Cells("Adres_BR").Value
-                PortBR = Tabela_Pokoje.Rows(Linia_tab).Cells("Port_BR").Value
+                TypBR = "" & Tabela_Pokoje.Rows(Linia_tab).Cells("Typ_BR").Value
+                AdresBR = "" & Tabela_Pokoje.Rows(Linia_tab).Cells("Adres_BR").Value
+                PortBR = "" & Tabela_Pokoje.Rows(Linia_tab).Cells("Port_BR").Value
             End If
             ' The reader is queried only when Linia changes. Consecutive rows on the same line
             ' share one read and the same Od values.
@@ -73,12 +73,16 @@ Partial Public Class Karty
                 AdrLO = ((Autonumer - 1) Mod 256)
                 AdrHI = ((Autonumer - 1) \ 256)
                 ' Types starting with "E" take the other call, and their Od fields are laid out
-                ' differently below. AdrHI and AdrLO are set just before either call.
+                ' differently below. AdrHI and AdrLO are set just before either call. The card
+                ' fields of both layouts are emptied first, as a call stopped by a missing address
+                ' or port leaves them as they were.
+                Od4A = "" : Od6A = "" : Blad_Odczytu_Danych = "nie"
                 If Mid(TypBR, 1, 1) = "E" Then
                     Co_na_adresie_LAN_X()
                 Else
                     Co_na_adresie_LAN()
                 End If
+                If Blad_Odczytu_Danych = "tak" Then MsgBox("błąd odczytu danych - linia " & Ktora, MsgBoxStyle.Critical, "Zalvanix")
                 Bity = "00000000"
             End If
             Tasma.Value += 1
