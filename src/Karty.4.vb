@@ -179,7 +179,7 @@ Partial Public Class Karty
             If Jaka_czynnosc = "nowa" Then
                 czy_duplikat = "tak"
             Else
-                If Rekord_25.RecordCount > 1 Then
+                If Rekord_25.RecordCount > 0 Then
                     czy_duplikat = "tak"
                 End If
             End If

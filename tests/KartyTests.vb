@@ -89,6 +89,11 @@ Public Class KartyTests
                        Okno.Karta_personelu.Checked = True
                        Okno.Klawisz_Zapisz.PerformClick()
                        Assert.Equal("", Okna.Pobierz_komunikaty())
+                       Wskaz(Okno, Okno.Tabela_Karty, "Nazwisko", "Kowal")
+                       Okno.Klawisz_Edycja.PerformClick()
+                       Okno.txtNumKarty.Text = "1A2B3C4E"
+                       Okno.Klawisz_Zapisz.PerformClick()
+                       Assert.Equal("W wykazie jest już karta o takim numerze", Okna.Pobierz_komunikaty())
                        Okno.Dispose()
                    End Sub)
         Assert.Equal({"1;Nowakowa;1A2B3C4E;P", "2;Kowal;0000000C;P"}, Baza.Wiersze("SELECT * FROM hotel ORDER BY Lp", "Lp", "Nazwisko", "NumKarty", "Typ"))
