@@ -96,6 +96,7 @@ BladImportu:
         Connection.Close()
         FileClose(1)
         Tasma.Value = 0
+        Blad_Odczytu_Danych = "tak"
         MsgBox("Błąd importu: " & Blad, MsgBoxStyle.Critical, "Zalvanix")
     End Sub
 

@@ -476,6 +476,7 @@ Pocz:
                 If Blad_Odczytu_Danych = "tak" Then
                 Else
                     Analiza_HOTEL()
+                    If Blad_Odczytu_Danych = "tak" Then GoTo Nast
 
                     Kasowanie_Zdarzen_LAN()
                     Sleep(1500)

@@ -329,6 +329,7 @@ Etykieta02:
                 If Blad_Odczytu_Danych = "tak" Then GoTo Etykieta004
 
                 Call Analiza_HOTEL()
+                If Blad_Odczytu_Danych = "tak" Then GoTo Etykieta004
 
                 Call Kasowanie_Zdarzen_LAN()
                 Sleep(1500)

@@ -13,7 +13,8 @@ Partial Public Class Recepcja
     ''' </summary>
     Private Sub Analiza_HOTEL()
         ' Errors while counting are skipped; once the import starts, an error closes the files
-        ' and is reported.
+        ' and is reported, and Blad_Odczytu_Danych tells the caller to leave the events on a C0/CD
+        ' controller.
         On Error Resume Next
         Dim Ile_Lini As Integer
         Ile_Lini = 0
@@ -108,6 +109,7 @@ BladImportu:
         Baza_Hotel_Logow.Close()
         FileClose(1)
         Tasma.Value = 0
+        Blad_Odczytu_Danych = "tak"
         MsgBox("Błąd importu: " & Blad, MsgBoxStyle.Critical, "Zalvanix")
     End Sub
 
